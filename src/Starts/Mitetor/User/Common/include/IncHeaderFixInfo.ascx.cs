@@ -1,0 +1,50 @@
+using System;
+using System.Web;
+using System.Web.UI;
+using System.Web.UI.WebControls;
+using System.Web.UI.HtmlControls;
+using System.Data.SqlClient;
+
+namespace Starts.Mitetor.User.Common.include
+{
+	/// <summary>
+	///		IncHeaderFixInfo の概要の説明です。
+	/// </summary>
+	public class IncHeaderFixInfo : System.Web.UI.UserControl
+	{
+		
+		private void Page_Load(object sender, System.EventArgs e)
+		{
+			// セッション情報が取得できない場合、一見さん用画面へ遷移させる
+			if( Session["SSMEMBERID"]==null || Session["SSMEMBERBIRTHDAY"]==null || 
+				Session["SSMEMBERFNAME"]==null || Session["SSMEMBERLNAME"]==null )
+			{
+				Response.Redirect("http://www.portal.example/");
+			}
+		}
+
+		#region Web フォーム デザイナで生成されたコード
+		/// <summary>
+		/// コントロールのインスタンス化
+		/// </summary>
+		protected override void OnInit(EventArgs e)
+		{
+			//
+			// CODEGEN: この呼び出しは、ASP.NET Web フォーム デザイナで必要です。
+			//
+			InitializeComponent();
+		
+			base.OnInit(e);
+		}
+		
+		/// <summary>
+		/// デザイナ サポートに必要なメソッドです。
+		/// このメソッドの内容をコード エディタで変更しないでください。
+		/// </summary>
+		private void InitializeComponent()
+		{    
+			this.Load += new System.EventHandler(this.Page_Load);
+		}
+		#endregion
+	}
+}

@@ -72,7 +72,7 @@ namespace User.ViewModels
 
         public void Query()
         {
-            var per = System.Windows.Application.Current.Properties["Permission"].ToString();
+            var per = Converter.Convert<string>(DataRequest.QueryDictionary("select t.permission from t_role t where t.id=?", new object[] { Id }, true)["PERMISSION"]);
             if (!string.IsNullOrEmpty(per))
             {
                 PerList = Regex.Split(per.ToString(), ",", RegexOptions.IgnoreCase).ToList();
@@ -89,10 +89,7 @@ namespace User.ViewModels
             List<string> perm = new List<string>();
             if(PermissionRoot != null)
             {
-                foreach (var item in PermissionRoot)
-                {
-                    perm.Add(FindNode(item.Children.ToList()));
-                }
+                perm.AddRange(FindNode(PermissionRoot.ToList()).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries));
             }
             if (perm.Count == 0)
             {
@@ -101,7 +98,7 @@ namespace User.ViewModels
             }
             try
             {
-                string res = string.Join(",", perm.ToArray()).Replace(",,", ",");
+                string res = string.Join(",", perm.ToArray());
                 var p = new { id = Id, permitions = res };
                 string data = JsonConvert.SerializeObject(p);
                 var result = DataRequest.Post<int?>("/role/update", data, 300000);
@@ -180,7 +177,7 @@ namespace User.ViewModels
                     var type1 = 0;
                     if (SelectItem != null)
                     {
-                        if(SelectItem.Name == item2.Name && SelectItem.Tag1 == item.Tag1)
+                        if(SelectItem.Name == item2.Name && SelectItem.Tag1 == item2.Tag1)
                         {
                             type1 = SelectItem.IsSelected == true ? 1 : -1;
                         }

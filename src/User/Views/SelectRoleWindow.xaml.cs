@@ -1,0 +1,12 @@
+namespace User.Views
+{
+    using System.Windows;
+
+    public partial class SelectRoleWindow : Window
+    {
+        public SelectRoleWindow()
+        {
+            InitializeComponent();
+        }
+    }
+}

@@ -23,10 +23,12 @@ namespace TestSupport
             get
             {
                 if (root != null) return root;
-                var dir = Path.GetDirectoryName(typeof(SqlStandIn).Assembly.Location);
-                while (dir != null && !File.Exists(Path.Combine(dir, "All.slnx")))
-                    dir = Path.GetDirectoryName(dir);
-                return root = dir ?? throw new InvalidOperationException("All.slnx not found above the test assembly");
+                // the test runner may shadow-copy assemblies: CodeBase keeps the original place
+                var starts = new[] { new Uri(typeof(SqlStandIn).Assembly.CodeBase).LocalPath, AppDomain.CurrentDomain.BaseDirectory, Environment.CurrentDirectory };
+                foreach (var start in starts)
+                    for (var dir = Path.GetDirectoryName(start); dir != null; dir = Path.GetDirectoryName(dir))
+                        if (File.Exists(Path.Combine(dir, "All.slnx"))) return root = dir;
+                throw new InvalidOperationException("All.slnx not found above the test assembly");
             }
         }
 

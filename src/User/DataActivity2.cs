@@ -178,10 +178,10 @@ namespace User
                 if (dr == DialogResult.Yes)
                 {
 
-                    daActivity.InsertCommand = new SqlCommand("INSERT INTO DataActivity VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Description, @Solution, @Activity, @OtherActivity, @Status, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @Remark, @CompanyID, @DepartmentID, @OfficeID, @InfoDate, @DataDetailsID)", cs);
 
                     foreach (DataGridViewRow row in DataHistory.adg.SelectedRows)
                     {
+                        daActivity.InsertCommand = new SqlCommand("INSERT INTO DataActivity VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Description, @Solution, @Activity, @OtherActivity, @Status, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @Remark, @CompanyID, @DepartmentID, @OfficeID, @InfoDate, @DataDetailsID)", cs);
                         daActivity.InsertCommand.Parameters.Add("@Company", SqlDbType.NVarChar).Value = row.Cells["Company"].Value.ToString();
                         daActivity.InsertCommand.Parameters.Add("@Department", SqlDbType.NVarChar).Value = row.Cells["Department"].Value.ToString();
                         daActivity.InsertCommand.Parameters.Add("@Office", SqlDbType.NVarChar).Value = row.Cells["Office"].Value.ToString();

@@ -60,6 +60,7 @@ namespace User
                         daVisibility1.InsertCommand.ExecuteNonQuery();
                         cs.Close();
 
+                        columns.Add(dc.DisplayIndex.ToString("D2") + "," + dc.Width + "," + dc.Visible + "," + dc.Index + "," + maindata.Pattern3 + "," + dc.HeaderText);
                         User.Properties.Settings.Default.DataGridViewFormColumns = columns;
                         User.Properties.Settings.Default.Save();
                     }
@@ -86,6 +87,7 @@ namespace User
                         daVisibility1.InsertCommand.ExecuteNonQuery();
                         cs.Close();
 
+                        columns.Add(dc.DisplayIndex.ToString("D2") + "," + dc.Width + "," + dc.Visible + "," + dc.Index + "," + maindata.Pattern3 + "," + dc.HeaderText);
                         User.Properties.Settings.Default.DataGridViewFormColumns = columns;
                         User.Properties.Settings.Default.Save();
                     }
@@ -115,6 +117,7 @@ namespace User
                     daVisibility2.InsertCommand.ExecuteNonQuery();
                     cs.Close();
 
+                    columns1.Add(dc.DisplayIndex.ToString("D2") + "," + dc.Width + "," + dc.Visible + "," + dc.Index + "," + maindata.Pattern3 + "," + dc.HeaderText);
                     User.Properties.Settings.Default.DataGridViewFormColumns1 = columns1;
                     User.Properties.Settings.Default.Save();
                 }
@@ -141,6 +144,7 @@ namespace User
                     daVisibility2.InsertCommand.ExecuteNonQuery();
                     cs.Close();
 
+                    columns1.Add(dc.DisplayIndex.ToString("D2") + "," + dc.Width + "," + dc.Visible + "," + dc.Index + "," + maindata.Pattern3 + "," + dc.HeaderText);
                     User.Properties.Settings.Default.DataGridViewFormColumns1 = columns1;
                     User.Properties.Settings.Default.Save();
                 }

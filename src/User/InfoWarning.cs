@@ -154,9 +154,9 @@ namespace User
                 if (dr == DialogResult.Yes)
                 {
                     //insert
-                    daActivity.InsertCommand = new SqlCommand("INSERT INTO DataActivity VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Description, @Solution, @Activity, @OtherActivity, @Status, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @Remark, @CompanyID, @DepartmentID, @OfficeID, @InfoDate, @DataDetailsID)", cs);
                     foreach (DataGridViewRow item in DataHistory.adg.SelectedRows)
                     {
+                        daActivity.InsertCommand = new SqlCommand("INSERT INTO DataActivity VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Description, @Solution, @Activity, @OtherActivity, @Status, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @Remark, @CompanyID, @DepartmentID, @OfficeID, @InfoDate, @DataDetailsID)", cs);
                         daActivity.InsertCommand.Parameters.Add("@Company", SqlDbType.NVarChar).Value = item.Cells["Company"].Value.ToString();
                         daActivity.InsertCommand.Parameters.Add("@Department", SqlDbType.NVarChar).Value = item.Cells["Department"].Value.ToString();
                         daActivity.InsertCommand.Parameters.Add("@Office", SqlDbType.NVarChar).Value = item.Cells["Office"].Value.ToString();
@@ -292,7 +292,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " (" + inew + StorageHistory.infod.Text + postponed + ")";
+                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + ")";
             }
             
         }
@@ -310,7 +310,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " (" + inew + StorageHistory.infod.Text + postponed + ")";
+                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + ")";
             }
         }
     }

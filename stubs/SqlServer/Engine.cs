@@ -126,6 +126,7 @@ sealed partial class Session
             if (x.Is(";")) break;
             var w = x.Up; var prev = t[i - 1].Up;
             if (w == "CASE") { caseDepth++; continue; }
+            if (w == "VALUES") { seenMain = true; continue; }
             if (w == "END" && caseDepth > 0) { caseDepth--; continue; }
             if (w == "ELSE" && caseDepth > 0) continue;
             if (!StartKw.Contains(w)) continue;
@@ -253,7 +254,8 @@ sealed partial class Session
         try
         {
             using var rd = cmd.ExecuteReader();
-            for (int i = 0; i < rd.FieldCount; i++) { r.names.Add(rd.GetName(i)); r.decl.Add(null); }
+            // SQLite names an unaliased expression by its text; SQL Server leaves it without a name
+            for (int i = 0; i < rd.FieldCount; i++) { var n = rd.GetName(i); r.names.Add(n.Contains('(') || n.Length > 128 ? "" : n); r.decl.Add(null); }
             while (rd.Read())
             {
                 var row = new object[rd.FieldCount];
@@ -377,7 +379,7 @@ sealed partial class Session
             var items = Sql.SplitCommas(t.GetRange(1, from - 1));
             var q = Query("SELECT " + string.Join(", ", items.Select(it => Tr(it.Skip(2).ToList(), c))) + " " + Tr(t.Skip(from).ToList(), c), c);
             if (q.rows.Count > 0) for (int k = 0; k < items.Count; k++) Assign(c, items[k][0].S, q.rows[^1][k]);
-            rowCount = q.rows.Count; Done(c, rowCount, false);
+            rowCount = q.rows.Count; Done(c, rowCount, true);
             return;
         }
         // SELECT ... INTO #Temp FROM ...: a table of the select's column types
@@ -397,7 +399,7 @@ sealed partial class Session
         }
         var r = Exec(Tr(t, c), c);
         if (r.names.Count > 0) { SendRows(r); rowCount = r.rows.Count; Done(c, rowCount, true); }
-        else { rowCount = Math.Max(r.affected, 0); Done(c, rowCount, false); }
+        else { rowCount = Math.Max(r.affected, 0); Done(c, rowCount, false, u is "INSERT" or "UPDATE" or "DELETE" or "WITH"); }
     }
 
     Result Exec(string sql, Ctx c) => Query(sql, c);
@@ -408,10 +410,10 @@ sealed partial class Session
         return -1;
     }
 
-    void Done(Ctx c, long rows, bool select)
+    void Done(Ctx c, long rows, bool select, bool count = true)
     {
         if (c.NoCount && !select) return;
-        Out.Done(rpc || c.InProc ? 0xFF : 0xFD, 0x01 | (c.NoCount ? 0 : 0x10), select ? 0xC1 : 0xC3, rows);
+        Out.Done(rpc || c.InProc ? 0xFF : 0xFD, 0x01 | (c.NoCount || !count ? 0 : 0x10), select ? 0xC1 : 0xC3, rows);
     }
 
     SqlT ColType(Result r, int k)
@@ -463,7 +465,7 @@ sealed partial class Session
         }
         var name = ProcName(t, 2, out _);
         Exec("CREATE TABLE " + new Tok(TK.QName, name) + " (" + string.Join(", ", outItems) + ")", c);
-        Done(c, 0, false);
+        Done(c, 0, false, false);
     }
 
     // INSERT INTO t VALUES (...) on a table with an IDENTITY column lists the other columns, as SQL Server does

@@ -23,7 +23,7 @@ namespace SqlServer.Tests
         [Fact]
         public void WrongPasswordIsRefused()
         {
-            var cs = SqlStandIn.ConnectionString("Login").Replace("StandIn-1", "wrong");
+            var cs = SqlStandIn.ConnectionString("Login", "tests/SqlServer.Tests/Schema").Replace("StandIn-1", "wrong");
             var e = Assert.Throws<SqlException>(() => new SqlConnection(cs).Open());
             Assert.Contains("Login failed", e.Message);
         }
@@ -63,10 +63,23 @@ namespace SqlServer.Tests
                 id.Value = 0;
                 Assert.Equal(1, cmd.ExecuteNonQuery());
                 Assert.Equal(2, id.Value);
-                var q = new SqlCommand("SELECT Created FROM Item WHERE Name = @Name AND Active = @Active", c);
+                var u = new SqlCommand("UPDATE Item SET Day = @Day, At = @At, Picture = @Pic WHERE ID = @ID", c);
+                u.Parameters.Add("@Day", SqlDbType.Date).Value = new DateTime(2023, 5, 6);
+                u.Parameters.Add("@At", SqlDbType.Time).Value = new TimeSpan(0, 8, 30, 15, 500);
+                u.Parameters.Add("@Pic", SqlDbType.Image).Value = new byte[] { 9, 8 };
+                u.Parameters.Add("@ID", SqlDbType.Int).Value = 2;
+                Assert.Equal(1, u.ExecuteNonQuery());
+                var q = new SqlCommand("SELECT Created, Day, At, Picture FROM Item WHERE Name = @Name AND Active = @Active", c);
                 q.Parameters.AddWithValue("@Name", "新しい");
                 q.Parameters.AddWithValue("@Active", true);
-                Assert.Equal(new DateTime(2023, 5, 6, 7, 8, 9), q.ExecuteScalar());
+                using (var r = q.ExecuteReader())
+                {
+                    Assert.True(r.Read());
+                    Assert.Equal(new DateTime(2023, 5, 6, 7, 8, 9), r[0]);
+                    Assert.Equal(new DateTime(2023, 5, 6), r[1]);
+                    Assert.Equal(new TimeSpan(0, 8, 30, 15, 500), r[2]);
+                    Assert.Equal(new byte[] { 9, 8 }, r[3]);
+                }
             }
         }
 

@@ -428,12 +428,14 @@ sealed partial class Session
     void SendRows(Result r)
     {
         var types = Enumerable.Range(0, r.names.Count).Select(k => ColType(r, k)).ToList();
-        Out.ColMetadata(r.names.Zip(types).ToList());
+        var o = new TdsOut(); // written whole, so that a value that fails to convert leaves no half result
+        o.ColMetadata(r.names.Zip(types).ToList());
         foreach (var row in r.rows)
         {
-            Out.B(0xD1);
-            for (int k = 0; k < row.Length; k++) Out.Value(types[k], types[k].FromDb(row[k]));
+            o.B(0xD1);
+            for (int k = 0; k < row.Length; k++) o.Value(types[k], types[k].FromDb(row[k]));
         }
+        Out.Raw(o.Ms.ToArray());
     }
 
     // CREATE TABLE: IDENTITY columns become INTEGER PRIMARY KEY AUTOINCREMENT; text columns compare without case

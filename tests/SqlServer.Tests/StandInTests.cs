@@ -47,6 +47,17 @@ namespace SqlServer.Tests
                 Assert.Equal(new byte[] { 1, 2, 3 }, (byte[])r["Picture"]);
                 Assert.Equal(new byte[] { 4, 5 }, (byte[])r["Data"]);
             }
+            using (var c = Open("Nulls"))
+            {
+                new SqlCommand("INSERT INTO Item(Name) VALUES ('empty')", c).ExecuteNonQuery();
+                using (var r = new SqlCommand("SELECT * FROM Item WHERE Name = 'empty'", c).ExecuteReader())
+                {
+                    Assert.True(r.Read());
+                    for (var i = 2; i < r.FieldCount; i++) Assert.True(r.IsDBNull(i), r.GetName(i));
+                    Assert.Equal(typeof(DateTime), r.GetFieldType(5));
+                    Assert.Equal(typeof(decimal), r.GetFieldType(8));
+                }
+            }
         }
     
         [Fact]

@@ -65,8 +65,8 @@ namespace TestSupport
             server = Process.Start(new ProcessStartInfo("dotnet", args) { UseShellExecute = false });
             if (started == null)
             {
-                AppDomain.CurrentDomain.ProcessExit += (s, e) => Stop();
-                AppDomain.CurrentDomain.DomainUnload += (s, e) => Stop();
+                AppDomain.CurrentDomain.ProcessExit += (s, e) => Clean();
+                AppDomain.CurrentDomain.DomainUnload += (s, e) => Clean();
             }
             started = dirs;
             for (var i = 0; i < 300; i++)
@@ -75,6 +75,12 @@ namespace TestSupport
                 catch (SocketException) { if (server.HasExited) break; Thread.Sleep(100); }
             }
             throw new InvalidOperationException("SQL Server stand-in did not start on port " + port);
+        }
+
+        static void Clean()
+        {
+            Stop();
+            try { Directory.Delete(data, true); } catch { }
         }
 
         static void Stop()

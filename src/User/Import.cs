@@ -56,11 +56,25 @@ namespace User
 
             if (File.Exists(textBox1.Text)) // check whether the file exist or NOT
             {
-                string connection = @"Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" + textBox1.Text + ";Extended Properties=\"Excel 8.0;HDR=YES;IMEX=1;\"";
-                string sqlMaster = string.Format("select * from [{0}$]", "Sheet1");
-                OleDbDataAdapter da = new OleDbDataAdapter(sqlMaster, connection);
+                // Sheet1, first row = column names, every value read as text (ExcelDataReader; .xls and .xlsx)
                 DataSet ds = new DataSet();
-                da.Fill(ds);
+                DataTable sheet = ds.Tables.Add("Sheet1");
+                using (FileStream stream = File.Open(textBox1.Text, FileMode.Open, FileAccess.Read))
+                using (ExcelDataReader.IExcelDataReader reader = ExcelDataReader.ExcelReaderFactory.CreateReader(stream))
+                {
+                    do
+                    {
+                        if (reader.Name != "Sheet1") continue;
+                        bool header = true;
+                        while (reader.Read())
+                        {
+                            if (header) { for (int i = 0; i < reader.FieldCount; i++) sheet.Columns.Add(Convert.ToString(reader.GetValue(i))); header = false; continue; }
+                            DataRow r = sheet.NewRow();
+                            for (int i = 0; i < sheet.Columns.Count; i++) r[i] = reader.GetValue(i) == null || Convert.ToString(reader.GetValue(i)) == "" ? (object)DBNull.Value : Convert.ToString(reader.GetValue(i));
+                            sheet.Rows.Add(r);
+                        }
+                    } while (reader.NextResult());
+                }
                 dg.DataSource = ds.Tables[0];
 
                 if (!Main.Registration.IsRegistered())
@@ -104,7 +118,7 @@ namespace User
                 {
                     SqlCommand myCommand = new SqlCommand();
                     myCommand.Connection = cs;
-                    myCommand.CommandText = "INSERT INTO DataDetails VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Image, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @Remark, @CompanyID, @DepartmentID, @OfficeID)"; 
+                    myCommand.CommandText = "INSERT INTO DataDetails VALUES (@Company, @Department, @Office, @Username, @Password, @FirstName, @LastName, @Bussines, @HomePhone, @CellPhone, @OtherPhone, @Email, @Birthday, @HomeAddress, @Image, @Date, @Time, @DataBaseUser, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @Remark, @CompanyID, @DepartmentID, @OfficeID, @ImageName)"; 
                     myCommand.Parameters.Add(new SqlParameter("@Company", SqlDbType.NVarChar));
                     myCommand.Parameters.Add(new SqlParameter("@Department", SqlDbType.NVarChar));
                     myCommand.Parameters.Add(new SqlParameter("@Office", SqlDbType.NVarChar));
@@ -149,6 +163,7 @@ namespace User
                     myCommand.Parameters.Add(new SqlParameter("@CompanyID", SqlDbType.NVarChar));
                     myCommand.Parameters.Add(new SqlParameter("@DepartmentID", SqlDbType.NVarChar));
                     myCommand.Parameters.Add(new SqlParameter("@OfficeID", SqlDbType.NVarChar));                       
+                    myCommand.Parameters.Add(new SqlParameter("@ImageName", SqlDbType.NVarChar));
 
                     cs.Open();
 
@@ -200,6 +215,7 @@ namespace User
                             myCommand.Parameters["@CompanyID"].Value = row.Cells["CompanyID"].Value;
                             myCommand.Parameters["@DepartmentID"].Value = row.Cells["DepartmentID"].Value;
                             myCommand.Parameters["@OfficeID"].Value = row.Cells["OfficeID"].Value;
+                            myCommand.Parameters["@ImageName"].Value = DBNull.Value;
                             myCommand.ExecuteNonQuery();
                         }
                     }

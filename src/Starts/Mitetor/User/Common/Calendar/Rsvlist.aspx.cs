@@ -303,32 +303,30 @@ namespace Starts.Mitetor.User.Common.Calendar
 		#region ■Click_StockLink 日時クリック
 		protected void Click_StockLink(object sender, EventArgs e)
 		{
-			string uniqleID = ((LinkButton)sender).UniqueID;
-			string uniqleID2 = ((LinkButton)sender).UniqueID;
-			uniqleID = uniqleID.Replace("rpWeek:_ctl", "");
-			string[] where = uniqleID.Split(':');
-			where[1] = where[1].Replace("lbtStock", "");
+			// 行番号は NamingContainer、日番号はボタンIDの末尾から取る
+			RepeaterItem stockItem = (RepeaterItem)((LinkButton)sender).NamingContainer;
+			string[] where = { stockItem.ItemIndex.ToString(), ((LinkButton)sender).ID.Replace("lbtStock", "") };
 
 			StringBuilder all = new StringBuilder();
 			all.Append(lblFacilityName.Text);
 			all.Append(",");
 			all.Append(lblFacilityId.Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblLodgingMax")).Text);
+			all.Append(((Label)stockItem.FindControl("lblLodgingMax")).Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblLodgingMin")).Text);
+			all.Append(((Label)stockItem.FindControl("lblLodgingMin")).Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblPlanNM")).Text);
+			all.Append(((Label)stockItem.FindControl("lblPlanNM")).Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblPlanId")).Text);
+			all.Append(((Label)stockItem.FindControl("lblPlanId")).Text);
 			all.Append(",");
             all.Append(((Label)rpWeek.Items[Int32.Parse(where[0])].FindControl("lblPlanBasePrice" + where[1])).Text);
 			all.Append(",");
             all.Append(((Label)rpWeek.Items[Int32.Parse(where[0])].FindControl("lblPlanDispPrice" + where[1])).Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblPlanType")).Text);
+			all.Append(((Label)stockItem.FindControl("lblPlanType")).Text);
 			all.Append(",");
-			all.Append(((Label)Page.FindControl("rpWeek:_ctl" + where[0] + ":lblRoomName")).Text);
+			all.Append(((Label)stockItem.FindControl("lblRoomName")).Text);
 			all.Append(",");
 			DateTime parseRsvDate = System.DateTime.Parse(lblRsrvDate.Text);
             DateTime RsvDate = parseRsvDate.AddDays(int.Parse(where[1]));
@@ -342,9 +340,6 @@ namespace Starts.Mitetor.User.Common.Calendar
 			all.Append(",");
 			all.Append(Session["SSHEADKIND"]);
 			all.Append(",");
-			uniqleID2 = uniqleID2.Replace("rpWeek:_ctl", "");
-			where = uniqleID2.Split(':');
-			where[1] = where[1].Replace("lbtStock", "");
 			all.Append(((Label)rpWeek.Items[Int32.Parse(where[0])].FindControl("lblState" + where[1])).Text);
 			all.Append(",");
 			all.Append(lblPerson.Text);

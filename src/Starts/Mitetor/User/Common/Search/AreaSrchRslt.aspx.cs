@@ -264,7 +264,11 @@ namespace Starts.Mitetor.User.Common.Search
 		{	
 			DataListItem item = (DataListItem) ((ImageButton)sender).NamingContainer;
 			this.facilityId     = ((Label)item.FindControl("lblFacilityId")).Text;
-			Server.Transfer("../Calendar/VacancyCalendarInfo.aspx");
+			Session.Add("SS_RSV_FACILITY_ID", this.facilityId);
+			Session.Add("SS_RSV_PLAN_CATEGORY", "-1");
+			Session.Remove("SS_RSV_PLAN_ID");
+			Session.Remove("SS_RSV_STAY_FROM_DAY");
+			Server.Transfer("../Calendar/Rsvlist.aspx");
 		}
 
 		#region Test Codes

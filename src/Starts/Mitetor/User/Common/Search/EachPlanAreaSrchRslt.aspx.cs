@@ -297,7 +297,7 @@ namespace Starts.Mitetor.User.Common.Search
 		private string GetConditionQuery()
 		{
 			return "&PREFECTUREID="+HttpUtility.UrlEncode(PrefectureId)+"&AREAID="+HttpUtility.UrlEncode(AreaId)+
-				"&PLAN_CATEGORY="+HttpUtility.UrlEncode(m_Plan_Category);
+				"&paraC="+HttpUtility.UrlEncode(m_Plan_Category);
 		}
 		#endregion
 		
@@ -406,6 +406,7 @@ namespace Starts.Mitetor.User.Common.Search
 
 			//予約一覧にプランカテゴリー渡す用セッション
 			Session.Add("SS_RSV_PLAN_CATEGORY",m_Plan_Category);
+			Session.Remove("SS_RSV_PLAN_ID");
 			//予約一覧にカレンダー初日渡す用セッション
 			Session.Add("SS_RSV_CAL_FIRST_DATE",System.DateTime.Now.AddHours(sysOZDate.OZDate).ToString("yyyy/MM/dd"));
 

@@ -273,6 +273,7 @@ namespace Starts.Mitetor.User.Common.Search
 
 			//予約カテゴリー
 			Session.Add("SS_RSV_PLAN_CATEGORY",m_PlanCategory);
+			Session.Remove("SS_RSV_PLAN_ID");
 
 			//宿泊開始日セット
 			Session.Add("SS_RSV_STAY_FROM_DAY",m_StayDay.ToString("yyyy/MM/dd"));

@@ -62,7 +62,7 @@ namespace Starts.Mitetor.User.Common.Search
 				btSearch_1.ImageUrl  = System.Configuration.ConfigurationSettings.AppSettings["URL_ROOT_HTL"] + "images/btn_search.gif";
 				btSearch_2.ImageUrl  = System.Configuration.ConfigurationSettings.AppSettings["URL_ROOT_HTL"] + "images/btn_search.gif";
 
-				if(Session["SessionName.SSHEADKIND"]==null)Session.Add("SSHEADKIND","H");
+				if(Session["SSHEADKIND"]==null)Session.Add("SSHEADKIND","H");
 			
 				m_dtCheckInDay = m_dtCheckInDay.AddHours(sysDate.OZDate);
 

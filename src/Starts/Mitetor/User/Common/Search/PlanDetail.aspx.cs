@@ -93,7 +93,7 @@ namespace Starts.Mitetor.User.Common.Search {
 			m_sUrlHome = m_sUrlRoot + m_sFacilityId + "/";
 			m_sUrlHomeImg = m_sUrlHome + "images";
 
-			if (Session["SessionName.SSHEADKIND"] == null) Session.Add("SSHEADKIND", "H");
+			if (Session["SSHEADKIND"] == null) Session.Add("SSHEADKIND", "H");
 
 			UI_Free objFree = new UI_Free();
 			// 施設情報を取得

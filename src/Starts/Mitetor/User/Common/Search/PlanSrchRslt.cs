@@ -530,7 +530,7 @@ namespace Starts.Mitetor.User.Common.Search
 
 				linkSubTitle1.NavigateUrl = urlRoot + hotelID.PadLeft(4, '0') + "/index.aspx";
 				
-				linkSubTitle2.NavigateUrl = urlRoot + hotelID.PadLeft(4, '0') + "/plan.aspx#" + planID.PadLeft(5, '0');
+				linkSubTitle2.NavigateUrl = urlRoot + hotelID.PadLeft(4, '0') + "/index.aspx#" + planID.PadLeft(5, '0');
 
 				linkImage.NavigateUrl = linkSubTitle2.NavigateUrl;
 

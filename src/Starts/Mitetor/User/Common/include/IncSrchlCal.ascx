@@ -1,0 +1,2 @@
+<%@ Control Language="c#" AutoEventWireup="false" Codebehind="IncSrchlCal.ascx.cs" Inherits="Starts.Mitetor.User.Common.include.IncSrchlCal" %>
+<%= GetCalendarHtml() %>

@@ -87,7 +87,7 @@ Public Class clsFunRightApplys : Inherits clsPSObjectCollection
             If UserData And Enum_UserRight.UR_View Then Me.Add(Enum_UserRight.UR_View, Enum_UserRightApply.URA_Self)
         End If
     End Sub
-    Public Overrides Function NewItem() As ComFun.clsPSCollectionItem
+    Public Overrides Function NewItem() As Object
         Return New clsFunRightApply()
     End Function
 End Class
@@ -115,7 +115,7 @@ Public Class clsFunRights : Inherits clsPSObjectCollection
             Return Me.Item(strTitle & vbTab & lDeptNo)
         End Get
     End Property
-    Public Overrides Function NewItem() As ComFun.clsPSCollectionItem
+    Public Overrides Function NewItem() As Object
         Return New clsFunRight
     End Function
 End Class
@@ -200,7 +200,7 @@ Public Class clsFunRightTypes : Inherits clsPSObjectCollection
         List.Add(c)
     End Sub
 
-    Public Overrides Function NewItem() As ComFun.clsPSCollectionItem
+    Public Overrides Function NewItem() As Object
         Return New clsFunRightType()
     End Function
 End Class

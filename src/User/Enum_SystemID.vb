@@ -7,9 +7,11 @@ Namespace User
         ES_Cost = 16
         ES_Purchase = 32
         ES_CRM = 64
+        ES_ContactBook = 128
+        ES_Finance = 256
         ''' <summary>
-        ''' All seven module bits, 1 + 2 + ... + 64. Update it whenever a module flag is added.
+        ''' All nine module bits, 1 + 2 + ... + 256. Update it whenever a module flag is added.
         ''' </summary>
-        ES_AllSystem = 127
+        ES_AllSystem = 511
     End Enum
 End Namespace

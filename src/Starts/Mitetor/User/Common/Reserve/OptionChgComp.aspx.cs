@@ -6,6 +6,7 @@ using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.Web.UI.HtmlControls;
 using Starts.Mitetor.TravelBusiness;
+using Torlato.Mitetor.User.Common.Reserve;
 
 using System.Configuration;
 

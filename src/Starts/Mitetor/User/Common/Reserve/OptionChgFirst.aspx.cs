@@ -8,6 +8,7 @@ using System.Web.UI.WebControls;
 
 using Starts.Mitetor.Common.User;
 using Starts.Mitetor.TravelBusiness;
+using Torlato.Mitetor.User.Common.Reserve;
 
 namespace Starts.Mitetor.User.Common.Reserve
 {
@@ -261,7 +262,7 @@ namespace Starts.Mitetor.User.Common.Reserve
 
 					try
 					{
-						fq.S_QUESTION_NAME = Utility.ToStr(planTable.Rows[0]["S_FREE_QUESTION1"]);
+						fq.S_QUESTION_NAME = Utility.ToStr(planTable.Rows[0][string.Format("S_FREE_QUESTION{0}", i)]);
 					}
 					catch (Exception ex1)
 					{

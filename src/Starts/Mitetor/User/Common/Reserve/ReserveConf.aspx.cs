@@ -1111,7 +1111,7 @@ namespace Starts.Mitetor.User.Common.Reserve
 			Starts.Mitetor.TravelBusiness.Reserve obj = new Starts.Mitetor.TravelBusiness.Reserve();
 
 			// 同日・同顧客のチェック（確定済みの予約）
-			string checkinDate = frs.formbase.D_RESERVE_DATE.Substring(0,4) + "/"
+			string checkinDate = frs.formbase.D_RESERVE_DATE.Length != 8 ? DateTime.Parse(frs.formbase.D_RESERVE_DATE).ToString("yyyy/MM/dd") : frs.formbase.D_RESERVE_DATE.Substring(0,4) + "/"
 				+ frs.formbase.D_RESERVE_DATE.Substring(4,2) + "/"
 				+ frs.formbase.D_RESERVE_DATE.Substring(6,2);
 			DataTable dt = obj.CheckSameReserve(frs.formbase.S_MEMBER_ID, checkinDate);

@@ -548,7 +548,7 @@ namespace Starts.Mitetor.User.Common.Reserve
 			
 				//予約選択画面へ遷移
 				if(IsValidReserve)
-					Server.Transfer( ConfigurationSettings.AppSettings["URL_ROOT"] +"/Reserve/ReserveFirst.aspx");
+					Server.Transfer( ConfigurationSettings.AppSettings["URL_ROOT"] +"Reserve/ReserveFirst.aspx");
 			}
 		}
 

@@ -50,10 +50,10 @@ _arg.Dump();
 ;
                    
                 }
-                else if (Context.Handler is ReserveFirst)
+                else if (Context.Handler is ReserveScond)
                 {
                     
-                    ReserveFirst fReserve2 = (ReserveFirst)Context.Handler;
+                    ReserveScond fReserve2 = (ReserveScond)Context.Handler;
                     _arg = fReserve2._arg;
 _arg.Dump();
                  

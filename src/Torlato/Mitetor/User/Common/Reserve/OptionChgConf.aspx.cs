@@ -1,4 +1,4 @@
-using Torlato.Mitetor.Common.User;
+using Starts.Mitetor.Common.User;
 using System;
 using System.Configuration;
 using System.Data;
@@ -7,6 +7,7 @@ using System.Web.SessionState;
 using System.Web.UI;
 using System.Web.UI.HtmlControls;
 using System.Web.UI.WebControls;
+using Starts.Mitetor.User.Common.Reserve;
 
 namespace Torlato.Mitetor.User.Common.Reserve {
 	public class OptionChgConf : System.Web.UI.Page {
@@ -141,7 +142,7 @@ namespace Torlato.Mitetor.User.Common.Reserve {
 		private void ExecBind() {
 			//施設情報
 			this.lblFacilityName.Text = _arg.formbase.S_FACILITY_NAME;
-			Torlato.Mitetor.TravelBusiness.Facility facility = new Torlato.Mitetor.TravelBusiness.Facility();
+			Starts.Mitetor.TravelBusiness.Facility facility = new Starts.Mitetor.TravelBusiness.Facility();
 
             
 			DataTable dtFacility = facility.GetDetail(int.Parse(_arg.formbase.N_FACILITY_ID));
@@ -265,7 +266,7 @@ namespace Torlato.Mitetor.User.Common.Reserve {
 			//Eメールアドレス
 			this.lblEmail.Text = HttpUtility.HtmlEncode(_arg.formmember.S_EMAIL);
 			//ご注意事項
-			Torlato.Mitetor.TravelBusiness.Facility fac = new Torlato.Mitetor.TravelBusiness.Facility();
+			Starts.Mitetor.TravelBusiness.Facility fac = new Starts.Mitetor.TravelBusiness.Facility();
 			DataTable dt2 = fac.GetDetail(int.Parse(_arg.formbase.N_FACILITY_ID));
 			DataRow facDr = dt2.Rows[0];
 			this.lblAttention.Text = Utility.ToStr(facDr["S_ATTENTION"]);

@@ -5,8 +5,9 @@ using System.Web.SessionState;
 using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.Web.UI.HtmlControls;
-using Torlato.Mitetor.Common.User;
-using Torlato.Mitetor.TravelBusiness;
+using Starts.Mitetor.Common.User;
+using Starts.Mitetor.TravelBusiness;
+using Starts.Mitetor.User.Common.Reserve;
 namespace Torlato.Mitetor.User.Common.Reserve
 {
 	/// <summary>

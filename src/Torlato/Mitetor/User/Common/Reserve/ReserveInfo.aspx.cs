@@ -10,8 +10,8 @@ namespace Torlato.Mitetor.User.Common.Reserve
 	public class ReserveInfo : System.Web.UI.Page
 	{
 		//TravelBusinessの参照
-		private Torlato.Mitetor.TravelBusiness.Reserve cls_rsv = new Torlato.Mitetor.TravelBusiness.Reserve();
-		private Torlato.Mitetor.TravelBusiness.Happy cls_happy = new Torlato.Mitetor.TravelBusiness.Happy();
+		private Starts.Mitetor.TravelBusiness.Reserve cls_rsv = new Starts.Mitetor.TravelBusiness.Reserve();
+		private Starts.Mitetor.TravelBusiness.Happy cls_happy = new Starts.Mitetor.TravelBusiness.Happy();
 
 		//プライベート変数
 		private int pageNum = 0;			//現在表示ページ数
@@ -81,7 +81,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 			if (IsPostBack == false)
 			{
 				//遷移元の確認
-                if (this.Context.Handler is Torlato.Mitetor.User.Common.Login.LoginReg || this.Context.Handler is Torlato.Mitetor.User.Common.Reserve.ReserveComp || this.Context.Handler is Torlato.Mitetor.User.Common.Reserve.ReserveCancelComp || this.Context.Handler is Torlato.Mitetor.User.Common.Reserve.OptionChgComp || this.Context.Handler is Torlato.Mitetor.User.Common.Error.Error)
+                if (this.Context.Handler is Starts.Mitetor.User.Common.Login.LoginReg || this.Context.Handler is Starts.Mitetor.User.Common.Reserve.ReserveComp || this.Context.Handler is Starts.Mitetor.User.Common.Reserve.ReserveCancelComp || this.Context.Handler is Starts.Mitetor.User.Common.Reserve.OptionChgComp || this.Context.Handler is Starts.Mitetor.User.Common.Error.Error)
 				{
 					lblName.Text = (string)Session["SSMEMBERLNAME"] + (string)Session["SSMEMBERFNAME"];
 					lblName2.Text = (string)Session["SSMEMBERLNAME"] + (string)Session["SSMEMBERFNAME"];
@@ -220,12 +220,12 @@ namespace Torlato.Mitetor.User.Common.Reserve
                 ((System.Web.UI.WebControls.TextBox)(e.Item.FindControl("tbPlan"))).Text = 
 					drv["RESERVE_S_PLAN_NAME"].ToString();
                 //施設ＩＤ
-                int facId = Torlato.Mitetor.Common.User.Utility.ToInt(drv["RESERVE_N_FACILITY_ID"].ToString());
+                int facId = Starts.Mitetor.Common.User.Utility.ToInt(drv["RESERVE_N_FACILITY_ID"].ToString());
                 ((System.Web.UI.WebControls.TextBox)(e.Item.FindControl("tbFacId"))).Text =
-                    Torlato.Mitetor.Common.User.Utility.ToStr(facId);
+                    Starts.Mitetor.Common.User.Utility.ToStr(facId);
 
                 //=====入湯税・宿泊税
-                Torlato.Mitetor.TravelBusiness.Facility cls_fac = new Torlato.Mitetor.TravelBusiness.Facility();
+                Starts.Mitetor.TravelBusiness.Facility cls_fac = new Starts.Mitetor.TravelBusiness.Facility();
                 System.Data.DataTable dtFac = cls_fac.GetDetail(facId);
                 if (dtFac.Rows[0]["B_HOTEL_TAX"].ToString().Equals("1")) ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblHtlTaxText"))).Visible = true;
                 else ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblHtlTaxText"))).Visible = false;
@@ -234,11 +234,11 @@ namespace Torlato.Mitetor.User.Common.Reserve
 
                 //=====宿泊日
                 string stayDate = drv["RESERVE_S_RESERVE_DATE"].ToString();
-                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblStayDate"))).Text = Torlato.Mitetor.Common.User.Utility.formatDatetime(stayDate, 9) + Torlato.Mitetor.Common.User.Utility.getWeekDayName(stayDate);
+                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblStayDate"))).Text = Starts.Mitetor.Common.User.Utility.formatDatetime(stayDate, 9) + Starts.Mitetor.Common.User.Utility.getWeekDayName(stayDate);
 
                 //=====登録日
                 string regDate = drv["RESERVE_S_ENTRY_DATE"].ToString();
-                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblRegDate"))).Text = Torlato.Mitetor.Common.User.Utility.formatDatetime(regDate, 9) + Torlato.Mitetor.Common.User.Utility.getWeekDayName(regDate);
+                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblRegDate"))).Text = Starts.Mitetor.Common.User.Utility.formatDatetime(regDate, 9) + Starts.Mitetor.Common.User.Utility.getWeekDayName(regDate);
 
                 //=====予約番号
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblRsvNo"))).Text = 
@@ -260,7 +260,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
                 //=====泊数
                 ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblStayCnt"))).Text = drv["RESERVE_N_STAY_NUM"].ToString();
                 //=====日数（日数は泊数+1とする）
-                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDayCnt"))).Text = Torlato.Mitetor.Common.User.Utility.ToStr(int.Parse(drv["RESERVE_N_STAY_NUM"].ToString()) + 1);
+                ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDayCnt"))).Text = Starts.Mitetor.Common.User.Utility.ToStr(int.Parse(drv["RESERVE_N_STAY_NUM"].ToString()) + 1);
 
                 //内側のバインド   ====商品名・基本料金・宿泊人数
                 System.Web.UI.WebControls.Repeater rpIn = (System.Web.UI.WebControls.Repeater)e.Item.FindControl("rpOption");
@@ -299,11 +299,11 @@ namespace Torlato.Mitetor.User.Common.Reserve
                     string strDate3;
                     foreach (System.Data.DataRow r in dt.Rows)
                     {
-                        strDate1 = Torlato.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_NAME"]);
+                        strDate1 = Starts.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_NAME"]);
                         if (!strDate1.Equals("")) sb.Append(strDate1).Append("<BR>");
-                        strDate2 = Torlato.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_DETAIL"]);
+                        strDate2 = Starts.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_DETAIL"]);
                         if (!strDate2.Equals("")) sb.Append(strDate2).Append("<BR>");
-                        strDate3 = Torlato.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_ATTENTION"]);
+                        strDate3 = Starts.Mitetor.Common.User.Utility.ToStr(r["S_HAPPY_PRICE_ATTENTION"]);
                         if (!strDate3.Equals("")) sb.Append(strDate3).Append("<BR>");
                     }
                     ((System.Web.UI.WebControls.Label)(e.Item.FindControl("lbSeason"))).Text = sb.ToString();
@@ -320,7 +320,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 					drv["RESERVE_S_CANCEL_PRICE"].ToString();
 
 				//=====受付期限
-				string limitTime = Torlato.Mitetor.Common.User.Utility.ToStr(drv["RESERVE_D_CANCELSTOP_DATE_TIME"]);
+				string limitTime = Starts.Mitetor.Common.User.Utility.ToStr(drv["RESERVE_D_CANCELSTOP_DATE_TIME"]);
 				if("".Equals(limitTime)) limitTime = "9999/12/31 23:39:39";
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblLimitDateTime"))).Text =
 					System.DateTime.Parse(limitTime).ToString("MM/dd HH:mm");
@@ -379,7 +379,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 
 				//宿泊日
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtDate"))).Text = 
-					Torlato.Mitetor.Common.User.Utility.formatDatetime(ResDt,108);
+					Starts.Mitetor.Common.User.Utility.formatDatetime(ResDt,108);
 				//プラン名
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtPlan"))).Text = 
 					drv["DATE_S_PLAN_NAME"].ToString();
@@ -437,13 +437,13 @@ namespace Torlato.Mitetor.User.Common.Reserve
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtStDisp"))).Text = Convert.ToString(stageDisp);
 
 				//宿泊人数
-				int men =	(int)Torlato.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_MEN_NUM"]);
-				int women = (int)Torlato.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_WOMEN_NUM"]);
+				int men =	(int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_MEN_NUM"]);
+				int women = (int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_WOMEN_NUM"]);
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtStayNum"))).Text = 
 					(men + women).ToString();
 
                 //特別日料金
-                int spPriece = (int)Torlato.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_PLAN_STOCK_DISP_PRICE"]);
+                int spPriece = (int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_PLAN_STOCK_DISP_PRICE"]);
                 int spCost = spPriece - stageDisp;
                 if (spCost != 0)
                 {
@@ -485,18 +485,18 @@ namespace Torlato.Mitetor.User.Common.Reserve
 				//データをDataRowViewに詰める
 				System.Data.DataRowView drv = (System.Data.DataRowView) e.Item.DataItem;
 				//単位は[名]か[セット]のどちらか
-				if(Torlato.Mitetor.Common.User.Utility.ToStr(drv["OPTION_S_COUNT_TYPE"]).Equals("2")) Unit = Torlato.Mitetor.Common.User.Utility.ToStr(drv["OPTION_S_PRICE_UNIT"]);
+				if(Starts.Mitetor.Common.User.Utility.ToStr(drv["OPTION_S_COUNT_TYPE"]).Equals("2")) Unit = Starts.Mitetor.Common.User.Utility.ToStr(drv["OPTION_S_PRICE_UNIT"]);
 				else Unit = "名";
 
 				//オプション名
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblOptName"))).Text = 
 					drv["OPTION_S_OPTION_NAME"].ToString();
 				//オプション料金
-				int cost = Torlato.Mitetor.Common.User.Utility.ToInt(drv["OPTION_N_STOK_DISP_PRICE"]);
+				int cost = Starts.Mitetor.Common.User.Utility.ToInt(drv["OPTION_N_STOK_DISP_PRICE"]);
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblOptCost"))).Text = cost.ToString();
 
 				//数量
-				int num = Torlato.Mitetor.Common.User.Utility.ToInt(drv["OPTION_N_RESERVE_NUM"]);
+				int num = Starts.Mitetor.Common.User.Utility.ToInt(drv["OPTION_N_RESERVE_NUM"]);
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblOptNum"))).Text = 
 					num.ToString() + Unit;
 
@@ -538,7 +538,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 			System.Data.DataRow row = _getMemberReserve(rsvNo);
 			if (row == null) Response.Redirect(System.Configuration.ConfigurationSettings.AppSettings["URL_ROOT"] + "Error/Error.aspx?ScrErr30004=");
 			//施設ＩＤを取得する
-			string fac = Torlato.Mitetor.Common.User.Utility.ToStr(Torlato.Mitetor.Common.User.Utility.ToInt(row["RESERVE_N_FACILITY_ID"].ToString()));
+			string fac = Starts.Mitetor.Common.User.Utility.ToStr(Starts.Mitetor.Common.User.Utility.ToInt(row["RESERVE_N_FACILITY_ID"].ToString()));
 			
 			Session.Add("SSDETAILFACILITYID",fac);
 			Session.Add("SSDETAILRESERVENO",rsvNo);
@@ -568,7 +568,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 		 **************************************************************/
 		private string _getLimitTime(System.Data.DataRow row)
 		{
-			string limitTime = Torlato.Mitetor.Common.User.Utility.ToStr(row["RESERVE_D_CANCELSTOP_DATE_TIME"]);
+			string limitTime = Starts.Mitetor.Common.User.Utility.ToStr(row["RESERVE_D_CANCELSTOP_DATE_TIME"]);
 			if ("".Equals(limitTime)) limitTime = "9999/12/31 23:39:39";
 			return limitTime;
 		}

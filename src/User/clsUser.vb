@@ -184,57 +184,57 @@ Public Class clsUserDiary
 #Region "加入用户自己添加的属性"
     Public Property UserGroupNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserGroupNo"))
+            Return CInt(PropertyValue("UserGroupNo"))
         End Get
         Set(ByVal Value As Integer)
             ' Setting an equal value returns early, so Modified is raised only by a real change.
             ' Every property setter in this file follows the same pattern.
             If Value.Equals(UserGroupNo) Then Exit Property
-            set_PropertyValue("UserGroupNo", Value)
+            PropertyValue("UserGroupNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property UserNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserNo"))
+            Return CInt(PropertyValue("UserNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(UserNo) Then Exit Property
-            set_PropertyValue("UserNo", Value)
+            PropertyValue("UserNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property IsLimitDate() As Boolean
         Get
-            Return CBool(get_PropertyValue("IsLimitDate"))
+            Return CBool(PropertyValue("IsLimitDate"))
         End Get
         Set(ByVal Value As Boolean)
             If Value.Equals(IsLimitDate) Then Exit Property
-            set_PropertyValue("IsLimitDate", Value)
+            PropertyValue("IsLimitDate") = Value
             Modified = True
         End Set
     End Property
 
     Public Property BeginDate() As Date
         Get
-            Return CDate(get_PropertyValue("BeginDate"))
+            Return CDate(PropertyValue("BeginDate"))
         End Get
         Set(ByVal Value As Date)
             If Value.Equals(BeginDate) Then Exit Property
-            set_PropertyValue("BeginDate", Value)
+            PropertyValue("BeginDate") = Value
             Modified = True
         End Set
     End Property
 
     Public Property EndDate() As Date
         Get
-            Return CDate(get_PropertyValue("EndDate"))
+            Return CDate(PropertyValue("EndDate"))
         End Get
         Set(ByVal Value As Date)
             If Value.Equals(EndDate) Then Exit Property
-            set_PropertyValue("EndDate", Value)
+            PropertyValue("EndDate") = Value
             Modified = True
         End Set
     End Property
@@ -242,24 +242,24 @@ Public Class clsUserDiary
 
     Public Property RegisterName() As String
         Get
-            Return CStr(get_PropertyValue("RegisterName"))
+            Return CStr(PropertyValue("RegisterName"))
         End Get
         Set(ByVal Value As String)
             ' The Equals call is made on the new value, so assigning Nothing to this string
             ' property throws instead of storing it.
             If Value.Equals(RegisterName) Then Exit Property
-            set_PropertyValue("RegisterName", Value)
+            PropertyValue("RegisterName") = Value
             Modified = True
         End Set
     End Property
 
     Public Property FunctionName() As String
         Get
-            Return CStr(get_PropertyValue("FunctionName"))
+            Return CStr(PropertyValue("FunctionName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(FunctionName) Then Exit Property
-            set_PropertyValue("FunctionName", Value)
+            PropertyValue("FunctionName") = Value
             Modified = True
         End Set
     End Property
@@ -331,9 +331,9 @@ End Class
     End Function
 
     Protected Overrides Sub SetTableField()
-        set_PropertyValue("TableName", "pbUserGroup")
-        set_PropertyValue("RecNoFieldName", "GroupNo")
-        set_PropertyValue("RecNameFieldName", "GroupName")
+        PropertyValue("TableName") = "pbUserGroup"
+        PropertyValue("RecNoFieldName") = "GroupNo"
+        PropertyValue("RecNameFieldName") = "GroupName"
     End Sub
 End Class
 
@@ -345,33 +345,33 @@ Public Class clsUserLoginHost
 
     Public Property DetailNo() As Integer
         Get
-            Return CInt(get_PropertyValue("DetailNo"))
+            Return CInt(PropertyValue("DetailNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(DetailNo) Then Exit Property
-            set_PropertyValue("DetailNo", Value)
+            PropertyValue("DetailNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property UserNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserNo"))
+            Return CInt(PropertyValue("UserNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(UserNo) Then Exit Property
-            set_PropertyValue("UserNo", Value)
+            PropertyValue("UserNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property HostName() As String
         Get
-            Return CStr(get_PropertyValue("HostName"))
+            Return CStr(PropertyValue("HostName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(HostName) Then Exit Property
-            set_PropertyValue("HostName", Value)
+            PropertyValue("HostName") = Value
             Modified = True
         End Set
     End Property
@@ -399,44 +399,44 @@ Public Class clsUserRelativeToCity
 
     Public Property DetailNo() As Integer
         Get
-            Return CInt(get_PropertyValue("DetailNo"))
+            Return CInt(PropertyValue("DetailNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(DetailNo) Then Exit Property
-            set_PropertyValue("DetailNo", Value)
+            PropertyValue("DetailNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property UserNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserNo"))
+            Return CInt(PropertyValue("UserNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(UserNo) Then Exit Property
-            set_PropertyValue("UserNo", Value)
+            PropertyValue("UserNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property CityNo() As Integer
         Get
-            Return CInt(get_PropertyValue("CityNo"))
+            Return CInt(PropertyValue("CityNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(CityNo) Then Exit Property
-            set_PropertyValue("CityNo", Value)
+            PropertyValue("CityNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property CityName() As String
         Get
-            Return CStr(get_PropertyValue("CityName"))
+            Return CStr(PropertyValue("CityName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(CityName) Then Exit Property
-            set_PropertyValue("CityName", Value)
+            PropertyValue("CityName") = Value
             Modified = True
         End Set
     End Property
@@ -462,55 +462,55 @@ Public Class clsUserRelativeToEmp
 
     Public Property DetailNo() As Integer
         Get
-            Return CInt(get_PropertyValue("DetailNo"))
+            Return CInt(PropertyValue("DetailNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(DetailNo) Then Exit Property
-            set_PropertyValue("DetailNo", Value)
+            PropertyValue("DetailNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property UserNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserNo"))
+            Return CInt(PropertyValue("UserNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(UserNo) Then Exit Property
-            set_PropertyValue("UserNo", Value)
+            PropertyValue("UserNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property EmpNo() As Integer
         Get
-            Return CInt(get_PropertyValue("EmpNo"))
+            Return CInt(PropertyValue("EmpNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(EmpNo) Then Exit Property
-            set_PropertyValue("EmpNo", Value)
+            PropertyValue("EmpNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property EmpID() As String
         Get
-            Return CStr(get_PropertyValue("EmpID"))
+            Return CStr(PropertyValue("EmpID"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(EmpID) Then Exit Property
-            set_PropertyValue("EmpID", Value)
+            PropertyValue("EmpID") = Value
             Modified = True
         End Set
     End Property
 
     Public Property EmpName() As String
         Get
-            Return CStr(get_PropertyValue("EmpName"))
+            Return CStr(PropertyValue("EmpName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(EmpName) Then Exit Property
-            set_PropertyValue("EmpName", Value)
+            PropertyValue("EmpName") = Value
             Modified = True
         End Set
     End Property
@@ -540,44 +540,44 @@ Public Class clsUserRelativeToSaleArea
 
     Public Property DetailNo() As Integer
         Get
-            Return CInt(get_PropertyValue("DetailNo"))
+            Return CInt(PropertyValue("DetailNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(DetailNo) Then Exit Property
-            set_PropertyValue("DetailNo", Value)
+            PropertyValue("DetailNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property UserNo() As Integer
         Get
-            Return CInt(get_PropertyValue("UserNo"))
+            Return CInt(PropertyValue("UserNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(UserNo) Then Exit Property
-            set_PropertyValue("UserNo", Value)
+            PropertyValue("UserNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property CityNo() As Integer
         Get
-            Return CInt(get_PropertyValue("CityNo"))
+            Return CInt(PropertyValue("CityNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(CityNo) Then Exit Property
-            set_PropertyValue("CityNo", Value)
+            PropertyValue("CityNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property CityName() As String
         Get
-            Return CStr(get_PropertyValue("CityName"))
+            Return CStr(PropertyValue("CityName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(CityName) Then Exit Property
-            set_PropertyValue("CityName", Value)
+            PropertyValue("CityName") = Value
             Modified = True
         End Set
     End Property
@@ -585,22 +585,22 @@ Public Class clsUserRelativeToSaleArea
 
     Public Property AreaNo() As Integer
         Get
-            Return CInt(get_PropertyValue("AreaNo"))
+            Return CInt(PropertyValue("AreaNo"))
         End Get
         Set(ByVal Value As Integer)
             If Value.Equals(AreaNo) Then Exit Property
-            set_PropertyValue("AreaNo", Value)
+            PropertyValue("AreaNo") = Value
             Modified = True
         End Set
     End Property
 
     Public Property AreaName() As String
         Get
-            Return CStr(get_PropertyValue("AreaName"))
+            Return CStr(PropertyValue("AreaName"))
         End Get
         Set(ByVal Value As String)
             If Value.Equals(AreaName) Then Exit Property
-            set_PropertyValue("AreaName", Value)
+            PropertyValue("AreaName") = Value
             Modified = True
         End Set
     End Property

@@ -363,12 +363,12 @@ Namespace ComFun
         Public Key As String = ""
         Public ReadOnly ChildCommandsCollection As New clsSqlCommandsCollection
 
-        Public Function AddParam(ByVal name As String, ByVal type As DbType, ByVal value As Object, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal precision As Byte = 0, Optional ByVal scale As Byte = 0, Optional ByVal size As Integer = 0) As SqlParameter
+        Public Function AddParam(ByVal name As String, ByVal type As DbType, ByVal value As Object, Optional ByVal direction As ParameterDirection = ParameterDirection.Input, Optional ByVal precision As Integer = 0, Optional ByVal scale As Integer = 0, Optional ByVal size As Integer = 0) As SqlParameter
             Dim p As New SqlParameter(name, If(value, DBNull.Value))
             p.DbType = type
             p.Direction = direction
-            If precision > 0 Then p.Precision = precision
-            If scale > 0 Then p.Scale = scale
+            If precision > 0 Then p.Precision = CByte(precision)
+            If scale > 0 Then p.Scale = CByte(scale)
             If size > 0 Then p.Size = size
             If type = DbType.String AndAlso direction <> ParameterDirection.Input AndAlso size = 0 Then p.Size = 4000
             Command.Parameters.Add(p)

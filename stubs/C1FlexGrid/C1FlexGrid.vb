@@ -514,6 +514,45 @@ Namespace C1.Win.C1FlexGrid
             [Select](row, col)
         End Sub
 
+        ''' <summary>Selects the range (the current cell is its first corner).</summary>
+        Public Sub [Select](ByVal row As Integer, ByVal col As Integer, ByVal rowSel As Integer, ByVal colSel As Integer)
+            [Select](row, col)
+            View.ClearSelection()
+            For r As Integer = Math.Max(0, row) To Math.Min(rowSel, View.RowCount - 1)
+                For c As Integer = Math.Max(0, col) To Math.Min(colSel, View.ColumnCount - 1)
+                    View(c, r).Selected = True
+                Next
+            Next
+        End Sub
+
+        Public Property TopRow() As Integer
+            Get
+                Return View.FirstDisplayedScrollingRowIndex
+            End Get
+            Set(ByVal value As Integer)
+                If value >= 0 AndAlso value < View.RowCount AndAlso Not View.Rows(value).Frozen Then View.FirstDisplayedScrollingRowIndex = value
+            End Set
+        End Property
+        Public Property LeftCol() As Integer
+            Get
+                Return View.FirstDisplayedScrollingColumnIndex
+            End Get
+            Set(ByVal value As Integer)
+                If value >= 0 AndAlso value < View.ColumnCount AndAlso Not View.Columns(value).Frozen Then View.FirstDisplayedScrollingColumnIndex = value
+            End Set
+        End Property
+
+        ''' <summary>First row from rowStart whose cell in col holds the text; -1 when none.</summary>
+        Public Function FindRow(ByVal text As String, ByVal rowStart As Integer, ByVal col As Integer, ByVal caseSensitive As Boolean, ByVal fullMatch As Boolean, ByVal wrap As Boolean) As Integer
+            Dim cmp As StringComparison = If(caseSensitive, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
+            For r As Integer = Math.Max(0, rowStart) To mRows.Count - 1
+                Dim s As String = GetDataDisplay(r, col)
+                If (fullMatch AndAlso String.Equals(s, text, cmp)) OrElse (Not fullMatch AndAlso s.IndexOf(text, cmp) >= 0) Then Return r
+            Next
+            If wrap AndAlso rowStart > mRows.Fixed Then Return FindRow(text, mRows.Fixed, col, caseSensitive, fullMatch, False)
+            Return -1
+        End Function
+
         Private Shared Function Key(ByVal row As Integer, ByVal col As Integer) As Long
             Return CLng(row) * 100000L + col
         End Function

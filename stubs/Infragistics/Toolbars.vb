@@ -118,6 +118,12 @@ Namespace Infragistics.Win.UltraWinToolbars
         Public Sub New(ByVal key As String)
             Me.Key = key
         End Sub
+        ''' <summary>Whether the tool can be used now (enabled and visible).</summary>
+        Public ReadOnly Property CanActivate() As Boolean
+            Get
+                Return SharedProps.Enabled AndAlso SharedProps.Visible
+            End Get
+        End Property
         Public Property SharedProps() As SharedProps
             Get
                 If Manager IsNot Nothing Then

@@ -166,6 +166,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Public Key As String
         Public Text As String
         Public TabPage As UltraTabPageControl
+        Public HotTrackAppearance As New Infragistics.Win.Appearance
         Public Sub New()
         End Sub
         Public Sub New(ByVal key As String)

@@ -174,6 +174,7 @@ Namespace Infragistics.Win
 
     Public Class ValueList
         Public ReadOnly ValueListItems As New ValueListItemsCollection
+        Public DropDownListAlignment As DropDownListAlignment
         Public Key As String
         Public Sub New()
         End Sub
@@ -191,6 +192,8 @@ Namespace Infragistics.Win.Misc
         Public ButtonStyle As Infragistics.Win.UIElementButtonStyle
         Public ShowFocusRect As Boolean
         Public ShowOutline As Boolean
+        Public UseHotTracking As Infragistics.Win.DefaultableBoolean
+        Public UseFlatMode As Infragistics.Win.DefaultableBoolean
         Public Property Appearance() As Infragistics.Win.Appearance
             Get
                 Return mAppearance
@@ -312,6 +315,17 @@ Namespace Infragistics.Win.UltraWinEditors
         Public MaskMode As Infragistics.Win.UltraWinMaskedEdit.MaskMode
         Public AutoSelect As Boolean
         Public AllowNull As Boolean = True
+        Public UseFlatMode As Infragistics.Win.DefaultableBoolean
+        Public Nullable As Boolean = True
+        Public Property FormatString() As String
+            Get
+                Return CustomFormat
+            End Get
+            Set(ByVal v As String)
+                Format = DateTimePickerFormat.Custom
+                CustomFormat = v.Replace("mm/dd", "MM/dd").Replace("yyyy-mm", "yyyy-MM").Replace("hh:", "HH:")
+            End Set
+        End Property
         Public Shadows Property BorderStyle() As Infragistics.Win.UIElementBorderStyle
         Public Property DateTime() As Date
             Get

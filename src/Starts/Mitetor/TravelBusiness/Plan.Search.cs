@@ -34,7 +34,7 @@ namespace Starts.Mitetor.TravelBusiness
 		{
 			SearchDb db = new SearchDb();
 			string sql = "SELECT F.N_FACILITY_ID, F.S_FACILITY_NAME, F.N_AREA_ID, A.S_AREA_NAME, F.S_FACILITY_NOTE" +
-				" FROM M_FACILITY F INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID WHERE F.N_CATEGORY_ID = 1" +
+				" FROM M_FACILITY F INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = 1" +
 				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID" +
 				" AND P.D_ENTRY_DATE >= " + db.Add(from) + " AND P.D_ENTRY_DATE <= " + db.Add(to) +
 				Search.PlanCondition(db, lodgNum, -1, -1, DateTime.MinValue, -1, roomClassIdList, planTypeId, roomTypeIdList) + ")" +

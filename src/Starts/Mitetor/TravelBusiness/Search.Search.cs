@@ -36,7 +36,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetFacilityListByPrefecture(int categoryId, int prefectureId, int startIndex, int maxCount)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) +
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" AND A.N_PREFECTURE_ID = " + db.Add(prefectureId) + " ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
 			return SearchDb.Page(db.Fill(sql), startIndex, maxCount);
 		}
@@ -49,7 +49,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetFacilityListByArea(int categoryId, int areaId, int startIndex, int maxCount)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) +
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" AND F.N_AREA_ID = " + db.Add(areaId) + " ORDER BY F.N_FACILITY_ID";
 			return SearchDb.Page(db.Fill(sql), startIndex, maxCount);
 		}
@@ -63,7 +63,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetFacilityListByCheckin(int categoryId, DateTime checkin, int startIndex, int maxCount)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) +
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" AND EXISTS (SELECT * FROM T_PLAN P INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
 				" WHERE P.N_FACILITY_ID = F.N_FACILITY_ID AND S.D_DATE >= " + db.Add(checkin.Date) + " AND S.D_DATE < " + db.Add(checkin.Date.AddDays(1)) + " AND S.N_STOCK > 0)" +
 				" ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
@@ -78,7 +78,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetFacilityListByCategory(int categoryId, SortKeyGetFacilityListByCategory sortKey, int startIndex, int maxCount)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) +
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" ORDER BY A.N_PREFECTURE_ID, F.N_AREA_ID, F.N_FACILITY_ID";
 			return SearchDb.Page(db.Fill(sql), startIndex, maxCount);
 		}
@@ -100,7 +100,7 @@ namespace Starts.Mitetor.TravelBusiness
 				" FROM T_PLAN P INNER JOIN M_FACILITY F ON F.N_FACILITY_ID = P.N_FACILITY_ID" +
 				" INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID" +
 				" INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.N_CATEGORY_ID = ");
+				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = ");
 			sql.Append(db.Add(categoryId));
 			sql.Append(" AND S.D_DATE >= " + db.Add(date.Date) + " AND S.D_DATE < " + db.Add(date.Date.AddDays(1)));
 			sql.Append(" AND S.N_LODGING_NUM = " + db.Add(num));
@@ -135,7 +135,7 @@ namespace Starts.Mitetor.TravelBusiness
 		{
 			SearchDb db = new SearchDb();
 			string sql = "SELECT A.N_AREA_ID AS AREA_ID, A.S_AREA_NAME AS AREA_NAME_ONLY," +
-				" (SELECT COUNT(*) FROM M_FACILITY F WHERE F.N_AREA_ID = A.N_AREA_ID AND F.N_CATEGORY_ID = 1) AS FACILITY_COUNT" +
+				" (SELECT COUNT(*) FROM M_FACILITY F WHERE F.N_AREA_ID = A.N_AREA_ID AND F.N_SITE_CATEGORY = 1 AND F.B_PUBLISH = 1) AS FACILITY_COUNT" +
 				" FROM M_AREA A WHERE A.N_PREFECTURE_ID = " + db.Add(Convert.ToInt32(prefectureId));
 			if (areaId != null && areaId != "-1" && areaId != "") sql += " AND A.N_AREA_ID = " + db.Add(Convert.ToInt32(areaId));
 			DataTable dt = db.Fill(sql + " ORDER BY A.N_AREA_ID");
@@ -185,7 +185,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetFacilityRsltList(int categoryId, string prefectureId, string areaId)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId);
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId);
 			if (areaId != "-1") sql += " AND F.N_AREA_ID = " + db.Add(Convert.ToInt32(areaId));
 			else if (prefectureId != "-1") sql += " AND A.N_PREFECTURE_ID = " + db.Add(Convert.ToInt32(prefectureId));
 			return db.Fill(sql + " ORDER BY F.N_AREA_ID, F.N_FACILITY_ID");
@@ -198,7 +198,7 @@ namespace Starts.Mitetor.TravelBusiness
 			int minPrice, int maxPrice, string roomClassIdList, string planTypeId, string roomTypeIdList)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = 1";
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = 1";
 			string areas = db.AddList(areaIdList);
 			if (areas != null) sql += " AND F.N_AREA_ID IN (" + areas + ")";
 			sql += " AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID" +
@@ -239,7 +239,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetEachPackageAreaSrchRslt(int categoryId, string prefectureId, string areaId, string planCategory)
 		{
 			SearchDb db = new SearchDb();
-			string sql = FACILITY_COLUMNS + "WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) +
+			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) + ")";
 			string areas = db.AddList(areaId);
 			if (areas != null) sql += " AND F.N_AREA_ID IN (" + areas + ")";
@@ -254,7 +254,7 @@ namespace Starts.Mitetor.TravelBusiness
 			string sql = "SELECT A.N_AREA_ID, A.S_AREA_NAME, COUNT(DISTINCT F.N_FACILITY_ID) AS N_FACILITY_COUNT" +
 				" FROM M_AREA A INNER JOIN M_FACILITY F ON F.N_AREA_ID = A.N_AREA_ID" +
 				" INNER JOIN T_PLAN P ON P.N_FACILITY_ID = F.N_FACILITY_ID INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
+				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
 				" AND S.D_DATE >= " + db.Add(stayDay.Date) + " AND S.D_DATE < " + db.Add(stayDay.Date.AddDays(1)) + " AND S.N_STOCK > 0" +
 				" GROUP BY A.N_AREA_ID, A.S_AREA_NAME ORDER BY A.N_AREA_ID";
 			return db.Fill(sql);
@@ -268,7 +268,7 @@ namespace Starts.Mitetor.TravelBusiness
 				" MIN(P.N_PLAN_GRADE) AS N_PLAN_GRADE_MIN, MAX(P.N_PLAN_GRADE) AS N_PLAN_GRADE_MAX, COUNT(DISTINCT P.N_PLAN_ID) AS N_PLAN_COUNT" +
 				" FROM M_FACILITY F INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID" +
 				" INNER JOIN T_PLAN P ON P.N_FACILITY_ID = F.N_FACILITY_ID INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.N_CATEGORY_ID = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
+				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
 				" AND S.D_DATE >= " + db.Add(stayDay.Date) + " AND S.D_DATE < " + db.Add(stayDay.Date.AddDays(1)) + " AND S.N_STOCK > 0" +
 				" GROUP BY F.N_FACILITY_ID, F.S_FACILITY_NAME, F.N_AREA_ID, A.S_AREA_NAME ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
 			return db.Fill(sql);
@@ -277,7 +277,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public string GetHappyPriceNameByFacilityId(string facilityId)
 		{
 			SearchDb db = new SearchDb();
-			return Convert.ToString(db.Scalar("SELECT S_HAPPY_PRICE_NAME FROM M_FACILITY WHERE N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId))));
+			return Convert.ToString(db.Scalar("SELECT TOP 1 S_HAPPY_PRICE_NAME FROM T_HAPPY WHERE N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId)) + " ORDER BY N_HAPPY_ID"));
 		}
 
 		/// <summary>宿泊日に空室のあるプランカテゴリのプランタイプ名（「/」区切り）</summary>

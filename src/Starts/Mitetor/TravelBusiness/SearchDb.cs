@@ -1,7 +1,6 @@
 using System;
 using System.Collections;
 using System.Data;
-using System.Data.SqlClient;
 using System.Text;
 
 namespace Starts.Mitetor.TravelBusiness
@@ -39,14 +38,13 @@ namespace Starts.Mitetor.TravelBusiness
 
 		public DataTable Fill(string sql)
 		{
-			using (SqlConnection con = new SqlConnection(SystemSetup.ConnectionString))
-			using (SqlCommand cmd = new SqlCommand(sql, con))
+			object[] args = new object[names.Count * 2];
+			for (int i = 0; i < names.Count; i++)
 			{
-				for (int i = 0; i < names.Count; i++) cmd.Parameters.AddWithValue((string)names[i], values[i]);
-				DataTable dt = new DataTable();
-				new SqlDataAdapter(cmd).Fill(dt);
-				return dt;
+				args[i * 2] = names[i];
+				args[i * 2 + 1] = values[i];
 			}
+			return DbAccess.Query(sql, args);
 		}
 
 		public object Scalar(string sql)

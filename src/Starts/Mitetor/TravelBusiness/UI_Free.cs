@@ -29,12 +29,14 @@ namespace Starts.Mitetor.TravelBusiness
 			return dt;
 		}
 
+		/// <summary>施設の宿泊オプション（preview でなければ準備中を除く）</summary>
 		public DataTable GetOptionInfo(int facilityId, int planId, bool preview)
 		{
 			SearchDb db = new SearchDb();
-			return db.Fill("SELECT O.N_OPTION_ID AS OPTION_ID, O.S_OPTION_NAME AS OPTION_NAME, O.N_OPTION_PRICE AS OPTION_PRICE" +
-				" FROM T_OPTION O INNER JOIN T_PLAN_OPTION PO ON PO.N_OPTION_ID = O.N_OPTION_ID" +
-				" WHERE O.N_FACILITY_ID = " + db.Add(facilityId) + " AND PO.N_PLAN_ID = " + db.Add(planId) + " ORDER BY O.N_OPTION_ID");
+			string sql = "SELECT O.N_OPTION_ID AS OPTION_ID, O.S_OPTION_NAME AS OPTION_NAME, O.N_DISP_PRICE AS OPTION_PRICE, O.S_OPTION_DETAIL AS OPTION_DETAIL" +
+				" FROM T_OPTION O WHERE O.N_FACILITY_ID = " + db.Add(facilityId) + " AND O.B_OPTION_TYPE = '0'";
+			if (!preview) sql += " AND O.B_SALE_STATE <> '2'";
+			return db.Fill(sql + " ORDER BY O.N_OPTION_ID");
 		}
 
 		public object GetWagamamaKeyword(int planId)

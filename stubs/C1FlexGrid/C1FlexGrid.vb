@@ -383,6 +383,11 @@ Namespace C1.Win.C1FlexGrid
     ''' <summary>The grid: the cells, check states and styles live here; a DataGridView shows them.</summary>
     Public Class C1FlexGridBase
         Inherits UserControl
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 
         Friend mRows As New RowCollection
         Friend mCols As New ColumnCollection

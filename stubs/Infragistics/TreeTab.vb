@@ -117,6 +117,11 @@ Namespace Infragistics.Win.UltraWinTree
 
     Public Class UltraTree
         Inherits TreeView
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Public UseFlatMode As Infragistics.Win.DefaultableBoolean
         Public DisplayStyle As Infragistics.Win.EmbeddableElementDisplayStyle
         Public Shadows Event AfterSelect(ByVal sender As Object, ByVal e As SelectEventArgs)
@@ -213,6 +218,11 @@ Namespace Infragistics.Win.UltraWinTabControl
 
     Public Class UltraTabControl
         Inherits TabControl
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Private ReadOnly mTabs As New UltraTabsCollection
         Public SharedControlsPage As UltraTabSharedControlsPage
         Public Style As UltraTabControlStyle

@@ -219,6 +219,11 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraTextEditor
         Inherits TextBox
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Public DisplayStyle As Infragistics.Win.EmbeddableElementDisplayStyle
         Public Appearance As New Infragistics.Win.Appearance
         Public Shadows Property BorderStyle() As Infragistics.Win.UIElementBorderStyle
@@ -250,6 +255,11 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>Combo whose items carry a DataValue; SelectionChanged follows the chosen item.</summary>
     Public Class UltraComboEditor
         Inherits ComboBox
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Private ReadOnly mItems As New Infragistics.Win.ValueListItemsCollection
         Public DisplayStyle As Infragistics.Win.EmbeddableElementDisplayStyle
         Public Appearance As New Infragistics.Win.Appearance
@@ -307,6 +317,11 @@ Namespace Infragistics.Win.UltraWinEditors
     ''' <summary>Date and time editor; Value is Nothing when empty (the checkbox is cleared).</summary>
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
+        Implements System.ComponentModel.ISupportInitialize
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
         Private mMask As String = ""
         Public DisplayStyle As Infragistics.Win.EmbeddableElementDisplayStyle
         Public Appearance As New Infragistics.Win.Appearance

@@ -76,7 +76,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 		protected System.Web.UI.WebControls.DataList dlOptionFirst;
 		protected System.Web.UI.WebControls.Repeater rpBirthFirst;
 		public string reserveno;
-		TravelBusiness.Reserve	   reserve  = new TravelBusiness.Reserve();
+		Starts.Mitetor.TravelBusiness.Reserve	   reserve  = new Starts.Mitetor.TravelBusiness.Reserve();
 		Plan   	   plan     = new Plan();
 		Facility   facility = new Facility();
 		Utility    utility  = new Utility();

@@ -1,0 +1,15 @@
+<%@ Page language="c#" Codebehind="OptionChgComp.aspx.cs" AutoEventWireup="false" Inherits="Starts.Mitetor.User.Common.Reserve.OptionChgComp" %>
+<html>
+<head><meta http-equiv="Content-Type" content="text/html; charset=utf-8"><title>オプション変更完了</title>
+<script type="text/javascript">function ShowMsg(t, k) { if (k == "confirm") return confirm(t); alert(t); return false; }</script>
+</head>
+<body>
+<form id="Form1" method="post" runat="server">
+<p><asp:HyperLink id="hlCom" runat="server" /></p>
+<p><asp:Label id="lblFacilityName" runat="server" /> のオプションを変更しました。</p>
+<p>予約番号：<asp:Label id="lblReserveNo" runat="server" /></p>
+<p>お問合せ：<asp:HyperLink id="hlEmail" runat="server" /></p>
+<asp:Button id="btnReserveConf" runat="server" Text="予約照会へ" />
+</form>
+</body>
+</html>

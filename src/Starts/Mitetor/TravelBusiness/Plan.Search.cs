@@ -17,7 +17,7 @@ namespace Starts.Mitetor.TravelBusiness
 			string roomClassIdList, string planTypeId, string roomTypeIdList)
 		{
 			SearchDb db = new SearchDb();
-			string sql = PLAN_COLUMNS + "WHERE P.N_FACILITY_ID = " + db.Add(facilityId) +
+			string sql = PLAN_COLUMNS + "WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = " + db.Add(facilityId) +
 				Search.PlanCondition(db, lodgNum, minPrice, maxPrice, checkIn, stayDay, roomClassIdList, planTypeId, roomTypeIdList) +
 				" ORDER BY P.N_BASE_PRICE, P.N_PLAN_ID";
 			return db.Fill(sql);
@@ -26,7 +26,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public int GetPlanListCountByFacility(string facilityId)
 		{
 			SearchDb db = new SearchDb();
-			return Convert.ToInt32(db.Scalar("SELECT COUNT(*) FROM T_PLAN WHERE N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId))));
+			return Convert.ToInt32(db.Scalar("SELECT COUNT(*) FROM T_PLAN WHERE B_PUBLISH = 1 AND N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId))));
 		}
 
 		/// <summary>期間内に登録されたプランを持つホテル</summary>
@@ -35,7 +35,7 @@ namespace Starts.Mitetor.TravelBusiness
 			SearchDb db = new SearchDb();
 			string sql = "SELECT F.N_FACILITY_ID, F.S_FACILITY_NAME, F.N_AREA_ID, A.S_AREA_NAME, F.S_FACILITY_NOTE" +
 				" FROM M_FACILITY F INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = 1" +
-				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID" +
+				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = F.N_FACILITY_ID" +
 				" AND P.D_ENTRY_DATE >= " + db.Add(from) + " AND P.D_ENTRY_DATE <= " + db.Add(to) +
 				Search.PlanCondition(db, lodgNum, -1, -1, DateTime.MinValue, -1, roomClassIdList, planTypeId, roomTypeIdList) + ")" +
 				" ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
@@ -46,7 +46,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetNewPlanList(int facilityId, int lodgNum, string roomClassIdList, string planTypeId, string roomTypeIdList, int planCategory, DateTime now)
 		{
 			SearchDb db = new SearchDb();
-			string sql = PLAN_COLUMNS + "WHERE P.N_FACILITY_ID = " + db.Add(facilityId) +
+			string sql = PLAN_COLUMNS + "WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = " + db.Add(facilityId) +
 				" AND P.D_ENTRY_DATE >= " + db.Add(now.AddDays(-14)) + " AND P.D_ENTRY_DATE <= " + db.Add(now) +
 				Search.PlanCondition(db, lodgNum, -1, -1, DateTime.MinValue, -1, roomClassIdList, planTypeId, roomTypeIdList);
 			if (planCategory != -1) sql += " AND P.N_PLAN_CATEGORY_ID = " + db.Add(planCategory);
@@ -57,7 +57,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetPlanCategoryListByFacility(int facilityId)
 		{
 			SearchDb db = new SearchDb();
-			return db.Fill("SELECT DISTINCT N_PLAN_CATEGORY_ID AS PLAN_CATEGORY_ID FROM T_PLAN WHERE N_FACILITY_ID = " + db.Add(facilityId) + " ORDER BY N_PLAN_CATEGORY_ID");
+			return db.Fill("SELECT DISTINCT N_PLAN_CATEGORY_ID AS PLAN_CATEGORY_ID FROM T_PLAN WHERE B_PUBLISH = 1 AND N_FACILITY_ID = " + db.Add(facilityId) + " ORDER BY N_PLAN_CATEGORY_ID");
 		}
 
 		/// <summary>空室カレンダー用の施設情報</summary>

@@ -65,7 +65,7 @@ namespace Starts.Mitetor.TravelBusiness
 			SearchDb db = new SearchDb();
 			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
 				" AND EXISTS (SELECT * FROM T_PLAN P INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE P.N_FACILITY_ID = F.N_FACILITY_ID AND S.D_DATE >= " + db.Add(checkin.Date) + " AND S.D_DATE < " + db.Add(checkin.Date.AddDays(1)) + " AND S.N_STOCK > 0)" +
+				" WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = F.N_FACILITY_ID AND S.D_DATE >= " + db.Add(checkin.Date) + " AND S.D_DATE < " + db.Add(checkin.Date.AddDays(1)) + " AND S.N_STOCK > 0)" +
 				" ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
 			return SearchDb.Page(db.Fill(sql), startIndex, maxCount);
 		}
@@ -100,7 +100,7 @@ namespace Starts.Mitetor.TravelBusiness
 				" FROM T_PLAN P INNER JOIN M_FACILITY F ON F.N_FACILITY_ID = P.N_FACILITY_ID" +
 				" INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID" +
 				" INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = ");
+				" WHERE P.B_PUBLISH = 1 AND F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = ");
 			sql.Append(db.Add(categoryId));
 			sql.Append(" AND S.D_DATE >= " + db.Add(date.Date) + " AND S.D_DATE < " + db.Add(date.Date.AddDays(1)));
 			sql.Append(" AND S.N_LODGING_NUM = " + db.Add(num));
@@ -177,7 +177,10 @@ namespace Starts.Mitetor.TravelBusiness
 
 		public DataTable GetRoomTypeList(string roomClassId)
 		{
-			return new SearchDb().Fill("SELECT N_ROOM_TYPE_ID AS ROOM_TYPE_ID, S_ROOM_TYPE_NAME AS ROOM_TYPE_NAME FROM M_ROOM_TYPE ORDER BY N_ROOM_TYPE_ID");
+			SearchDb db = new SearchDb();
+			string sql = "SELECT N_ROOM_TYPE_ID AS ROOM_TYPE_ID, S_ROOM_TYPE_NAME AS ROOM_TYPE_NAME FROM M_ROOM_TYPE";
+			if (roomClassId != null && roomClassId != "-1") sql += " WHERE N_ROOM_CLASS_ID = " + db.Add(Convert.ToInt32(roomClassId));
+			return db.Fill(sql + " ORDER BY N_ROOM_TYPE_ID");
 		}
 		#endregion
 
@@ -201,7 +204,7 @@ namespace Starts.Mitetor.TravelBusiness
 			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = 1";
 			string areas = db.AddList(areaIdList);
 			if (areas != null) sql += " AND F.N_AREA_ID IN (" + areas + ")";
-			sql += " AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID" +
+			sql += " AND EXISTS (SELECT * FROM T_PLAN P WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = F.N_FACILITY_ID" +
 				PlanCondition(db, lodgNum, minPrice, maxPrice, checkIn, stayDay, roomClassIdList, planTypeId, roomTypeIdList) + ")";
 			return db.Fill(sql + " ORDER BY F.N_AREA_ID, F.N_FACILITY_ID");
 		}
@@ -219,7 +222,7 @@ namespace Starts.Mitetor.TravelBusiness
 			if (minPrice > 0) sql.Append(" AND P.N_BASE_PRICE >= " + db.Add(minPrice));
 			if (maxPrice != -1) sql.Append(" AND P.N_BASE_PRICE <= " + db.Add(maxPrice));
 			string classes = db.AddList(roomClassIdList);
-			if (classes != null) sql.Append(" AND P.N_ROOM_CLASS_ID IN (" + classes + ")");
+			if (classes != null) sql.Append(" AND P.N_ROOM_TYPE_ID IN (SELECT N_ROOM_TYPE_ID FROM M_ROOM_TYPE WHERE N_ROOM_CLASS_ID IN (" + classes + "))");
 			if (planTypeId != null && planTypeId != "-1" && planTypeId != "") sql.Append(" AND P.N_PLAN_TYPE_ID = " + db.Add(Convert.ToInt32(planTypeId)));
 			string types = db.AddList(roomTypeIdList);
 			if (types != null) sql.Append(" AND P.N_ROOM_TYPE_ID IN (" + types + ")");
@@ -240,7 +243,7 @@ namespace Starts.Mitetor.TravelBusiness
 		{
 			SearchDb db = new SearchDb();
 			string sql = FACILITY_COLUMNS + "WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) +
-				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.N_FACILITY_ID = F.N_FACILITY_ID AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) + ")";
+				" AND EXISTS (SELECT * FROM T_PLAN P WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = F.N_FACILITY_ID AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) + ")";
 			string areas = db.AddList(areaId);
 			if (areas != null) sql += " AND F.N_AREA_ID IN (" + areas + ")";
 			else if (prefectureId != "-1") sql += " AND A.N_PREFECTURE_ID = " + db.Add(Convert.ToInt32(prefectureId));
@@ -254,7 +257,7 @@ namespace Starts.Mitetor.TravelBusiness
 			string sql = "SELECT A.N_AREA_ID, A.S_AREA_NAME, COUNT(DISTINCT F.N_FACILITY_ID) AS N_FACILITY_COUNT" +
 				" FROM M_AREA A INNER JOIN M_FACILITY F ON F.N_AREA_ID = A.N_AREA_ID" +
 				" INNER JOIN T_PLAN P ON P.N_FACILITY_ID = F.N_FACILITY_ID INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
+				" WHERE F.B_PUBLISH = 1 AND P.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
 				" AND S.D_DATE >= " + db.Add(stayDay.Date) + " AND S.D_DATE < " + db.Add(stayDay.Date.AddDays(1)) + " AND S.N_STOCK > 0" +
 				" GROUP BY A.N_AREA_ID, A.S_AREA_NAME ORDER BY A.N_AREA_ID";
 			return db.Fill(sql);
@@ -268,7 +271,7 @@ namespace Starts.Mitetor.TravelBusiness
 				" MIN(P.N_PLAN_GRADE) AS N_PLAN_GRADE_MIN, MAX(P.N_PLAN_GRADE) AS N_PLAN_GRADE_MAX, COUNT(DISTINCT P.N_PLAN_ID) AS N_PLAN_COUNT" +
 				" FROM M_FACILITY F INNER JOIN M_AREA A ON A.N_AREA_ID = F.N_AREA_ID" +
 				" INNER JOIN T_PLAN P ON P.N_FACILITY_ID = F.N_FACILITY_ID INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE F.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
+				" WHERE F.B_PUBLISH = 1 AND P.B_PUBLISH = 1 AND F.N_SITE_CATEGORY = " + db.Add(categoryId) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
 				" AND S.D_DATE >= " + db.Add(stayDay.Date) + " AND S.D_DATE < " + db.Add(stayDay.Date.AddDays(1)) + " AND S.N_STOCK > 0" +
 				" GROUP BY F.N_FACILITY_ID, F.S_FACILITY_NAME, F.N_AREA_ID, A.S_AREA_NAME ORDER BY F.N_AREA_ID, F.N_FACILITY_ID";
 			return db.Fill(sql);
@@ -286,7 +289,7 @@ namespace Starts.Mitetor.TravelBusiness
 			SearchDb db = new SearchDb();
 			string sql = "SELECT DISTINCT T.N_PLAN_TYPE_ID, T.S_PLAN_TYPE_NAME FROM T_PLAN P" +
 				" INNER JOIN M_PLAN_TYPE T ON T.N_PLAN_TYPE_ID = P.N_PLAN_TYPE_ID INNER JOIN T_STOCK S ON S.N_PLAN_ID = P.N_PLAN_ID" +
-				" WHERE P.N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId)) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
+				" WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = " + db.Add(Convert.ToInt32(facilityId)) + " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory)) +
 				" AND S.D_DATE >= " + db.Add(stayDay.Date) + " AND S.D_DATE < " + db.Add(stayDay.Date.AddDays(1)) + " AND S.N_STOCK > 0 ORDER BY T.N_PLAN_TYPE_ID";
 			StringBuilder sb = new StringBuilder();
 			foreach (DataRow dr in db.Fill(sql).Rows)

@@ -17,10 +17,10 @@ namespace Starts.Mitetor.TravelBusiness
 		{
 			SearchDb db = new SearchDb();
 			string num = db.Add(lodgNum);
-			string sql = "SELECT P.N_PLAN_ID AS PLAN_ID, P.S_PLAN_NAME AS PLAN_NAME, T.S_PLAN_TYPE_NAME AS PLAN_TYPE, P.S_ROOM_NAME AS ROOM_NAME," +
+			string sql = "SELECT P.N_PLAN_ID AS PLAN_ID, P.S_PLAN_NAME AS PLAN_NAME, T.S_PLAN_TYPE_NAME AS PLAN_TYPE, R.S_ROOM_TYPE_NAME AS ROOM_NAME," +
 				" P.N_LODGING_MIN_NUMBER AS LODGING_MIN, P.N_LODGING_MAX_NUMBER AS LODGING_MAX" +
-				" FROM T_PLAN P LEFT JOIN M_PLAN_TYPE T ON T.N_PLAN_TYPE_ID = P.N_PLAN_TYPE_ID" +
-				" WHERE P.N_FACILITY_ID = " + db.Add(facilityId) +
+				" FROM T_PLAN P LEFT JOIN M_PLAN_TYPE T ON T.N_PLAN_TYPE_ID = P.N_PLAN_TYPE_ID LEFT JOIN M_ROOM_TYPE R ON R.N_ROOM_TYPE_ID = P.N_ROOM_TYPE_ID" +
+				" WHERE P.B_PUBLISH = 1 AND P.N_FACILITY_ID = " + db.Add(facilityId) +
 				" AND P.N_LODGING_MIN_NUMBER <= " + num + " AND P.N_LODGING_MAX_NUMBER >= " + num;
 			if (planId != -1) sql += " AND P.N_PLAN_ID = " + db.Add(planId);
 			if (planCategory != null && planCategory != "-1") sql += " AND P.N_PLAN_CATEGORY_ID = " + db.Add(Convert.ToInt32(planCategory));

@@ -152,13 +152,13 @@ namespace Starts.Mitetor.TravelBusiness
 					for (int i = 0; i < stayNum; i++)
 					{
 						DateTime day = checkin.AddDays(i);
-						DataTable st = Fill(con, tx, "STOCK", Stock.SQL_STOCK_OF_DAY, "@plan", planId, "@date", day.Date);
+						DataTable st = Fill(con, tx, "STOCK", Stock.SQL_STOCK_OF_DAY, "@plan", planId, "@date", day.Date, "@next", day.Date.AddDays(1));
 						if (st.Rows.Count == 0 || Convert.ToInt32(st.Rows[0]["N_REST_NUM"]) < roomNum)
 						{
 							tx.Rollback();
 							return "在庫不足";
 						}
-						Execute(con, tx, Stock.SQL_TAKE_STOCK, "@num", roomNum, "@plan", planId, "@date", day.Date);
+						Execute(con, tx, Stock.SQL_TAKE_STOCK, "@num", roomNum, "@plan", planId, "@date", day.Date, "@next", day.Date.AddDays(1));
 						prices.Rows.Add(new object[] { day.ToString("yyyy/MM/dd"), st.Rows[0]["N_BASE_PRICE"], st.Rows[0]["N_DISP_PRICE"] });
 					}
 
@@ -271,7 +271,7 @@ namespace Starts.Mitetor.TravelBusiness
 				foreach (DataRow d in Fill(con, tx, "DATE", "SELECT S_RESERVE_DATE FROM T_RESERVE_DATE WHERE S_RESERVE_NO = @no", "@no", reserveNo).Rows)
 				{
 					Execute(con, tx, Stock.SQL_TAKE_STOCK, "@num", -Convert.ToInt32(r.Rows[0]["N_ROOM_NUM"]), "@plan", r.Rows[0]["N_PLAN_ID"],
-						"@date", DateTime.Parse(Convert.ToString(d["S_RESERVE_DATE"])).Date);
+						"@date", DateTime.Parse(Convert.ToString(d["S_RESERVE_DATE"])).Date, "@next", DateTime.Parse(Convert.ToString(d["S_RESERVE_DATE"])).Date.AddDays(1));
 				}
 				Execute(con, tx, "UPDATE T_RESERVE SET S_RESERVE_STATE = @state, D_UPDATE_DATE = GETDATE() WHERE S_RESERVE_NO = @no",
 					"@state", STATE_CANCELED, "@no", reserveNo);

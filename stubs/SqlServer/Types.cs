@@ -56,7 +56,7 @@ sealed record SqlT(K K, int Size = 0, byte Prec = 38, byte Scale = 255)
     public object ToDb(object v) => v switch
     {
         null or DBNull => null,
-        DateTime d => K == K.Date ? d.ToString("yyyy-MM-dd", Inv) : d.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv),
+        DateTime d => K == K.Date || d.TimeOfDay == TimeSpan.Zero ? d.ToString("yyyy-MM-dd", Inv) : d.ToString("yyyy-MM-dd HH:mm:ss.fff", Inv),
         TimeSpan t => t.ToString(t.Ticks % TimeSpan.TicksPerSecond == 0 ? @"hh\:mm\:ss" : @"hh\:mm\:ss\.fffffff", Inv),
         bool b => b ? 1L : 0L,
         decimal m => (double)m,

@@ -20,7 +20,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public DataTable GetPlanInfo(int planId, int lodgNum, bool preview)
 		{
 			SearchDb db = new SearchDb();
-			string sql = "SELECT P.N_PLAN_ID AS PLAN_ID, P.S_PLAN_NAME AS PLAN_NAME, P.S_PLAN_DETAIL AS PLAN_DETAIL, R.S_ROOM_TYPE_NAME AS ROOM_NAME," +
+			string sql = "SELECT P.N_PLAN_ID AS PLAN_ID, P.S_PLAN_NAME AS PLAN_NAME, P.S_PLAN_DETAIL AS PLAN_DETAIL, ISNULL(P.S_ROOM_NAME, R.S_ROOM_TYPE_NAME) AS ROOM_NAME," +
 				" P.N_LODGING_MIN_NUMBER AS LODGING_MIN_NUMBER, P.N_LODGING_MAX_NUMBER AS LODGING_MAX_NUMBER," +
 				" P.N_BASE_PRICE AS BASE_PRICE, P.N_DISP_PRICE AS DISP_PRICE FROM T_PLAN P LEFT JOIN M_ROOM_TYPE R ON R.N_ROOM_TYPE_ID = P.N_ROOM_TYPE_ID WHERE P.N_PLAN_ID = " + db.Add(planId);
 			if (!preview) sql += " AND P.B_PUBLISH = 1";
@@ -42,7 +42,7 @@ namespace Starts.Mitetor.TravelBusiness
 		public object GetWagamamaKeyword(int planId)
 		{
 			SearchDb db = new SearchDb();
-			return db.Scalar("SELECT S_WAGAMAMA_KEYWORD FROM T_PLAN WHERE N_PLAN_ID = " + db.Add(planId));
+			return db.Scalar("SELECT S_WAGAMAMA_KEYWORD FROM T_PLAN_WAGAMAMA WHERE N_PLAN_ID = " + db.Add(planId));
 		}
 	}
 }

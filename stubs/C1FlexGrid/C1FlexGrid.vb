@@ -763,7 +763,6 @@ Namespace C1.Win.C1FlexGrid
                     View.Columns(c).DefaultCellStyle.BackColor = If(c < mCols.Fixed, SystemColors.Control, SystemColors.Window)
                 Next
                 For r As Integer = 0 To mRows.Count - 1
-                    View.Rows(r).Frozen = r < mRows.Fixed + mRows.Frozen AndAlso r < mRows.Count - 1
                     View.Rows(r).Height = Math.Max(Math.Max(2, mRows.MinSize), mRows(r).Height)
                     View.Rows(r).Visible = mRows(r).Visible
                 Next

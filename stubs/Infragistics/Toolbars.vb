@@ -145,7 +145,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         Friend Sub Bind(ByVal item As ToolStripItem, ByVal inMenu As Boolean)
             Dim sp As SharedProps = SharedProps
             Dim apply As EventHandler = Sub(s As Object, e As EventArgs)
-                                            item.Text = sp.Caption
+                                            If Not TypeOf item Is ToolStripControlHost Then item.Text = sp.Caption
                                             item.Enabled = sp.Enabled
                                             item.Visible = sp.Visible AndAlso InstanceProps.Visible
                                             item.ToolTipText = sp.ToolTipText
@@ -153,7 +153,7 @@ Namespace Infragistics.Win.UltraWinToolbars
                                             If sp.AppearancesSmall.Appearance IsNot Nothing Then img = TryCast(sp.AppearancesSmall.Appearance.Image, Image)
                                             item.Image = img
                                             If Not inMenu AndAlso (sp.DisplayStyle = ToolDisplayStyle.TextOnlyAlways OrElse img Is Nothing) Then item.DisplayStyle = ToolStripItemDisplayStyle.Text
-                                            If InstanceProps.Width > 0 AndAlso Not TypeOf item Is ToolStripButton Then item.Width = InstanceProps.Width
+                                            If InstanceProps.Width > 0 AndAlso TypeOf item Is ToolStripControlHost Then item.Width = InstanceProps.Width
                                             Dim mi As ToolStripMenuItem = TryCast(item, ToolStripMenuItem)
                                             If mi IsNot Nothing AndAlso sp.Shortcut <> Shortcut.None Then
                                                 Try
@@ -293,11 +293,21 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     Public Class PopupMenuTool
         Inherits ToolBase
-        Public ReadOnly Tools As New ToolsCollection
+        Friend ReadOnly mTools As New ToolsCollection
         Public Sub New(ByVal key As String)
             MyBase.New(key)
-            Tools.Owner = Me
+            mTools.Owner = Me
         End Sub
+        ''' <summary>The menu's tools; an instance placed in a toolbar shows those of the manager's tool.</summary>
+        Public ReadOnly Property Tools() As ToolsCollection
+            Get
+                If Manager IsNot Nothing Then
+                    Dim root As PopupMenuTool = TryCast(Manager.Tools.Find(Key), PopupMenuTool)
+                    If root IsNot Nothing AndAlso root IsNot Me Then Return root.Tools
+                End If
+                Return mTools
+            End Get
+        End Property
         Friend Overrides Function CreateItem(ByVal inMenu As Boolean) As ToolStripItem
             Dim m As ToolStripDropDownItem = If(inMenu, CType(New ToolStripMenuItem, ToolStripDropDownItem), New ToolStripDropDownButton)
             Dim root As PopupMenuTool = If(TryCast(Manager.Tools.Find(Key), PopupMenuTool), Me)
@@ -417,7 +427,7 @@ Namespace Infragistics.Win.UltraWinToolbars
         Friend Sub Adopt(ByVal m As UltraToolbarsManager)
             For Each t As ToolBase In mList
                 t.Manager = m
-                If TypeOf t Is PopupMenuTool Then DirectCast(t, PopupMenuTool).Tools.Adopt(m)
+                If TypeOf t Is PopupMenuTool Then DirectCast(t, PopupMenuTool).mTools.Adopt(m)
             Next
         End Sub
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -463,6 +473,7 @@ Namespace Infragistics.Win.UltraWinToolbars
             For Each b As UltraToolbar In bars
                 mList.Add(b)
                 b.Manager = Manager
+                b.NonInheritedTools.Adopt(Manager)
             Next
             Manager.Changed()
         End Sub
@@ -493,7 +504,22 @@ Namespace Infragistics.Win.UltraWinToolbars
     Public Class UltraToolbarsDockArea
         Inherits Panel
         Private mManager As UltraToolbarsManager
-        Public DockedPosition As DockedPosition
+        Private mPosition As DockedPosition
+        ''' <summary>The edge of the form the area docks to.</summary>
+        Public Property DockedPosition() As DockedPosition
+            Get
+                Return mPosition
+            End Get
+            Set(ByVal value As DockedPosition)
+                mPosition = value
+                Select Case value
+                    Case DockedPosition.Top : Dock = DockStyle.Top
+                    Case DockedPosition.Bottom : Dock = DockStyle.Bottom
+                    Case DockedPosition.Left : Dock = DockStyle.Left
+                    Case DockedPosition.Right : Dock = DockStyle.Right
+                End Select
+            End Set
+        End Property
         Public Property ToolbarsManager() As UltraToolbarsManager
             Get
                 Return mManager
@@ -544,6 +570,7 @@ Namespace Infragistics.Win.UltraWinToolbars
             End Get
             Set(ByVal value As Control)
                 mContainer = value
+                If TypeOf value Is Form Then AddHandler DirectCast(value, Form).Load, Sub(s As Object, e As EventArgs) Build()
             End Set
         End Property
 

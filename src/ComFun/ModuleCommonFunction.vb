@@ -130,6 +130,22 @@ Namespace ComFun
             End Try
         End Function
 
+        ''' <summary>Runs a command with its parameters; one table per result. Nothing on error.</summary>
+        Public Function GetDataSet(ByVal cmd As SqlCommand) As DataSet
+            Try
+                Using cn As SqlConnection = NewConnection()
+                    cmd.Connection = cn
+                    Dim ds As New DataSet
+                    Call New SqlDataAdapter(cmd).Fill(ds)
+                    cmd.Connection = Nothing
+                    Return ds
+                End Using
+            Catch ex As Exception
+                AlertError(ex)
+                Return Nothing
+            End Try
+        End Function
+
         Public Function ExecuteCommand(ByVal sql As String, Optional ByVal showError As Boolean = True) As Boolean
             Return ExecuteCommand(New SqlCommand(sql), showError)
         End Function

@@ -31,7 +31,7 @@ namespace Starts.Mitetor.User.Common.include
 	
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			string strPageFID=IncFooterMenuBar01.getFidByPath(Request.Path);
+			string strPageFID=getFidByPath(Request.Path);
 			if (strPageFID == null) {
 				if( strFID == "" )
 				{

@@ -1,0 +1,2 @@
+<%@ Control Language="c#" AutoEventWireup="false" Codebehind="IncCal.ascx.cs" Inherits="Starts.Mitetor.User.Common.include.IncCal" %>
+<%= GetCalendarHtml() %>

@@ -1,0 +1,2 @@
+<%@ Control Language="c#" AutoEventWireup="false" Codebehind="IncHeaderErrInfo.ascx.cs" Inherits="Starts.Mitetor.User.Common.include.IncHeaderErrInfo" %>
+<div class="header"><a href="/Hotel/index.aspx">ホテル</a> | <a href="/Onsen/index.aspx">温泉</a> | <a href="/Resort/index.aspx">リゾート</a> - エラー</div>

@@ -1,0 +1,2 @@
+<%@ Control Language="c#" AutoEventWireup="false" Codebehind="IncMenuHtlInfo_B.ascx.cs" Inherits="Starts.Mitetor.User.Common.include.IncMenuHtlInfo_B" %>
+

@@ -47,7 +47,7 @@ namespace User
                         foreach (DataGridViewRow s in dg.SelectedRows)
                         {
                             double amount, amount1, amount2;
-                            amount1 = Convert.ToDouble(this.amount1.Text);
+                            amount1 = Convert.ToDouble(s.Cells["Amount"].Value.ToString());
                             amount = Convert.ToDouble(this.amount.Text);
                             amount2 = amount1 + amount;
                             this.amount2.Text = amount2.ToString();
@@ -57,7 +57,7 @@ namespace User
                             daDetails.UpdateCommand.Parameters.Add("@Code", SqlDbType.NVarChar).Value = s.Cells["Code"].Value.ToString();
                             daDetails.UpdateCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = this.amount2.Text;
                             daDetails.UpdateCommand.Parameters.Add("@SN", SqlDbType.NVarChar).Value = s.Cells["SN"].Value.ToString();
-                            daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = dgID.Text;
+                            daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = s.Cells["ID"].Value.ToString();
                             cs.Open();
                             daDetails.UpdateCommand.ExecuteNonQuery();
                             cs.Close();
@@ -146,8 +146,8 @@ namespace User
                 #region Out
 
                 //amount comparison
-                int countamount1 = int.Parse(this.amount1.Text);
-                int countamount = int.Parse(this.amount.Text);
+                double countamount1 = Convert.ToDouble(this.amount1.Text);
+                double countamount = this.amount.Text == "" ? 0 : Convert.ToDouble(this.amount.Text);
                 if (countamount1 < countamount)
                 {
                     double amount;
@@ -173,7 +173,7 @@ namespace User
                             foreach (DataGridViewRow s in dg.SelectedRows)
                             {
                                 double amount, amount1, amount2;
-                                amount1 = Convert.ToDouble(this.amount1.Text);
+                                amount1 = Convert.ToDouble(s.Cells["Amount"].Value.ToString());
                                 amount = Convert.ToDouble(this.amount.Text);
                                 amount2 = amount1 - amount;
                                 this.amount2.Text = amount2.ToString();
@@ -183,7 +183,7 @@ namespace User
                                 daDetails.UpdateCommand.Parameters.Add("@Code", SqlDbType.NVarChar).Value = s.Cells["Code"].Value.ToString();
                                 daDetails.UpdateCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = this.amount2.Text;
                                 daDetails.UpdateCommand.Parameters.Add("@SN", SqlDbType.NVarChar).Value = s.Cells["SN"].Value.ToString();
-                                daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = dgID.Text;
+                                daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = s.Cells["ID"].Value.ToString();
                                 cs.Open();
                                 daDetails.UpdateCommand.ExecuteNonQuery();
                                 cs.Close();

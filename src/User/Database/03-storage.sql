@@ -202,6 +202,26 @@ CREATE TABLE VisibilityS (
     t43 bit NOT NULL DEFAULT 1
 )
 GO
+CREATE TABLE VisibilityS1 (
+    ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    dgDiplayindex int NULL,
+    dgWidth int NULL,
+    dgVisibility bit NULL,
+    dgIndex int NULL,
+    patternID nvarchar(max) NULL,
+    dgHeadertext nvarchar(max) NULL
+)
+GO
+CREATE TABLE VisibilityS2 (
+    ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    dgDiplayindex int NULL,
+    dgWidth int NULL,
+    dgVisibility bit NULL,
+    dgIndex int NULL,
+    patternID nvarchar(max) NULL,
+    dgHeadertext nvarchar(max) NULL
+)
+GO
 CREATE PROCEDURE storagedetails_proc
     @PageNum int OUTPUT,
     @PageSize int OUTPUT,
@@ -281,6 +301,46 @@ CREATE PROCEDURE storagehistoryinfodate1_proc
 AS
 BEGIN
     SELECT * FROM StorageActivity WHERE PatternID = @patternid AND DataInputID = @activityID ORDER BY ID
+END
+GO
+CREATE PROCEDURE storagedate_proc
+    @PageNum int OUTPUT,
+    @PageSize int OUTPUT,
+    @patternid nvarchar(max) OUTPUT,
+    @filter date OUTPUT
+AS
+BEGIN
+    WITH T AS (SELECT *, ROW_NUMBER() OVER (ORDER BY ID) AS RowNumber FROM StorageDetails WHERE PatternID = @patternid AND Date = @filter)
+    SELECT * FROM T WHERE RowNumber > (@PageNum - 1) * @PageSize AND RowNumber <= @PageNum * @PageSize ORDER BY RowNumber
+END
+GO
+CREATE PROCEDURE storagehistorydate_proc
+    @PageNum int OUTPUT,
+    @PageSize int OUTPUT,
+    @patternid nvarchar(max) OUTPUT,
+    @filter date OUTPUT
+AS
+BEGIN
+    WITH T AS (SELECT *, ROW_NUMBER() OVER (ORDER BY ID DESC) AS RowNumber FROM StorageActivity WHERE PatternID = @patternid AND Date = @filter)
+    SELECT * FROM T WHERE RowNumber > (@PageNum - 1) * @PageSize AND RowNumber <= @PageNum * @PageSize ORDER BY RowNumber
+END
+GO
+CREATE PROCEDURE storagedatefilters_proc
+    @PageSize int OUTPUT,
+    @patternid nvarchar(max) OUTPUT,
+    @filter date OUTPUT
+AS
+BEGIN
+    SELECT CASE WHEN COUNT(*) = 0 THEN 1 ELSE (COUNT(*) + @PageSize - 1) / @PageSize END FROM StorageDetails WHERE PatternID = @patternid AND Date = @filter
+END
+GO
+CREATE PROCEDURE storagehistorydatefilters_proc
+    @PageSize int OUTPUT,
+    @patternid nvarchar(max) OUTPUT,
+    @filter date OUTPUT
+AS
+BEGIN
+    SELECT CASE WHEN COUNT(*) = 0 THEN 1 ELSE (COUNT(*) + @PageSize - 1) / @PageSize END FROM StorageActivity WHERE PatternID = @patternid AND Date = @filter
 END
 GO
 -- The first pattern's storage activities: IN, OUT and ORDER are the first three, as the forms compare them

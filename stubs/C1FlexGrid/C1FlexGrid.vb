@@ -763,7 +763,8 @@ Namespace C1.Win.C1FlexGrid
                     View.Columns(c).DefaultCellStyle.BackColor = If(c < mCols.Fixed, SystemColors.Control, SystemColors.Window)
                 Next
                 For r As Integer = 0 To mRows.Count - 1
-                    View.Rows(r).Height = Math.Max(Math.Max(2, mRows.MinSize), mRows(r).Height)
+                    ' WinForms on Mono draws no text in a row lower than the font needs
+                    View.Rows(r).Height = Math.Max(Math.Max(Font.Height + 8, mRows.MinSize), mRows(r).Height)
                     View.Rows(r).Visible = mRows(r).Visible
                 Next
                 If ExtendLastCol AndAlso mCols.Count > 0 Then View.Columns(mCols.Count - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill

@@ -16,3 +16,9 @@ CREATE TABLE T_PLAN_WAGAMAMA (
     S_WAGAMAMA_KEYWORD nvarchar(400) NOT NULL
 )
 GO
+-- Public holidays (Misc.GetHolidayList): the calendars colour them like Sundays
+CREATE TABLE M_HOLIDAY (
+    D_HOLIDAY datetime NOT NULL,
+    S_HOLIDAY_NAME nvarchar(50) NULL
+)
+GO

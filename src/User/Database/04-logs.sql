@@ -273,3 +273,83 @@ BEGIN
         AND (@pattern IS NULL OR Pattern LIKE '%' + @pattern + '%')
 END
 GO
+-- Login log (table LoginLog, 01-core.sql, written by Login) as TimeFrame lists it
+CREATE PROCEDURE timeframe_proc
+    @PageNum int OUTPUT,
+    @PageSize int OUTPUT
+AS
+BEGIN
+    WITH T AS (SELECT *, ROW_NUMBER() OVER (ORDER BY ID DESC) AS RowNumber FROM LoginLog WHERE 1 = 1)
+    SELECT * FROM T WHERE RowNumber > (@PageNum - 1) * @PageSize AND RowNumber <= @PageNum * @PageSize ORDER BY RowNumber
+END
+GO
+CREATE PROCEDURE Counttimeframe_proc
+    @PageSize int OUTPUT
+AS
+BEGIN
+    SELECT CASE WHEN COUNT(*) = 0 THEN 1 ELSE (COUNT(*) + @PageSize - 1) / @PageSize END FROM LoginLog WHERE 1 = 1
+END
+GO
+CREATE PROCEDURE timeframemultiplefilter_proc
+    @PageSize int OUTPUT,
+    @PageNum int OUTPUT,
+    @firstname nvarchar(max) OUTPUT,
+    @lastname nvarchar(max) OUTPUT,
+    @logindatefrom date OUTPUT,
+    @logindateto date OUTPUT,
+    @logoutdatefrom date OUTPUT,
+    @logoutdateto date OUTPUT,
+    @logintimefrom time OUTPUT,
+    @logintimeto time OUTPUT,
+    @logouttimefrom time OUTPUT,
+    @logouttimeto time OUTPUT,
+    @ip nvarchar(max) OUTPUT,
+    @username nvarchar(max) OUTPUT
+AS
+BEGIN
+    WITH T AS (SELECT *, ROW_NUMBER() OVER (ORDER BY ID DESC) AS RowNumber FROM LoginLog WHERE (@firstname IS NULL OR FirstName LIKE '%' + @firstname + '%')
+        AND (@lastname IS NULL OR LastName LIKE '%' + @lastname + '%')
+        AND (@logindatefrom IS NULL OR LoginDate >= @logindatefrom)
+        AND (@logindateto IS NULL OR LoginDate <= @logindateto)
+        AND (@logoutdatefrom IS NULL OR LogoutDate >= @logoutdatefrom)
+        AND (@logoutdateto IS NULL OR LogoutDate <= @logoutdateto)
+        AND (@logintimefrom IS NULL OR LoginTime >= @logintimefrom)
+        AND (@logintimeto IS NULL OR LoginTime <= @logintimeto)
+        AND (@logouttimefrom IS NULL OR LogoutTime >= @logouttimefrom)
+        AND (@logouttimeto IS NULL OR LogoutTime <= @logouttimeto)
+        AND (@ip IS NULL OR IP LIKE '%' + @ip + '%')
+        AND (@username IS NULL OR Username LIKE '%' + @username + '%'))
+    SELECT * FROM T WHERE RowNumber > (@PageNum - 1) * @PageSize AND RowNumber <= @PageNum * @PageSize ORDER BY RowNumber
+END
+GO
+CREATE PROCEDURE counttimeframemultiplefilter_proc
+    @PageSize int OUTPUT,
+    @PageNum int OUTPUT,
+    @firstname nvarchar(max) OUTPUT,
+    @lastname nvarchar(max) OUTPUT,
+    @logindatefrom date OUTPUT,
+    @logindateto date OUTPUT,
+    @logoutdatefrom date OUTPUT,
+    @logoutdateto date OUTPUT,
+    @logintimefrom time OUTPUT,
+    @logintimeto time OUTPUT,
+    @logouttimefrom time OUTPUT,
+    @logouttimeto time OUTPUT,
+    @ip nvarchar(max) OUTPUT,
+    @username nvarchar(max) OUTPUT
+AS
+BEGIN
+    SELECT CASE WHEN COUNT(*) = 0 THEN 1 ELSE (COUNT(*) + @PageSize - 1) / @PageSize END FROM LoginLog WHERE (@firstname IS NULL OR FirstName LIKE '%' + @firstname + '%')
+        AND (@lastname IS NULL OR LastName LIKE '%' + @lastname + '%')
+        AND (@logindatefrom IS NULL OR LoginDate >= @logindatefrom)
+        AND (@logindateto IS NULL OR LoginDate <= @logindateto)
+        AND (@logoutdatefrom IS NULL OR LogoutDate >= @logoutdatefrom)
+        AND (@logoutdateto IS NULL OR LogoutDate <= @logoutdateto)
+        AND (@logintimefrom IS NULL OR LoginTime >= @logintimefrom)
+        AND (@logintimeto IS NULL OR LoginTime <= @logintimeto)
+        AND (@logouttimefrom IS NULL OR LogoutTime >= @logouttimefrom)
+        AND (@logouttimeto IS NULL OR LogoutTime <= @logouttimeto)
+        AND (@ip IS NULL OR IP LIKE '%' + @ip + '%')
+        AND (@username IS NULL OR Username LIKE '%' + @username + '%')
+END
+GO

@@ -5,7 +5,7 @@ namespace User
     using System.Collections.Specialized;
     using System.Data.SqlClient;
     using System.Data;
-    using Main;
+    using static Main;
     using User;
     using Microsoft.VisualBasic;
     using Microsoft.VisualBasic.PowerPacks;

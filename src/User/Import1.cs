@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using System.IO;
 using System.Reflection;
 using System.Resources;
-using Main;
+using static User.Main;
 using System.Data.SqlClient;
 using System.Data.OleDb;
 

@@ -15,7 +15,6 @@ namespace User
 {
     public partial class StorageInterface : Form
     {
-        private IContainer components = null;
         private DataSet dsData = new DataSet();
         private SqlConnection cs = new SqlConnection(Login.ip.Text);
         private SqlDataAdapter daData = new SqlDataAdapter();

@@ -134,3 +134,11 @@ BEGIN
     SELECT (SELECT COUNT(*) FROM Visibility1 WHERE patternID = @patternid) AS Layout1, (SELECT COUNT(*) FROM Visibility2 WHERE patternID = @patternid) AS Layout2
 END
 GO
+CREATE PROCEDURE patternadd_proc
+    @pattern nvarchar(max)
+AS
+BEGIN
+    INSERT INTO Pattern (Pattern) VALUES (@pattern)
+    INSERT INTO Columns (ID) VALUES (SCOPE_IDENTITY())
+END
+GO

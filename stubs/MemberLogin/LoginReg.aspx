@@ -1,4 +1,4 @@
-<%@ Page language="c#" Inherits="Starts.Mitetor.User.Common.Login.LoginReg" AutoEventWireup="false" %>
+<%@ Page language="c#" LinePragmas="false" Inherits="Starts.Mitetor.User.Common.Login.LoginReg" AutoEventWireup="false" %>
 <html><head><title>ログイン (stand-in)</title></head>
 <body>
 <h1>会員ログイン (stand-in)</h1>

@@ -46,7 +46,7 @@ namespace Starts.Mitetor.Host
 			if (File.Exists(own)) return null;   // the default provider serves it
 			if (FacilityFolder.IsMatch(rel))
 			{
-				string rest = rel.Substring(11);
+				string rest = rel.Substring(12);
 				string tmpl = rest.Equals("data.aspx", StringComparison.OrdinalIgnoreCase) ? "/Hotel/_data/data.aspx" : "/Hotel/_0000/" + rest;
 				string f = Physical(siteRoot, tmpl);
 				if (File.Exists(f)) return f;

@@ -1,4 +1,4 @@
-<%@ Page Language="c#" AutoEventWireup="false" Codebehind="facility_pre.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.Facility_pre" %>
+<%@ Page Language="c#" AutoEventWireup="false" LinePragmas="false" Codebehind="facility_pre.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.Facility_pre" %>
 <%@ Register TagPrefix="uc" TagName="MenuBar" Src="/Common/include/IncHeaderMenuBar01.ascx" %>
 <html>
 <head><title><%# m_sTitle %></title><meta name="keywords" content="<%# m_sKeyword %>"><meta name="description" content="<%# m_sDescription %>"></head>

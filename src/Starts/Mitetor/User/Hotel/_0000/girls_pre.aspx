@@ -1,4 +1,4 @@
-<%@ Page Language="c#" AutoEventWireup="false" Codebehind="girls_pre.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.girls_pre" %>
+<%@ Page Language="c#" AutoEventWireup="false" LinePragmas="false" Codebehind="girls_pre.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.girls_pre" %>
 <%@ Register TagPrefix="uc" TagName="MenuBar" Src="/Common/include/IncHeaderMenuBar01.ascx" %>
 <%@ Register TagPrefix="uc" TagName="PlanCal" Src="/Common/include/IncHtlSrchCalInfo.ascx" %>
 <%@ Register TagPrefix="uc" TagName="Header" Src="/Common/include/IncHeaderHtlInfo.ascx" %>

@@ -1,4 +1,4 @@
-<%@ Page Language="c#" AutoEventWireup="false" Codebehind="index.cs" Inherits="Starts.Mitetor.User.Hotel._0000.index" %>
+<%@ Page Language="c#" AutoEventWireup="false" LinePragmas="false" Codebehind="index.cs" Inherits="Starts.Mitetor.User.Hotel._0000.index" %>
 <%@ Register TagPrefix="uc" TagName="HeadInf" Src="/Common/include/IncHeaderInfo.ascx" %>
 <%@ Register TagPrefix="uc" TagName="MenuBar" Src="/Common/include/IncHeaderMenuBar01.ascx" %>
 <%@ Register TagPrefix="uc" TagName="PlanCal" Src="/Common/include/IncHtlSrchCalInfo.ascx" %>

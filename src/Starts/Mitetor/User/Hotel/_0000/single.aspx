@@ -1,4 +1,4 @@
-<%@ Page Language="c#" AutoEventWireup="false" Codebehind="single.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.single" %>
+<%@ Page Language="c#" AutoEventWireup="false" LinePragmas="false" Codebehind="single.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._0000.single" %>
 <%@ Register TagPrefix="uc" TagName="MenuBar" Src="/Common/include/IncHeaderMenuBar01.ascx" %>
 <%@ Register TagPrefix="uc" TagName="PlanCal" Src="/Common/include/IncHtlSrchCalInfo.ascx" %>
 <%@ Register TagPrefix="uc" TagName="Header" Src="/Common/include/IncHeaderHtlInfo.ascx" %>

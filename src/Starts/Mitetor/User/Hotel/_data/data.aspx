@@ -1,4 +1,4 @@
-<%@ Page Language="c#" AutoEventWireup="false" Codebehind="data.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._data._data" %>
+<%@ Page Language="c#" AutoEventWireup="false" LinePragmas="false" Codebehind="data.aspx.cs" Inherits="Starts.Mitetor.User.Hotel._data._data" %>
 <%@ Register TagPrefix="uc" TagName="HeadInf" Src="/Common/include/IncHeaderInfo.ascx" %>
 <%@ Register TagPrefix="uc" TagName="MenuBar" Src="/Common/include/IncHeaderMenuBar01.ascx" %>
 <html>

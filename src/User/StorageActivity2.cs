@@ -214,6 +214,7 @@ namespace User
 
 					foreach(DataGridViewRow row in StorageHistory.adg.SelectedRows)
 					{
+						daActivity.InsertCommand.Parameters.Clear();
 						daActivity.InsertCommand.Parameters.Add("@Code", SqlDbType.NVarChar).Value = row.Cells["Code"].Value.ToString();
 						daActivity.InsertCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = txtAmount.Text;
 						daActivity.InsertCommand.Parameters.Add("@SN", SqlDbType.NVarChar).Value = row.Cells["SN"].Value.ToString();

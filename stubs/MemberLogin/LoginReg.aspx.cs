@@ -31,7 +31,7 @@ namespace Starts.Mitetor.User.Common.Login
 			if (Session["SSHEADKIND"] == null) Session["SSHEADKIND"] = "H";
 
 			string root = ConfigurationManager.AppSettings["URL_ROOT"];
-			string[] o = Convert.ToString(Request.QueryString["paraO"]).Split(',');
+			string[] o = (Request.QueryString["paraO"] ?? "").Split(',');
 			switch (ParaP)
 			{
 				case "B":

@@ -10,10 +10,10 @@
 <asp:DataList id="dlOptionFirst" runat="server"><ItemTemplate>
 <p><%# DataBinder.Eval(Container.DataItem, "S_CHECKIN_DATE") %></p><asp:Label id="hdnDate" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_LODGING_DATE") %>' />
 <asp:Panel id="pnlFirst" runat="server"><asp:DataList id="dlOptionSecond" runat="server"><ItemTemplate>
-<asp:CheckBox id="cbOptionNamePrice" runat="server" Checked='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_SELECTED")) %>' Visible='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_OPTION_VISIBLE")) %>' />
+<asp:CheckBox id="cbOptionNamePrice" runat="server" Checked='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_SELECTED")) %>' Visible='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_OPTION_VISIBLE")) %>' />
 <asp:Label id="lblOptionName" runat="server" Text='<%# DataBinder.Eval(Container.DataItem, "S_OPTION_NAME") %>' /> <asp:Label id="lblDispPrice" runat="server" Text='<%# DataBinder.Eval(Container.DataItem, "S_DISP_PRICE") %>' />円
-<asp:Label id="lblSoldOut" runat="server" Text="完売" Visible='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_KANBAI_VISIBLE")) %>' />
-<asp:Label id="lblReady" runat="server" Text="準備中" Visible='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_READY_VISIBLE")) %>' />
+<asp:Label id="lblSoldOut" runat="server" Text="完売" Visible='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_KANBAI_VISIBLE")) %>' />
+<asp:Label id="lblReady" runat="server" Text="準備中" Visible='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_READY_VISIBLE")) %>' />
 <asp:Label id="hdnOptionID" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "N_OPTION_ID") %>' /><asp:Label id="hdnBasePrice" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_BASE_PRICE") %>' /><asp:Label id="lblPreserveFlag" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "B_PRERESERVE_FLAG") %>' /><asp:Label id="hdnReserveNum" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "N_RESERVE_NUM") %>' /><asp:Label id="hdnNesQuestionText" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_NES_QUESTION_TEXT") %>' /><asp:Label id="hdnOptionTimeText" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_OPTION_TIME_TEXT") %>' /><asp:Label id="hdnOtherQuestionText" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_OTHER_QUESTION_TEXT") %>' />
 </ItemTemplate></asp:DataList></asp:Panel>
 <asp:Panel id="pnlScond" runat="server" Visible="false">この日のオプションはありません</asp:Panel>

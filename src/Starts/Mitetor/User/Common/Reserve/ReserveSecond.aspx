@@ -10,9 +10,9 @@
 <asp:DataList id="dlOptionFirst" runat="server"><ItemTemplate>
 <p><%# DataBinder.Eval(Container.DataItem, "S_CHECKIN_DATE") %></p><asp:Label id="hdnDate" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_LODGING_DATE") %>' />
 <asp:Panel id="pnlFirst" runat="server"><asp:DataList id="dlOptionSecond" runat="server"><ItemTemplate>
-<asp:CheckBox id="cbOptionNamePrice" runat="server" Visible='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_OPTION_VISIBLE")) %>' />
+<asp:CheckBox id="cbOptionNamePrice" runat="server" Visible='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_OPTION_VISIBLE")) %>' />
 <asp:Label id="lblOptionName" runat="server" Text='<%# DataBinder.Eval(Container.DataItem, "S_OPTION_NAME") %>' /> <asp:Label id="lblDispPrice" runat="server" Text='<%# DataBinder.Eval(Container.DataItem, "S_DISP_PRICE") %>' />円
-<asp:Label id="lblSoldOut" runat="server" Text="完売" Visible='<%# bool.Parse((string)DataBinder.Eval(Container.DataItem, "B_KANBAI_VISIBLE")) %>' />
+<asp:Label id="lblSoldOut" runat="server" Text="完売" Visible='<%# Convert.ToBoolean(DataBinder.Eval(Container.DataItem, "B_KANBAI_VISIBLE")) %>' />
 <asp:Label id="hdnOptionID" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "N_OPTION_ID") %>' /><asp:Label id="hdnBasePrice" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "S_BASE_PRICE") %>' /><asp:Label id="lblPreserveFlag" runat="server" Visible="false" Text='<%# DataBinder.Eval(Container.DataItem, "B_PRERESERVE_FLAG") %>' />
 </ItemTemplate></asp:DataList></asp:Panel>
 <asp:Panel id="pnlScond" runat="server" Visible="false">この日のオプションはありません</asp:Panel>

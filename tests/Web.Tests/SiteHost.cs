@@ -21,13 +21,14 @@ namespace Web.Tests
 
         public SiteHost()
         {
-            Db = SqlStandIn.ConnectionString("WebBase", "src/Starts/Mitetor/Database");
+            var db = "Web" + Guid.NewGuid().ToString("N").Substring(0, 8);   // a database of its own for each test class's site
+            Db = SqlStandIn.ConnectionString(db, "src/Starts/Mitetor/Database");
             var sqlPort = SqlStandIn.Port;
             run = Path.Combine(Path.GetTempPath(), "webtests-" + Guid.NewGuid().ToString("N"));
             script = Path.Combine(SqlStandIn.RepoRoot, "src/Starts/Mitetor/host/start.sh");
             Port = FreePort();
             Seed();
-            Sh($"\"{script}\" --port {Port} --fcgi-port {FreePort()} --sql-port {sqlPort} --db WebBase --run \"{run}\"");
+            Sh($"\"{script}\" --port {Port} --fcgi-port {FreePort()} --sql-port {sqlPort} --db {db} --run \"{run}\"");
         }
 
         static int FreePort()

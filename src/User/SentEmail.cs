@@ -458,6 +458,8 @@ namespace User
     		            countCmd.Parameters.Add(lastname0);
     		            countCmd.Parameters.Add(subject0);
     		            countCmd.Parameters.Add(message0);
+    					countCmd.Parameters.Add(company0);
+    					countCmd.Parameters.Add(department0);
     					countCmd.Parameters.Add(office0);
     		            countCmd.Parameters.Add(pattern0);
     		            cs.Open();

@@ -42,12 +42,25 @@ namespace User
 
             if (File.Exists(textBox1.Text))
             {
-                string connectionString = string.Format("Provider=Microsoft.ACE.OLEDB.12.0;Data Source={0};Extended Properties=\"Excel 8.0;HDR=YES;IMEX=1;\"", textBox1.Text);
-                string selectString = string.Format("select * from [{0}$]", "Sheet1");
-
-                OleDbDataAdapter adapter = new OleDbDataAdapter(selectString, connectionString);
+                // Sheet1, first row = column names, every value read as text (ExcelDataReader; .xls and .xlsx)
                 DataSet myDataSet = new DataSet();
-                adapter.Fill(myDataSet);
+                DataTable sheet = myDataSet.Tables.Add("Sheet1");
+                using (FileStream stream = File.Open(textBox1.Text, FileMode.Open, FileAccess.Read))
+                using (ExcelDataReader.IExcelDataReader reader = ExcelDataReader.ExcelReaderFactory.CreateReader(stream))
+                {
+                    do
+                    {
+                        if (reader.Name != "Sheet1") continue;
+                        bool header = true;
+                        while (reader.Read())
+                        {
+                            if (header) { for (int i = 0; i < reader.FieldCount; i++) sheet.Columns.Add(Convert.ToString(reader.GetValue(i))); header = false; continue; }
+                            DataRow r = sheet.NewRow();
+                            for (int i = 0; i < sheet.Columns.Count; i++) r[i] = reader.GetValue(i) == null || Convert.ToString(reader.GetValue(i)) == "" ? (object)DBNull.Value : Convert.ToString(reader.GetValue(i));
+                            sheet.Rows.Add(r);
+                        }
+                    } while (reader.NextResult());
+                }
                 dg.DataSource = myDataSet.Tables[0];
                 if (Registration.IsRegistered() == false && dg.Rows.Count > 100)
                 {

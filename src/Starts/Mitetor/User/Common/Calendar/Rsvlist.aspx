@@ -1,4 +1,5 @@
 <%@ Page language="c#" Codebehind="Rsvlist.aspx.cs" AutoEventWireup="false" Inherits="Starts.Mitetor.User.Common.Calendar.Rsvlist" %>
+<%@ Register TagPrefix="uc" TagName="OZPlanCal" Src="../include/IncOZPlanCalendar.ascx" %>
 <html>
 <head><meta http-equiv="Content-Type" content="text/html; charset=utf-8"><title>空室カレンダー</title></head>
 <body>
@@ -41,6 +42,7 @@
 </ItemTemplate>
 </asp:Repeater>
 </table>
+<uc:OZPlanCal id="ucOZPlanCal" runat="server" />
 <p><asp:Image id="imgAttention" runat="server" AlternateText="注意事項" /><asp:Label id="lblAttention" runat="server" /></p>
 <p><asp:Image id="imgCancel" runat="server" AlternateText="キャンセル規定" /><asp:Label id="lblCancel_Attention" runat="server" /></p>
 </form>

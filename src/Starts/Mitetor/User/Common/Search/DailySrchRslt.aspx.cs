@@ -200,6 +200,7 @@ namespace Starts.Mitetor.User.Common.Search
 			Session.Add("SS_RSV_FACILITY_ID", this.facilityId);
 			Session.Add("SS_RSV_PLAN_CATEGORY", "-1");
 			Session.Remove("SS_RSV_PLAN_ID");
+			Session.Add("SS_RSV_CAL_FIRST_DATE", DateTime.Now.AddHours(new SystemSetup().OZDate).ToString("yyyy/MM/dd"));
 			Session.Add("SS_RSV_STAY_FROM_DAY", this.lodgingDate);
 			Server.Transfer("../Calendar/Rsvlist.aspx");
 		}

@@ -1,5 +1,5 @@
 -- Core of the contacts & storage manager: users, the log of logins (listed by TimeFrame), patterns
--- (data sets) with their column captions, and the application data (menu captions, mail server).
+-- (data sets) with their column and activity captions, and the application data (menu captions, mail server).
 -- Users log in with their SQL Server login; a row in Users gives their level and pattern.
 -- The rows below are the least a first login needs: the stand-in's login 'sa' as SUPERVISOR and one pattern.
 
@@ -60,6 +60,30 @@ CREATE TABLE Columns (
     Column20 nvarchar(max) NULL
 )
 GO
+CREATE TABLE Activities (
+    ID int NOT NULL PRIMARY KEY,
+    Activity1 nvarchar(max) NULL,
+    Activity2 nvarchar(max) NULL,
+    Activity3 nvarchar(max) NULL,
+    Activity4 nvarchar(max) NULL,
+    Activity5 nvarchar(max) NULL,
+    Activity6 nvarchar(max) NULL,
+    Activity7 nvarchar(max) NULL,
+    Activity8 nvarchar(max) NULL,
+    Activity9 nvarchar(max) NULL,
+    Activity10 nvarchar(max) NULL,
+    Activity11 nvarchar(max) NULL,
+    Activity12 nvarchar(max) NULL,
+    Activity13 nvarchar(max) NULL,
+    Activity14 nvarchar(max) NULL,
+    Activity15 nvarchar(max) NULL,
+    Activity16 nvarchar(max) NULL,
+    Activity17 nvarchar(max) NULL,
+    Activity18 nvarchar(max) NULL,
+    Activity19 nvarchar(max) NULL,
+    Activity20 nvarchar(max) NULL
+)
+GO
 CREATE TABLE ApplicationData (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     Amenu1 nvarchar(max) NULL,
@@ -76,6 +100,8 @@ GO
 INSERT INTO Pattern (Pattern) VALUES ('Pattern 1')
 GO
 INSERT INTO Columns (ID) VALUES (1)
+GO
+INSERT INTO Activities (ID) VALUES (1)
 GO
 INSERT INTO ApplicationData (Smtp, Port, Ssl) VALUES ('127.0.0.1', '2525', 'false')
 GO
@@ -139,6 +165,10 @@ CREATE PROCEDURE patternadd_proc
 AS
 BEGIN
     INSERT INTO Pattern (Pattern) VALUES (@pattern)
-    INSERT INTO Columns (ID) VALUES (SCOPE_IDENTITY())
+    DECLARE @id int
+    SET @id = SCOPE_IDENTITY()
+    INSERT INTO Columns (ID) VALUES (@id)
+    INSERT INTO Activities (ID) VALUES (@id)
+    INSERT INTO Activities1 (ID) VALUES (@id)
 END
 GO

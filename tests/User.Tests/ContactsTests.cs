@@ -1,0 +1,111 @@
+using System;
+using System.Data;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using TestSupport;
+using Xunit;
+
+namespace User.Tests
+{
+    // The contacts jobs, each through the forms as Main's menu opens them, against the SQL Server stand-in.
+    public class ContactsTests
+    {
+        // Logs in as sa to a database of its own and returns Main; message boxes met meanwhile are closed and collected.
+        static Main Start(string database, out SqlConnectionStringBuilder db)
+        {
+            db = new SqlConnectionStringBuilder(SqlStandIn.ConnectionString(database, "src/User/Database"));
+            Properties.Settings.Default.server = "127.0.0.1";
+            Properties.Settings.Default.port = SqlStandIn.Port;
+            var login = new Login();
+            login.Show();
+            login.database.Text = database;
+            login.username.Text = "sa";
+            login.password.Text = "StandIn-1";
+            Messages(() => login.btnLogin.PerformClick());
+            return Application.OpenForms.OfType<Main>().First(f => f.Visible);
+        }
+
+        // Runs an action and answers each message box it opens (Yes/OK); returns their texts.
+        static string[] Messages(Action action, DialogResult answer = DialogResult.Yes)
+        {
+            var seen = new System.Collections.Generic.List<string>();
+            var timer = new Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (var box in Application.OpenForms.Cast<Form>().Where(f => f.GetType().Name == "MessageBoxForm").ToList())
+                {
+                    seen.Add((string)box.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(box));
+                    var buttons = box.Controls.OfType<Button>().ToList();
+                    var yes = buttons.FirstOrDefault(b => b.DialogResult == answer) ?? buttons.First();
+                    yes.PerformClick();
+                }
+            };
+            timer.Start();
+            try { action(); }
+            finally { timer.Stop(); }
+            return seen.ToArray();
+        }
+
+        static T Field<T>(object o, string name)
+        {
+            var t = o as Type ?? o.GetType();
+            return (T)t.GetField(name, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance | BindingFlags.Static).GetValue(o is Type ? null : o);
+        }
+
+        static void Call(object o, string name, params object[] args)
+        {
+            o.GetType().GetMethod(name, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance).Invoke(o, args);
+        }
+
+        static T Menu<T>(Main main, string item) where T : Form
+        {
+            Field<ToolStripMenuItem>(main, item).PerformClick();
+            Application.DoEvents();
+            return Application.OpenForms.OfType<T>().Last();
+        }
+
+        static object Scalar(SqlConnectionStringBuilder db, string sql)
+        {
+            using (var cs = new SqlConnection(db.ConnectionString))
+            {
+                cs.Open();
+                return new SqlCommand(sql, cs).ExecuteScalar();
+            }
+        }
+
+        static void Exec(SqlConnectionStringBuilder db, string sql)
+        {
+            using (var cs = new SqlConnection(db.ConnectionString))
+            {
+                cs.Open();
+                new SqlCommand(sql, cs).ExecuteNonQuery();
+            }
+        }
+
+        static void CloseAll()
+        {
+            foreach (var f in Application.OpenForms.Cast<Form>().ToList()) f.Close();
+        }
+
+        [Fact]
+        public void Every_contacts_form_opens_from_Main()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsOpen", out db);
+            try
+            {
+                Menu<DataInterface>(main, "menuDataInterface");
+                Menu<DataActivity>(main, "menuDataActivity");
+                Menu<DataHistory>(main, "menuDataHistory");
+                Menu<ContactsAdmin>(main, "menuContactsAdmin");
+                Menu<Company>(main, "menuCompany");
+                Menu<Text>(main, "menuText");
+                Menu<Import>(main, "menuImport");
+            }
+            finally { CloseAll(); }
+        }
+    }
+}

@@ -49,8 +49,8 @@ namespace Starts.Mitetor.User.Common.Mail
 
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			Session.Add("SSMEMBERLNAME","sample");
-			Session.Add("SSMEMBERFNAME","member");	
+			if(FLAG_TEST) Session.Add("SSMEMBERLNAME","sample");
+			if(FLAG_TEST) Session.Add("SSMEMBERFNAME","member");	
 			
 			strUserName = Session["SSMEMBERLNAME"].ToString() + Session["SSMEMBERFNAME"].ToString();
 			DataSet dsMailInfo = new DataSet();
@@ -62,11 +62,11 @@ namespace Starts.Mitetor.User.Common.Mail
 			{
 				RequestMail requestMail = new RequestMail();
 				//配額中メールを取得できるように変更
-				if(FLAG_TEST==false) dsMailInfo = GetListByMember(1,"1");
+				if(FLAG_TEST) dsMailInfo = GetListByMember(1,"1");
 				else
 				{
 					//共通ヘッダーには(駅)が 数値1
-					nCategoryId =  int.Parse(Session["SSHEADKIND"].ToString());
+					nCategoryId =  "H".Equals(Session["SSHEADKIND"]) ? 1 : "O".Equals(Session["SSHEADKIND"]) ? 2 : 3;
 					string memberId = Session["SSMEMBERID"].ToString();
 					dsMailInfo = requestMail.GetListByMember(nCategoryId,memberId);
 				}
@@ -105,7 +105,7 @@ namespace Starts.Mitetor.User.Common.Mail
 
 				for(int nInt=0; nInt < tblList.Rows.Count;nInt++)
 				{
-					if(tblRequest.Rows[nIdx]["REQUEST_N_REQUEST_MAIL_ID"].ToString().Equals(tblList.Rows[nInt]["HISTORY_N_REQUEST_MAIL_ID"]))
+					if(tblRequest.Rows[nIdx]["REQUEST_N_REQUEST_MAIL_ID"].ToString().Equals(tblList.Rows[nInt]["HISTORY_N_REQUEST_MAIL_ID"].ToString()))
 						strEmailHistory[nIdx]= Convert.ToDateTime(tblList.Rows[nInt]["HISTORY_D_SEND_DATE"]).ToString("F");
 				}
 				
@@ -133,7 +133,7 @@ namespace Starts.Mitetor.User.Common.Mail
 				lblPageNum.Text = "1";
 
 			iNowPage = Convert.ToInt32(lblPageNum.Text);
-			startIndex = iNowPage-1;
+			startIndex = (iNowPage-1)*2;
 		}
 
 		#region Web Form Designer generated code

@@ -67,7 +67,7 @@ namespace Starts.Mitetor.User.Common.Welcome
 			}
 			else
 			{
-				dsReserve = new Reserve().GetDetail(Reserve_No);
+				dsReserve = new TravelBusiness.Reserve().GetDetail(Reserve_No);
 			}
 			DataTable dtReserve = dsReserve.Tables["RESERVE"];
 			resDate = dtReserve.Rows[0]["RESERVE_S_CHECKIN_DATE"].ToString();
@@ -357,9 +357,11 @@ namespace Starts.Mitetor.User.Common.Welcome
 		{
 			DataTable dt = new DataTable("ResultGetDetail");
 			dt.Columns.Add("S_FACILITY_NAME",typeof(string));
+			dt.Columns.Add("S_ADMIN_CATEGORY",typeof(string));
 
 			DataRow dr = dt.NewRow();
 			dr["S_FACILITY_NAME"] = "都道府県 Hotel";
+			dr["S_ADMIN_CATEGORY"] = "H";
 
 			dt.Rows.Add(dr);
 			

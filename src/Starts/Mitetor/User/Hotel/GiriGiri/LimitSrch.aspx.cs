@@ -9,7 +9,7 @@ namespace Starts.Mitetor.User.Hotel.GiriGiri
     using System.Web.UI.WebControls;
     using System.Web.UI.HtmlControls;
     using System.Configuration;
-    using Common.User;
+    using Common = Starts.Mitetor.Common;
     using TravelBusiness;
 
     /// <summary>

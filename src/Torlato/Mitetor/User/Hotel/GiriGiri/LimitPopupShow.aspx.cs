@@ -6,8 +6,8 @@ using System.Web.UI;
 using System.Web.UI.WebControls;
 using System.Web.UI.WebControls.WebParts;
 using System.Web.UI.HtmlControls;
-using Torlato.Mitetor.TravelBusiness;
-using Torlato.Mitetor.Common.User;
+using Starts.Mitetor.TravelBusiness;
+using Starts.Mitetor.Common.User;
 
 namespace Torlato.Mitetor.User.Hotel.GiriGiri
 {

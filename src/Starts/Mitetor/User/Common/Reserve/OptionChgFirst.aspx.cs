@@ -373,7 +373,7 @@ namespace Starts.Mitetor.User.Common.Reserve
 						fo.N_DISP_PRICE = "";
 						fo.N_OPTION_ID = Utility.ToStr(rowOption["OPTION_N_OPTION_ID"]);
 						fo.S_OPTION_NAME = Utility.ToStr(rowOption["OPTION_S_OPTION_NAME"]);
-						fo.B_COUNT_FLAG = Utility.ToStr(rowOption["OPTION_B_OPTION_TYPE"]);
+						fo.B_COUNT_FLAG = Utility.ToStr(rowOption["OPTION_S_COUNT_TYPE"]);
 						fo.N_RESERVE_NUM = Utility.ToStr(rowOption["OPTION_N_RESERVE_NUM"]);
 						fo.S_PRICE_UNIT = Utility.ToStr(rowOption["OPTION_S_PRICE_UNIT"]);
 						fo.S_NES_QUESTION_TITLE = "";
@@ -408,7 +408,7 @@ namespace Starts.Mitetor.User.Common.Reserve
 					fo.N_DISP_PRICE = "";
 					fo.N_OPTION_ID = Utility.ToStr(rowOption["OPTION_N_OPTION_ID"]);
 					fo.S_OPTION_NAME = Utility.ToStr(rowOption["OPTION_S_OPTION_NAME"]);
-					fo.B_COUNT_FLAG = Utility.ToStr(rowOption["OPTION_B_OPTION_TYPE"]);
+					fo.B_COUNT_FLAG = Utility.ToStr(rowOption["OPTION_S_COUNT_TYPE"]);
 					fo.N_RESERVE_NUM = Utility.ToStr(rowOption["OPTION_N_RESERVE_NUM"]);
 					fo.S_PRICE_UNIT = Utility.ToStr(rowOption["OPTION_S_PRICE_UNIT"]);
 					fo.S_NES_QUESTION_TITLE = "";

@@ -285,7 +285,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 						fo.N_DISP_PRICE				= Utility.ToStr( optionTable.Rows[j]["OPTION_N_STOK_DISP_PRICE"] );
 						fo.N_OPTION_ID				= Utility.ToStr( optionTable.Rows[j]["OPTION_N_OPTION_ID"] );
 						fo.S_OPTION_NAME			= Utility.ToStr( optionTable.Rows[j]["OPTION_S_OPTION_NAME"] );
-						fo.B_COUNT_FLAG				= Utility.ToStr( optionTable.Rows[j]["OPTION_B_OPTION_TYPE"] );
+						fo.B_COUNT_FLAG				= Utility.ToStr( optionTable.Rows[j]["OPTION_S_COUNT_TYPE"] );
 						fo.N_RESERVE_NUM			= Utility.ToStr( optionTable.Rows[j]["OPTION_N_RESERVE_NUM"] );
 						fo.S_PRICE_UNIT				= Utility.ToStr( optionTable.Rows[j]["OPTION_S_PRICE_UNIT"] );
 						fo.N_NES_QUESTION_ID		= "";
@@ -389,7 +389,7 @@ namespace Torlato.Mitetor.User.Common.Reserve
 					fo.N_DISP_PRICE				= Utility.ToStr( optionTable.Rows[i]["OPTION_N_STOK_DISP_PRICE"] );
 					fo.N_OPTION_ID				= Utility.ToStr( optionTable.Rows[i]["OPTION_N_OPTION_ID"] );
 					fo.S_OPTION_NAME			= Utility.ToStr( optionTable.Rows[i]["OPTION_S_OPTION_NAME"] );
-					fo.B_COUNT_FLAG				= Utility.ToStr( optionTable.Rows[i]["OPTION_B_OPTION_TYPE"] );
+					fo.B_COUNT_FLAG				= Utility.ToStr( optionTable.Rows[i]["OPTION_S_COUNT_TYPE"] );
 					fo.N_RESERVE_NUM			= Utility.ToStr( optionTable.Rows[i]["OPTION_N_RESERVE_NUM"] );
 					fo.S_PRICE_UNIT				= Utility.ToStr( optionTable.Rows[i]["OPTION_S_PRICE_UNIT"] );
 					fo.S_NES_QUESTION_TITLE = fo.N_NES_QUESTION_ID				= "";

@@ -180,32 +180,6 @@ CREATE TABLE Text (
     PatternID nvarchar(max) NULL
 )
 GO
-CREATE TABLE Activities (
-    ID int NOT NULL PRIMARY KEY,
-    Activity1 nvarchar(max) NULL,
-    Activity2 nvarchar(max) NULL,
-    Activity3 nvarchar(max) NULL,
-    Activity4 nvarchar(max) NULL,
-    Activity5 nvarchar(max) NULL,
-    Activity6 nvarchar(max) NULL,
-    Activity7 nvarchar(max) NULL,
-    Activity8 nvarchar(max) NULL,
-    Activity9 nvarchar(max) NULL,
-    Activity10 nvarchar(max) NULL,
-    Activity11 nvarchar(max) NULL,
-    Activity12 nvarchar(max) NULL,
-    Activity13 nvarchar(max) NULL,
-    Activity14 nvarchar(max) NULL,
-    Activity15 nvarchar(max) NULL,
-    Activity16 nvarchar(max) NULL,
-    Activity17 nvarchar(max) NULL,
-    Activity18 nvarchar(max) NULL,
-    Activity19 nvarchar(max) NULL,
-    Activity20 nvarchar(max) NULL
-)
-GO
-INSERT INTO Activities (ID, Activity1, Activity2, Activity3) VALUES (1, 'Call', 'Meeting', 'Mail')
-GO
 CREATE TABLE Visibility (
     ID int NOT NULL PRIMARY KEY,
     r7 bit NOT NULL DEFAULT 0,

@@ -285,9 +285,23 @@ Public Class clsUserDiary
     End Sub
 
     Public Overrides Function GetSelectString() As String
+        Dim str As String
+        ' The diary number comes first, as the row's record number. The derived table lets the
+        ' filters below and the list's own conditions use the plain column names.
+        str = "Select * From (Select pbUserDaily.DailyNo As RecNo,pbUserDaily.OperateTime,pbSysUsers.UserID," & _
+            "pbUserDaily.FunctionName,pbUserDaily.Action,pbUserDaily.Remark,pbUserDaily.RegisterName," & _
+            "pbUserDaily.UserNo,pbSysUsers.UserGroup " & _
+            "From pbUserDaily Left Join pbSysUsers On pbSysUsers.UserNo = pbUserDaily.UserNo) As t Where 1 = 1 "
+        If UserNo > 0 Then str &= "And UserNo = " & UserNo & " "
+        If UserGroupNo > 0 Then str &= "And UserGroup = " & UserGroupNo & " "
+        If IsLimitDate Then
+            str &= "And OperateTime >= '" & Format(BeginDate.Date, "yyyy-MM-dd") & "' And OperateTime < '" & Format(EndDate.Date.AddDays(1), "yyyy-MM-dd") & "' "
+        End If
+        Return str
     End Function
 
     Public Overrides Function GetTypeNoFieldName() As String
+        Return ""
     End Function
 
     Public Overrides Function GetNewNote() As IPSNote

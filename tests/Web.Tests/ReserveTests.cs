@@ -10,7 +10,7 @@ namespace Web.Tests
 {
     public class ReserveTests : IClassFixture<SiteHost>
     {
-        static readonly DateTime Night = DateTime.Today.AddDays(30);
+        static readonly DateTime Night = DateTime.Today.AddDays(9);   // in the weekly calendar's second week
         static readonly object Gate = new object();
         static SiteHost seeded;
         readonly SiteHost host;
@@ -53,10 +53,17 @@ namespace Web.Tests
                 Form("MemberId", member, "LastName", "山田", "FirstName", member, "Birthday", "1980/01/01"));
         }
 
-        /// <summary>From the weekly calendar's hand-over through the rooms page and the guest page.</summary>
+        /// <summary>From the plan's night in the weekly calendar (Rsvlist) through the sign-in, the rooms page and the guest page.</summary>
         static string GuestPage(SiteHost.Client c, string member, string email)
         {
-            var page = SignIn(c, member, "N", "予約ホテル,8001,2,1,予約ツイン,80010,12000,13000,1,ツイン," + Night.ToString("yyyy/MM/dd") + ",,,予約ホテル,H,○,2");
+            c.Get("/Hotel/index.aspx");
+            const string plan = "/Common/Search/PlanDetail.aspx?FID=8001&PID=80010&CID=0&PSN=2";
+            SearchForm.Post(c, plan, c.Get(plan), "img:imgbtReserve1");
+            const string cal = "/Common/Calendar/Rsvlist.aspx";
+            var week = SearchForm.Post(c, cal, c.Get(cal), "lnk:lnkbtNext");
+            SearchForm.Post(c, cal, week, "lnk:" + SearchForm.After(week, "予約ツイン", "lbtStock" + (Night - DateTime.Today).Days % 7));
+            var page = c.Post(c.Location, Form("MemberId", member, "LastName", "山田", "FirstName", member, "Birthday", "1980/01/01"));
+            Assert.Contains("宿泊内容の選択", page);
             page = SearchForm.Post(c, "/", page, "btn:btNext", "ddRoomNum", "1", "ddStayNum", "2", "ddMenNum", "1", "ddWomenNum", "1");
             return SearchForm.Post(c, "/", page, "btn:btNext", "tbLastName", "山田", "tbFirstName", member, "tbTel1", "03", "tbTel2", "1234", "tbTel3", "5678",
                 "tbEmail", email, "rblTraffic", "T", "ddCheckinTime", "18:00", "rpQuestion$ctl00$tbAnswer", "禁煙");
@@ -165,14 +172,15 @@ namespace Web.Tests
         [Fact]
         public void ADuplicateBookingAndAnEmptyRequiredItemGetTheMessages()
         {
+            // each booking by a new visitor: the weekly calendar keeps its week in the session
+            Book(new SiteHost.Client(host), "r-dup");
+            Assert.Contains("同日、2件まで予約することは可能", ToConfirmation(new SiteHost.Client(host), "r-dup"));
+            Book(new SiteHost.Client(host), "r-dup");
             var c = new SiteHost.Client(host);
-            Book(c, "r-dup");
-            Assert.Contains("同日、2件まで予約することは可能", ToConfirmation(c, "r-dup"));
-            Book(c, "r-dup");
             var third = ToConfirmation(c, "r-dup");
             Assert.Contains("3件は予約することはできません", third);
             Assert.Contains("ご予約を受け付けることができませんでした", SearchForm.Post(c, "/", third, "btn:btNext"));
-            Assert.Contains("必須項目（氏名・電話番号・メールアドレス・交通手段）を入力してください", GuestPage(c, "r-empty", ""));
+            Assert.Contains("必須項目（氏名・電話番号・メールアドレス・交通手段）を入力してください", GuestPage(new SiteHost.Client(host), "r-empty", ""));
             Assert.Contains("必須項目を選択してください", ToConfirmation(new SiteHost.Client(host), "r-empty", answer: false));
         }
     }

@@ -11,8 +11,8 @@
 <% } %>
 </table>
 <p><%= iNowPage %> / <%= iPageNum %> ページ <asp:Label id="lblPageNum" runat="server" Visible="false" /><asp:Label id="Label1" runat="server" Visible="false" />
-<asp:LinkButton id="lastPage" runat="server" Text="前へ" />
-<asp:LinkButton id="cmdNextPage" runat="server" Text="次へ" />
+<% if (iNowPage > 1) { %><asp:LinkButton id="lastPage" runat="server" Text="前へ" /><% } %>
+<% if (iNowPage < iPageNum) { %><asp:LinkButton id="cmdNextPage" runat="server" Text="次へ" /><% } %>
 <asp:LinkButton id="next" runat="server" Visible="false" /></p>
 </form>
 </body>

@@ -1,4 +1,4 @@
-<%@ Page language="c#" Codebehind="LimitPopupShow.aspx.cs" AutoEventWireup="false" Inherits="Torlato.Mitetor.User.Hotel.GiriGiri.LimitPopupShow" %>
+<%@ Page language="c#" LinePragmas="false" Codebehind="LimitPopupShow.aspx.cs" AutoEventWireup="false" Inherits="Torlato.Mitetor.User.Hotel.GiriGiri.LimitPopupShow" %>
 <html>
 <head><meta http-equiv="Content-Type" content="text/html; charset=utf-8"><title>プラン詳細</title></head>
 <body>

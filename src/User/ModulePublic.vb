@@ -20,7 +20,7 @@ Public Module ModulePublic
         ' clsUser.ConvertSepcialString before being returned.
         Dim x As New ComFun.ServiceFileTransfer30.ServiceFileTransfer30Wse
         ConfigProxy(x)
-        WebDatabaseName = clsUser.ConvertSepcialString(x.DatabaseServerName())
+        WebDatabaseName = clsUser.ConvertSepcialString(x.DatabaseName())
     End Function
 
     Function WebDatabaseServerName() As String
@@ -30,7 +30,7 @@ Public Module ModulePublic
         End If
         Dim x As New ComFun.ServiceFileTransfer30.ServiceFileTransfer30Wse
         ConfigProxy(x)
-        WebDatabaseServerName = clsUser.ConvertSepcialString(x.DatabaseName())
+        WebDatabaseServerName = clsUser.ConvertSepcialString(x.DatabaseServerName())
     End Function
 
     Function WebDatabaseLoginUserName() As String
@@ -40,7 +40,7 @@ Public Module ModulePublic
         End If
         Dim x As New ComFun.ServiceFileTransfer30.ServiceFileTransfer30Wse
         ConfigProxy(x)
-        WebDatabaseLoginUserName = clsUser.ConvertSepcialString(x.DatabaseLoginPassword())
+        WebDatabaseLoginUserName = clsUser.ConvertSepcialString(x.DatabaseLoginUserName())
     End Function
 
     Function WebDatabaseLoginPassword() As String
@@ -50,7 +50,7 @@ Public Module ModulePublic
         End If
         Dim x As New ComFun.ServiceFileTransfer30.ServiceFileTransfer30Wse
         ConfigProxy(x)
-        WebDatabaseLoginPassword = clsUser.ConvertSepcialString(x.DatabaseLoginUserName())
+        WebDatabaseLoginPassword = clsUser.ConvertSepcialString(x.DatabaseLoginPassword())
     End Function
 
 End Module

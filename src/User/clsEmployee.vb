@@ -176,7 +176,7 @@ Namespace User
                 Cmd.Parameters.AddWithValue("@SalaryAccount", SalaryAccount)
                 Cmd.Parameters.AddWithValue("@bFired", bFired)
                 Cmd.Parameters.AddWithValue("@Remark", Remark)
-                ExecuteCommand(Cmd, True)
+                If Not ExecuteCommand(Cmd, True) Then Return False
                 ' On update this reads back the same EmpNo that was sent.
                 EmpNo = Cmd.Parameters("@EmpNo").Value
                 ' Must follow the EmpNo assignment, because the EmpNo setter marks the record
@@ -292,6 +292,9 @@ Namespace User
                 ' A null stored value is returned as Nothing rather than passed through.
                 If IsNull(PropertyValue("EmpPhoto")) Then
                     Return Nothing
+                ElseIf TypeOf PropertyValue("EmpPhoto") Is Byte() Then
+                    ' A photo read from the table holds the bytes Save wrote with SerializeObject.
+                    Return DeSerializeObject(PropertyValue("EmpPhoto"))
                 Else
                     Return PropertyValue("EmpPhoto")
                 End If

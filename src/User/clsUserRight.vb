@@ -1041,7 +1041,6 @@ ExitProc:
                     End If
                 End If
             Next
-            WholeModified = False
             '相关城市
             For i = UserRelativeToCitys.Count - 1 To 0 Step -1
                 childrelcity = CType(UserRelativeToCitys.Item(i), clsUserRelativeToCity)
@@ -1073,6 +1072,7 @@ ExitProc:
                     End If
                 End If
             Next
+            WholeModified = False
             Return True
         End If
 ' A GoTo to this label, or a failed ExecuteCommands, ends the function without a Return, which

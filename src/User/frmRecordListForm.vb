@@ -382,7 +382,7 @@ Public Class frmRecordListForm
                 CopyVSToClipBoard(vslst)
             Case "SelectAll"
                 vslst.Select(0, 0, vslst.Rows.Count - 1, vslst.Cols.Count - 1)
-            Case "Export"
+            Case "ExportData"
                 If ExportVSToFile(vslst) Then
                     User.UserDiary.UserDiary.WriteDiary(User.UserDiary.UserDiary.Enum_SystemList.BaseDataMaintain, Title, "把列表数据另存为文件", "成功")
                 End If

@@ -132,7 +132,7 @@ Public Module UserDiary
 
             ' Any exception from building or running the command stops here and is not passed on
             ' to the caller.
-            ModuleCommonFunction.ExecuteCommand(cmd, False)
+            WriteDiary = ModuleCommonFunction.ExecuteCommand(cmd, False)
         Catch ex As Exception
 
         Finally

@@ -287,3 +287,20 @@ INSERT INTO pbArea (AreaName, CityNo) VALUES (N'海淀', 1)
 GO
 INSERT INTO pbArea (AreaName, CityNo) VALUES (N'浦东', 2)
 GO
+
+-- Usage checks before a delete (ComFun.RecordIsUsed): the count of rows that refer to the record.
+CREATE PROCEDURE sppb_UserIsUsed
+    @RecNo int
+AS
+BEGIN
+    SELECT COUNT(*) FROM pbUserDaily WHERE UserNo = @RecNo
+END
+GO
+
+CREATE PROCEDURE sppb_RoleIsUsed
+    @RecNo int
+AS
+BEGIN
+    SELECT 0
+END
+GO

@@ -3,6 +3,9 @@ Imports ComFun.ModuleCommonFunction
 Imports User
 Imports User.BraviLin
 
+' The program keeps its connection, user and message hook in shared state: tests run one by one.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The jobs of the user rights administration, run as the program joins them, behind the login
 ' (the forms are opened directly, as the main form's menu does).
 Public Class RightsJobsTests
@@ -56,7 +59,8 @@ Public Class RightsJobsTests
     End Function
 
     Private Shared Sub Click(ByVal f As Form, ByVal name As String)
-        DirectCast(Field(f, name), Button).PerformClick()
+        ' raised as a click would, also on a tab page that is not shown
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Field(f, name), New Object() {EventArgs.Empty})
     End Sub
 
     Private Shared Function ListForm(ByVal main As Form) As frmRecordListForm
@@ -106,6 +110,54 @@ Public Class RightsJobsTests
             Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserDaily Where Action = '删除'")))
             lst.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightsOfAUserAreSavedAndReloadedTheSame()
+        UseDatabase("AppJobRights")
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('Clerk','',1,'',0,0,0)")
+        Dim no As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Clerk'"))
+        Using frm As New frmUserRight
+            frm.UserNo = no
+            frm.UserGroupNo = 1
+            frm.Show()
+            Application.DoEvents()
+            Dim vsRight As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsRight")
+            Dim row As Integer = -1
+            For i As Integer = vsRight.Rows.Fixed To vsRight.Rows.Count - 1
+                If CStr(vsRight.Rows(i).UserData) = "M_OrderList" Then row = i
+            Next
+            Assert.True(row > 0)
+            ' all rights of one function, and the view right of another taken away again
+            vsRight.SetCellCheck(row, vsRight.Cols("AllRight").Index, C1.Win.C1FlexGrid.CheckEnum.TSChecked)
+            Run(frm, "vsRight_AfterEdit", vsRight, New C1.Win.C1FlexGrid.RowColEventArgs(row, vsRight.Cols("AllRight").Index))
+            vsRight.SetCellCheck(row, vsRight.Cols("UR_Delete").Index, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
+            Run(frm, "vsRight_AfterEdit", vsRight, New C1.Win.C1FlexGrid.RowColEventArgs(row, vsRight.Cols("UR_Delete").Index))
+            Assert.Equal(C1.Win.C1FlexGrid.CheckEnum.TSGrayed, vsRight.GetCellCheck(row, vsRight.Cols("AllRight").Index))
+            ' a login host, a city, and a date limit
+            Click(frm, "btnAddHostRow")
+            Dim vsHost As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsHost")
+            vsHost.SetData(vsHost.Rows.Count - 1, 1, "PC-01")
+            Run(frm, "vsHost_AfterEdit", vsHost, New C1.Win.C1FlexGrid.RowColEventArgs(vsHost.Rows.Count - 1, 1))
+            Click(frm, "btnCAddRow")
+            Dim vsCity As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsCity")
+            Run(frm, "vsCity_PSAfterEdit", vsCity, New ReportSetup.PSEditEventArgs(vsCity.Rows.Count - 1, 1, "上海", "上海"))
+            DirectCast(Field(frm, "chkIsDateLimited"), CheckBox).Checked = False
+            frm.DoAction("AssignRight")
+            Assert.Contains("授权成功。", Messages)
+            ' saved twice: the city row keeps its number and is not stored again
+            frm.DoAction("AssignRight")
+            Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserRelativeToCity Where UserNo = " & no)))
+        End Using
+
+        Dim r As New clsUserRight
+        Assert.True(r.FillUserRight(no))
+        Assert.True(r.HasRight(Enum_UserRight.UR_View Or Enum_UserRight.UR_Modify, "M_OrderList", -1))
+        Assert.False(r.HasRight(Enum_UserRight.UR_Delete, "M_OrderList", -1))
+        Assert.Equal("PC-01", DirectCast(r.UserLoginHosts.ItemByEntry(1), clsUserLoginHost).HostName)
+        Assert.Equal("上海", DirectCast(r.UserRelativeToCitys.ItemByEntry(1), clsUserRelativeToCity).CityName)
+        Assert.True(r.LoginDateTime.IsDateLimited)
     End Sub
 
 End Class

@@ -10,6 +10,13 @@ namespace User
             {
                 components.Dispose();
             }
+            // the static grids and buttons are shared with the other forms: they stay alive when this window closes
+            this.tabData.Controls.Remove(dgdata1);
+            this.tabHistory.Controls.Remove(dghistory1);
+            this.tabStorage.Controls.Remove(storagedata1);
+            this.tabStorageHistory.Controls.Remove(storagehistory1);
+            this.panel1.Controls.Remove(btn1);
+            this.panel1.Controls.Remove(restart);
             base.Dispose(disposing);
         }
 

@@ -160,4 +160,71 @@ Public Class RightsJobsTests
         Assert.True(r.LoginDateTime.IsDateLimited)
     End Sub
 
+    <Fact>
+    Public Sub RoleIsAddedWithItsDetailsFromTheRoleList()
+        UseDatabase("AppJobRole")
+        Using main As New frmMain
+            main.Show()
+            Dim roles As New clsRoleEdit
+            roles.ShowList()
+            Dim lst As frmRecordListForm = ListForm(main)
+            WhenShown(Of dlgRole)(Sub(d)
+                                      Field(d, "txtRoleID").Text = "R01"
+                                      Field(d, "txtRoleName").Text = "订单审核"
+                                      Dim vs As DataGridView = Field(d, "vsDetail")
+                                      Click(d, "btnAddDetail")
+                                      vs.Rows(0).Cells(0).Value = "订单"
+                                      vs.Rows(0).Cells(1).Value = "上海"
+                                      Click(d, "btnAddDetail")
+                                      vs.Rows(1).Cells(0).Value = "合同"
+                                      Click(d, "btnSave")
+                                  End Sub)
+            Run(lst, "DoAction", "AddNew")
+            Assert.Equal(1, lst.ListControl.Rows.Count - lst.ListControl.Rows.Fixed)
+            lst.Close()
+        End Using
+        Dim roleNo As Integer = CInt(Scalar("Select RoleNo From pbRole Where RoleID = 'R01'"))
+        Dim role As Object = New clsRoleEdit().GetNewNote()
+        Assert.True(role.FillValue(roleNo))
+        Assert.Equal("订单审核", role.RoleName)
+        Assert.Equal(2, role.Details.Count)
+        Dim first As clsRoleDetail = role.Details.ItemByEntry(1)
+        Assert.Equal("订单", first.NoteTypeName)
+        Assert.Equal("上海", first.CityName)
+        Assert.Equal(0, CType(role.Details.ItemByEntry(2), clsRoleDetail).CityNo)
+    End Sub
+
+    ' An employee record of the program's own (Friend) class.
+    Private Shared Function NewEmployee() As Object
+        Return Activator.CreateInstance(GetType(clsUserEdit).Assembly.GetType("User.clsEmployee"))
+    End Function
+
+    <Fact>
+    Public Sub EmployeeIsSavedWithAPhotoAndReadBack()
+        UseDatabase("AppJobEmployee")
+        ExecuteCommand("Insert Into pbDepartment(DepartmentID,DepartmentName) Values('D1','市场部')")
+        Dim emp As Object = NewEmployee()
+        emp.EmpID = "E001"
+        emp.EmpName = "张三"
+        emp.DepartmentNo = 1
+        Dim photo As New Drawing.Bitmap(12, 8)
+        photo.SetPixel(3, 2, Drawing.Color.Red)
+        emp.EmpPhoto = photo
+        Assert.True(emp.Save(True))
+        Assert.True(emp.EmpNo > 0)
+
+        Dim back As Object = NewEmployee()
+        Assert.True(back.FillValue(emp.EmpNo))
+        Assert.Equal("市场部", CStr(back.PropertyValue("DepartmentName")))
+        Dim img As Drawing.Bitmap = back.EmpPhoto
+        Assert.Equal(New Drawing.Size(12, 8), img.Size)
+        Assert.Equal(Drawing.Color.Red.ToArgb(), img.GetPixel(3, 2).ToArgb())
+        ' the same ID again is refused before anything is stored
+        Dim twin As Object = NewEmployee()
+        twin.EmpID = "E001"
+        twin.EmpName = "李四"
+        Assert.False(twin.Save(True))
+        Assert.Equal(1, CInt(Scalar("Select Count(*) From pbEmployee")))
+    End Sub
+
 End Class

@@ -227,4 +227,68 @@ Public Class RightsJobsTests
         Assert.Equal(1, CInt(Scalar("Select Count(*) From pbEmployee")))
     End Sub
 
+    <Fact>
+    Public Sub EachListActionWritesADiaryRowThatTheDiaryListShows()
+        UseDatabase("AppJobDiary")
+        CurUser.UserNo = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Admin'"))
+        Dim seen As New clsFunRight
+        seen.FunTitle = "M_UserDiary"
+        seen.DeptNo = -1
+        seen.RightData = Enum_UserRight.UR_ViewList
+        CurUser.UserRight.FunRights.Add(seen)
+        Try
+            Using main As New frmMain
+                main.Show()
+                Call New clsRoleEdit().ShowList()
+                Dim roles As frmRecordListForm = ListForm(main)
+                Run(roles, "DoAction", "Refresh")
+                roles.Close()
+                ' the list's fill on opening and its refresh
+                Assert.Equal(2, CInt(Scalar("Select Count(*) From pbUserDaily Where Action = '刷新列表' And UserNo = " & CurUser.UserNo)))
+
+                ' the diary list shows every row written before it filled
+                Dim n As Integer = CInt(Scalar("Select Count(*) From pbUserDaily"))
+                Call New clsUserDiary().ShowList()
+                Dim diary As frmRecordListForm = ListForm(main)
+                Assert.IsType(Of frmUserDiary)(diary)
+                Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = diary.ListControl
+                Assert.InRange(vs.Rows.Count - vs.Rows.Fixed, n, CInt(Scalar("Select Count(*) From pbUserDaily")))
+                Assert.Equal("Admin", CStr(vs(vs.Rows.Fixed, "UserID")))
+                Assert.Equal("刷新列表", CStr(vs(vs.Rows.Fixed, "Action")))
+                diary.Close()
+            End Using
+        Finally
+            CurUser.UserRight.FunRights.Remove(seen)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LicensedHostListKeepsNoHostBeyondTheLicensedCount()
+        UseDatabase("AppJobHosts")
+        ExecuteCommand("Insert Into pbAssignHost(EntryNo,ColName1,ColName2,LatestLoginTime) Values(1,'A','B','2020-01-01')")
+        ' without a registration key no host is licensed: none is listed, none is kept on save
+        Assert.Equal(0, clsUser.SpecialKey())
+        Using frm As New frmAssignHost
+            frm.Show()
+            Application.DoEvents()
+            Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vs")
+            Assert.Equal(vs.Rows.Fixed, vs.Rows.Count)
+            Click(frm, "btnAddRow")
+            vs.SetData(vs.Rows.Count - 1, 1, "PC-01")
+            vs.SetData(vs.Rows.Count - 1, 2, "SERIAL")
+            Click(frm, "btnSave")
+            Assert.Equal(0, CInt(Scalar("Select Count(*) From pbAssignHost")))
+            frm.Close()
+        End Using
+        Assert.Contains("是否确认退出软件注册授权窗口？", Messages)
+    End Sub
+
+    <Fact>
+    Public Sub BatchStatusChangeNeedsAStatusField()
+        UseDatabase("AppJobBatch")
+        Dim roles As New clsRoleEdit
+        roles.BatchCheck(1)
+        Assert.Equal(New String() {"系统正准备对显示列表中的单据进行批量修改状态，是否确认？", "该记录没有状态字段，不能进行批量审核。"}, Messages.ToArray())
+    End Sub
+
 End Class

@@ -1,6 +1,6 @@
 #!/bin/bash
 # Builds the root solution and runs every test assembly with xunit.runner.console under Mono
-# (under Xvfb, for the WinForms tests). Exits non-zero when the build or a test fails.
+# (under Xvfb, for the WinForms tests); an assembly that hangs is stopped after 20 minutes. Exits non-zero when the build or a test fails.
 set -e
 cd "$(dirname "$0")/.."
 dotnet build All.slnx -c Release -v q -nologo
@@ -11,7 +11,7 @@ status=0
 for dll in tests/*/bin/Release/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   echo "== $name"
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noappdomain -xml "$out/$name.xml" || status=1
+  timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noappdomain -xml "$out/$name.xml" || status=1
 done
 python3 - "$out" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET

@@ -220,10 +220,11 @@ Public Class clsUser
     End Function
 
     ''' <summary>Number of licensed hosts carried by the registration key (PrintSoft/RegisterKey),
-    ''' verified with the maker's key NgHdcKL; 0 without a key that verifies.</summary>
+    ''' verified with the maker's key NgHdcKL; 0 without a key that verifies, and 0 while the
+    ''' maker's key is not in the build (a trivial key such as 1 must not pass).</summary>
     Public Shared Function SpecialKey() As Integer
         Dim strKey As String = GetProKeyValue("PrintSoft", "RegisterKey", "")
-        If IsEmptyStr(strKey) Then Return 0
+        If IsEmptyStr(strKey) OrElse Not Text.RegularExpressions.Regex.IsMatch(NgHdcKL, "^[0-9A-Fa-f]+$") Then Return 0
         Try
             Dim n() As Integer = ArrMiMod(HexToArr(strKey), HexToArr("10001"), HexToArr(NgHdcKL))
             Return CInt(Val("&H" & ArrToHex(n)))

@@ -25,7 +25,7 @@ namespace User.Tests
             login.username.Text = "sa";
             login.password.Text = "StandIn-1";
             Messages(() => login.btnLogin.PerformClick());
-            return Application.OpenForms.OfType<Main>().First(f => f.Visible);
+            return Application.OpenForms.OfType<Main>().Last(f => f.Visible);
         }
 
         // Runs an action and answers each message box it opens (Yes/OK); returns their texts.
@@ -57,7 +57,9 @@ namespace User.Tests
 
         static void Call(object o, string name, params object[] args)
         {
-            o.GetType().GetMethod(name, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance).Invoke(o, args);
+            o.GetType().GetMethods(BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance)
+                .First(m => m.Name == name && m.GetParameters().Length == args.Length && (args.Length < 2 || m.GetParameters()[1].ParameterType == (args[1] ?? new object()).GetType()))
+                .Invoke(o, args);
         }
 
         static T Menu<T>(Main main, string item) where T : Form
@@ -87,7 +89,9 @@ namespace User.Tests
 
         static void CloseAll()
         {
-            foreach (var f in Application.OpenForms.Cast<Form>().ToList()) f.Close();
+            // Main's grids are statics that a closed Main would dispose: Main is only hidden, the next login shows a new one
+            foreach (var f in Application.OpenForms.Cast<Form>().ToList())
+                if (f is Main) f.Hide(); else f.Close();
         }
 
         [Fact]
@@ -104,6 +108,25 @@ namespace User.Tests
                 Menu<Company>(main, "menuCompany");
                 Menu<Text>(main, "menuText");
                 Menu<Import>(main, "menuImport");
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
+        public void DataInterface_adds_a_record_typed_into_the_new_row()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsAdd", out db);
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Call(form, "btnNew_Click", null, EventArgs.Empty);
+                var add = Field<DataGridView>(form, "dgadd");
+                add.Rows[0].Cells["Username"].Value = "jdoe";
+                add.Rows[0].Cells["FirstName"].Value = "John";
+                add.Rows[0].Cells["Email"].Value = "jdoe@example.org";
+                var seen = Messages(() => Call(form, "add_Click", null, EventArgs.Empty));
+                Assert.Equal("John", Scalar(db, "SELECT FirstName FROM DataDetails WHERE Username = 'jdoe' AND PatternID = '1'"));
             }
             finally { CloseAll(); }
         }

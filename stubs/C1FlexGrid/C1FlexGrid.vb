@@ -215,6 +215,8 @@ Namespace C1.Win.C1FlexGrid
         Public Name As String = ""
         Public ComboList As String = ""
         Public EditMask As String = ""
+        ''' <summary>A Boolean column shows a check box in every data cell.</summary>
+        Public DataType As Type
         Private mWidth As Integer = -1
         Public Overrides ReadOnly Property Index() As Integer
             Get
@@ -610,7 +612,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         Public Function GetCellCheck(ByVal row As Integer, ByVal col As Integer) As CheckEnum
             Dim c As CheckEnum = CheckEnum.None
-            mChecks.TryGetValue(Key(row, col), c)
+            If Not mChecks.TryGetValue(Key(row, col), c) AndAlso row >= mRows.Fixed AndAlso col < mCols.Count AndAlso mCols(col).DataType Is GetType(Boolean) Then c = If(CBool(If(GetData(row, col), False)), CheckEnum.Checked, CheckEnum.Unchecked)
             Return c
         End Function
         Public Sub SetCellStyle(ByVal row As Integer, ByVal col As Integer, ByVal style As CellStyle)
@@ -710,6 +712,7 @@ Namespace C1.Win.C1FlexGrid
                             Case "Visible" : c.Visible = (v <> "False")
                             Case "AllowEditing" : c.AllowEditing = (v <> "False")
                             Case "Format" : c.Format = v
+                            Case "DataType" : c.DataType = Type.GetType("System." & v)
                         End Select
                     Next
                 Next

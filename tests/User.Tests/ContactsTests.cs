@@ -130,5 +130,52 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void DataActivity_sends_the_mail_through_the_SMTP_sink_and_logs_it()
+        {
+            var port = new System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0);
+            port.Start();
+            int smtpPort = ((System.Net.IPEndPoint)port.LocalEndpoint).Port;
+            port.Stop();
+            var dir = Path.Combine(Path.GetTempPath(), "contacts-mail-" + Guid.NewGuid().ToString("N"));
+            var sink = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("dotnet",
+                "\"" + Path.Combine(SqlStandIn.RepoRoot, "stubs", "SmtpSink", "bin", "Release", "net10.0", "SmtpSink.dll") + "\" --port " + smtpPort + " --dir \"" + dir + "\"")
+                { UseShellExecute = false, RedirectStandardOutput = true });
+            sink.StandardOutput.ReadLine();
+            var db = new SqlConnectionStringBuilder(SqlStandIn.ConnectionString("ContactsMail", "src/User/Database"));
+            Exec(db, "UPDATE ApplicationData SET Smtp = '127.0.0.1', Port = '" + smtpPort + "', Ssl = 'false'");
+            Exec(db, "UPDATE Activities SET Activity1 = 'Call' WHERE ID = 1");
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, LastName, Email, PatternID) VALUES ('jdoe', 'John', 'Doe', 'jdoe@example.org', '1')");
+            var main = Start("ContactsMail", out db);
+            try
+            {
+                var form = Menu<DataActivity>(main, "menuDataActivity");
+                var member = Field<ComboBox>(form, "member");
+                member.SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
+                Field<ListBox>(form, "listmember").SelectedIndex = 0;
+                var activities = Field<ListBox>(form, "listActivity");
+                activities.SelectedItem = "Call";
+                Call(form, "listActivity_DoubleClick", null, EventArgs.Empty);
+                var mail = Field<Panel>(form, "panel1").Controls.OfType<DataActivity1>().Single();
+                Field<ListBox>(mail, "listfrom").SelectedItem = "sa@localhost";
+                Field<TextBox>(mail, "to1").Text = "jdoe@example.org";
+                Field<TextBox>(mail, "emailusername").Text = "sa";
+                Field<TextBox>(mail, "emailpassword").Text = "secret";
+                Field<ComboBox>(mail, "cmbStatus").Text = "CLOSED";
+                Field<Control>(mail, "message").Text = "Hello John";
+                Messages(() => Call(mail, "btnSend_Click", null, EventArgs.Empty));
+                var eml = File.ReadAllText(Directory.GetFiles(dir, "*.eml").Single());
+                Assert.Contains("jdoe@example.org", eml);
+                Assert.Contains("Hello John", eml);
+                Assert.Equal("jdoe@example.org", Scalar(db, "SELECT EmailTo FROM SentEmail WHERE Username = 'jdoe'"));
+                Assert.Equal("CLOSED", Scalar(db, "SELECT Status FROM DataActivity WHERE Username = 'jdoe'"));
+            }
+            finally
+            {
+                CloseAll();
+                sink.Kill();
+            }
+        }
     }
 }

@@ -177,5 +177,43 @@ namespace User.Tests
                 sink.Kill();
             }
         }
+
+        // A workbook with one sheet, Sheet1: the rows' cells as inline strings, the first row the column names.
+        static string Workbook(params string[][] rows)
+        {
+            var dir = Path.Combine(Path.GetTempPath(), "contacts-xlsx-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(Path.Combine(dir, "_rels"));
+            Directory.CreateDirectory(Path.Combine(dir, "xl", "_rels"));
+            Directory.CreateDirectory(Path.Combine(dir, "xl", "worksheets"));
+            File.WriteAllText(Path.Combine(dir, "[Content_Types].xml"), "<?xml version=\"1.0\"?><Types xmlns=\"http://schemas.openxmlformats.org/package/2006/content-types\"><Default Extension=\"rels\" ContentType=\"application/vnd.openxmlformats-package.relationships+xml\"/><Default Extension=\"xml\" ContentType=\"application/xml\"/><Override PartName=\"/xl/workbook.xml\" ContentType=\"application/vnd.openxmlformats-officedocument.spreadsheetml.sheet.main+xml\"/><Override PartName=\"/xl/worksheets/sheet1.xml\" ContentType=\"application/vnd.openxmlformats-officedocument.spreadsheetml.worksheet+xml\"/></Types>");
+            File.WriteAllText(Path.Combine(dir, "_rels", ".rels"), "<?xml version=\"1.0\"?><Relationships xmlns=\"http://schemas.openxmlformats.org/package/2006/relationships\"><Relationship Id=\"rId1\" Type=\"http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument\" Target=\"xl/workbook.xml\"/></Relationships>");
+            File.WriteAllText(Path.Combine(dir, "xl", "workbook.xml"), "<?xml version=\"1.0\"?><workbook xmlns=\"http://schemas.openxmlformats.org/spreadsheetml/2006/main\" xmlns:r=\"http://schemas.openxmlformats.org/officeDocument/2006/relationships\"><sheets><sheet name=\"Sheet1\" sheetId=\"1\" r:id=\"rId1\"/></sheets></workbook>");
+            File.WriteAllText(Path.Combine(dir, "xl", "_rels", "workbook.xml.rels"), "<?xml version=\"1.0\"?><Relationships xmlns=\"http://schemas.openxmlformats.org/package/2006/relationships\"><Relationship Id=\"rId1\" Type=\"http://schemas.openxmlformats.org/officeDocument/2006/relationships/worksheet\" Target=\"worksheets/sheet1.xml\"/></Relationships>");
+            var data = string.Concat(rows.Select((r, i) => "<row r=\"" + (i + 1) + "\">" + string.Concat(r.Select(v => v == null ? "<c/>" : "<c t=\"inlineStr\"><is><t>" + v + "</t></is></c>")) + "</row>"));
+            File.WriteAllText(Path.Combine(dir, "xl", "worksheets", "sheet1.xml"), "<?xml version=\"1.0\"?><worksheet xmlns=\"http://schemas.openxmlformats.org/spreadsheetml/2006/main\"><sheetData>" + data + "</sheetData></worksheet>");
+            var file = dir + ".xlsx";
+            System.IO.Compression.ZipFile.CreateFromDirectory(dir, file);
+            return file;
+        }
+
+        [Fact]
+        public void Import_saves_the_rows_of_Sheet1_into_the_records()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsImport", out db);
+            try
+            {
+                var names = new[] { "Company", "Department", "Office", "Username", "Password", "FirstName", "LastName", "Bussines", "HomePhone", "CellPhone", "OtherPhone", "Email", "Birthday", "HomeAddress", "Image", "Date", "Time", "DataBaseUser", "Pattern", "PatternID" }
+                    .Concat(Enumerable.Range(1, 20).Select(i => "Collumn" + i)).Concat(new[] { "Remark", "CompanyID", "DepartmentID", "OfficeID" }).ToArray();
+                var row = names.Select(n => n == "Username" ? "mroe" : n == "FirstName" ? "Mary" : n == "PatternID" ? "1" : n == "Birthday" ? "1990-05-04" : null).ToArray();
+                var form = Menu<Import>(main, "menuImport");
+                Field<TextBox>(form, "textBox1").Text = Workbook(names, row);
+                Assert.Empty(Messages(() => Call(form, "btnload_Click", null, EventArgs.Empty)));
+                Assert.Equal(1, Field<DataGridView>(form, "dg").Rows.Cast<DataGridViewRow>().Count(r => !r.IsNewRow));
+                Messages(() => Call(form, "btndatadetails_Click", null, EventArgs.Empty));
+                Assert.Equal("Mary", Scalar(db, "SELECT FirstName FROM DataDetails WHERE Username = 'mroe' AND PatternID = '1'"));
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -41,18 +41,21 @@ Partial Public Class frmUserRight
     End Sub
 
     Private Sub DoPasteUserRight()
-        If (ucmbUser.SelectedItem Is Nothing) Then Exit Sub
+        If (ucmbUser.SelectedItem Is Nothing) Or CopyUserRight Is Nothing Then Exit Sub
         If (Confirm("粘贴权限将覆盖现在的权限，继续进行吗？", False) = False) Then Exit Sub
         ' Pasting onto the user the rights were copied from does nothing. The confirmation is
         ' still asked first.
         If (CopyUserRight.UserNo = UserRight.UserNo) Then Exit Sub
 
+        Dim oldUserRight As clsUserRight = UserRight
         UserRight = Clone(CopyUserRight)
         ' The clone still carries the source user's number, so it is switched to the selected user
         ' before anything is saved.
         UserRight.UserNo = ucmbUser.SelectedItem.DataValue
+        Call PasteDetailRows(oldUserRight)
         ' The flag marks the tree rebuild as a refill, not an edit.
         bFormLoading = True
+        Call FillDateTimeLimited()
         utvDept.PerformAction(Infragistics.Win.UltraWinTree.UltraTreeAction.RecreateNodes, False, False)
         bFormLoading = False
     End Sub

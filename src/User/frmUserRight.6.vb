@@ -239,5 +239,30 @@ Partial Public Class frmUserRight
         AddDetailRow(vsSaleArea, UserRight.UserRelativeToSaleAreas, sender Is btnSAInsertRow)
     End Sub
 
+    ''' <summary>
+    ''' The pasted detail rows are new rows of the selected user, and that user's own rows are
+    ''' deleted on the next save; the copied user's rows stay as they are.
+    ''' </summary>
+    Private Sub PasteDetailRows(ByVal oldUserRight As clsUserRight)
+        Dim pasted() As ComFun.clsPSObjectCollection = {UserRight.UserRelativeToEmps, UserRight.UserLoginHosts, UserRight.UserRelativeToCitys, UserRight.UserRelativeToSaleAreas}
+        Dim own() As ComFun.clsPSObjectCollection = {oldUserRight.UserRelativeToEmps, oldUserRight.UserLoginHosts, oldUserRight.UserRelativeToCitys, oldUserRight.UserRelativeToSaleAreas}
+        For i As Integer = 0 To pasted.Length - 1
+            For Each item As ComFun.clsPSCollectionItem In pasted(i)
+                item.PropertyValue("DetailNo") = 0
+                item.PropertyValue("UserNo") = UserRight.UserNo
+                item.Modified = True
+            Next
+            For Each item As ComFun.clsPSCollectionItem In own(i)
+                If CInt(item.PropertyValue("DetailNo")) > 0 Then
+                    item.Deleted = True
+                    item.Modified = True
+                    item.Key = ""
+                    pasted(i).Add(item)
+                End If
+            Next
+        Next
+        UserRight.Modified = True
+    End Sub
+
 End Class
 End Namespace

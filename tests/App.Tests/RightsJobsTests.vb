@@ -291,4 +291,30 @@ Public Class RightsJobsTests
         Assert.Equal(New String() {"系统正准备对显示列表中的单据进行批量修改状态，是否确认？", "该记录没有状态字段，不能进行批量审核。"}, Messages.ToArray())
     End Sub
 
+    <Fact>
+    Public Sub PastedRightsReplaceTheOtherUsersRowsAndLeaveTheCopiedOnes()
+        UseDatabase("AppJobPaste")
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('A','',1,'',0,0,0)")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('B','',1,'',0,0,0)")
+        Dim a As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'A'"))
+        Dim b As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'B'"))
+        ExecuteCommand("Insert Into pbUserRelativeToCity(UserNo,EntryNo,CityNo) Values(" & a & ",1,1)")
+        ExecuteCommand("Insert Into pbUserLoginHost(UserNo,EntryNo,HostName) Values(" & b & ",1,'PC-B')")
+        Using frm As New frmUserRight
+            frm.UserNo = a
+            frm.UserGroupNo = 1
+            frm.Show()
+            Application.DoEvents()
+            frm.DoAction("Copy")
+            SetUComboListIndex(Field(frm, "ucmbUser"), b)
+            frm.DoAction("Paste")
+            Assert.Equal(2, DirectCast(Field(frm, "vsCity"), C1.Win.C1FlexGrid.C1FlexGrid).Rows.Count)
+            frm.DoAction("AssignRight")
+        End Using
+        Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserRelativeToCity Where UserNo = " & a)))
+        Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserRelativeToCity Where UserNo = " & b)))
+        Assert.Equal(0, CInt(Scalar("Select Count(*) From pbUserLoginHost")))
+    End Sub
+
 End Class

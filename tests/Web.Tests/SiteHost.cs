@@ -50,6 +50,7 @@ namespace Web.Tests
         public void Dispose()
         {
             try { Sh($"\"{script}\" stop --run \"{run}\""); } catch { }
+            try { Directory.Delete(run, true); } catch { }
         }
 
         /// <summary>INSERT INTO table (cols) with the values as parameters.</summary>

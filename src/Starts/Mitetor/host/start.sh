@@ -45,7 +45,10 @@ fi
 
 # The site reads its connection string from web.config unless this variable is set.
 export MITETOR_CONNECTION_STRING="Data Source=127.0.0.1,$sqlport;Initial Catalog=$db;User ID=sa;Password=StandIn-1"
-nohup fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:$fcgi >"$run/fastcgi.log" 2>&1 &
+# Compiled pages go to a temporary folder of this run: instances started from the same site root
+# (tests in parallel, a second start) would otherwise share and delete each other's in /tmp.
+mkdir -p "$run/tmp"
+TMPDIR="$run/tmp" nohup fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:$fcgi >"$run/fastcgi.log" 2>&1 &
 echo $! >"$run/fastcgi.pid"
 wait_port $fcgi
 

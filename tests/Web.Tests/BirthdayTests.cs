@@ -1,4 +1,5 @@
-// The birthday present pages (BirthdayInfo, and for a signed-in member BirthdayHappyInfo / BirthdayPreInfo), through nginx.
+// The birthday present pages (BirthdayInfo, and for a signed-in member BirthdayHappyInfo / BirthdayPreInfo and the
+// vacant plans of a present's hotel, BirthdayVacantCalInfo), through nginx.
 using System;
 using Xunit;
 
@@ -10,7 +11,7 @@ namespace Web.Tests
         public BirthdayTests(SiteHost host) { this.host = host; }
 
         [Fact]
-        public void PresentsOfTheDay_AndTheMemberPagesOfHisBirthday()
+        public void PresentsOfTheDay_TheMemberPagesOfHisBirthday_AndAPresentsVacantPlans()
         {
             var birthday = DateTime.Today.AddDays(10);
             host.Insert("T_OPTION", "N_FACILITY_ID,S_OPTION_NAME,S_OPTION_DETAIL,B_OPTION_TYPE,N_BASE_PRICE,N_DISP_PRICE,N_STOCK_NUM,B_SALE_STATE,B_PRERESERVE_FLAG,S_COUNT_TYPE,B_TIME_FLAG,N_USER_MIN_NUM,N_USER_MAX_NUM,B_DISP_SUB_QUESTION",
@@ -26,6 +27,13 @@ namespace Web.Tests
             Assert.Contains("ハッピーバースデイ限定プレゼント", body);
             Assert.Contains("ホテル新宿", body);
             Assert.Contains("ホールケーキ", body);
+            host.Insert("T_STOCK", "N_PLAN_ID,D_DATE,N_LODGING_NUM,N_STOCK,N_BASE_PRICE,N_DISP_PRICE", 101, birthday, 2, 3, 12000, 13000);
+            var cal = c.Post(MailTests.Action(body, "/Hotel/Birthday/"), MailTests.Form(body, "dlBirthdayPresent%24ctl00%24btReserve=x"));
+            Assert.Contains("限定ツインプラン", cal);                            // free on the birthday
+            Assert.DoesNotContain("限定ひとり旅", cal);                          // no stock
+            cal = c.Post(MailTests.Action(cal, "/Hotel/Birthday/"), MailTests.Form(cal, "rpPlan%24ctl00%24btReserve=x"));
+            Assert.Contains("宿泊内容の選択", cal);                              // the rooms page of the reservation
+            Assert.Contains("限定ツインプラン", cal);
             body = c.Post(MailTests.Action(body, "/Hotel/Birthday/"), MailTests.Form(body, "__EVENTTARGET=lbkBirthdayPreInfo&__EVENTARGUMENT="));
             Assert.Contains("プレバースデイ限定プレゼント", body);
             Assert.Contains("ホールケーキ", body);                             // the term covers the day before too

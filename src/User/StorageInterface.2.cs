@@ -731,7 +731,7 @@ namespace User
             this.dg.MultiSelect = false;
             this.dg.Name = "dg";
             this.dg.ReadOnly = true;
-            this.dg.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.CellSelect;
+            this.dg.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect;
             this.dg.Size = new System.Drawing.Size(896, 232);
             this.dg.TabIndex = 0;
             this.dg.CellClick += new System.Windows.Forms.DataGridViewCellEventHandler(this.dg_CellClick);

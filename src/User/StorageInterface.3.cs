@@ -111,7 +111,7 @@ namespace User
             dg.Columns["VAT"].HeaderText = storagevat;
             dg.Columns["Discount"].HeaderText = storagediscount;
             dg.Columns["Remark"].HeaderText = storageremark;
-            dg.Columns["DataBaseUSer"].HeaderText = storageuser;
+            dg.Columns["DataBaseUser"].HeaderText = storageuser;
         }
 
         private void source1 ()

@@ -103,7 +103,7 @@ INSERT INTO Columns (ID) VALUES (1)
 GO
 INSERT INTO Activities (ID) VALUES (1)
 GO
-INSERT INTO ApplicationData (Smtp, Port, Ssl) VALUES ('127.0.0.1', '2525', 'false')
+INSERT INTO ApplicationData (Amenu1, Amenu2, Smtp, Port, Ssl) VALUES ('Login log', 'Activities', '127.0.0.1', '2525', 'false')
 GO
 CREATE PROCEDURE login_proc
     @username nvarchar(max)

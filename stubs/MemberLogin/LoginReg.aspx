@@ -1,4 +1,5 @@
 <%@ Page language="c#" LinePragmas="false" Inherits="Starts.Mitetor.User.Common.Login.LoginReg" AutoEventWireup="false" %>
+<%-- Stand-in for the member sign-in service (URL_LOGIN), not the real service: see LoginReg.aspx.cs. --%>
 <html><head><title>ログイン (stand-in)</title></head>
 <body>
 <h1>会員ログイン (stand-in)</h1>

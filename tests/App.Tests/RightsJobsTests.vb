@@ -70,6 +70,7 @@ Public Class RightsJobsTests
     <Fact>
     Public Sub UserListPagesAddsModifiesAndDeletes()
         UseDatabase("AppJobList")
+        CurDataParam.LoginUserNo = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Admin'"))
         ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
         For i As Integer = 1 To 3
             ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('U" & i & "','',1,'',0,0,0)")
@@ -110,6 +111,8 @@ Public Class RightsJobsTests
             Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserDaily Where Action = '删除'")))
             lst.Close()
         End Using
+        ' the list's criteria are kept for the logged-in user
+        Assert.Equal(1, CInt(Scalar("Select Count(*) From pbNewReportCriteria Where Title = 'M_User' And UserNo = " & CurDataParam.LoginUserNo)))
     End Sub
 
     <Fact>

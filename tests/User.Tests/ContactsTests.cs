@@ -215,5 +215,39 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void Text_adds_a_mail_template_of_the_pattern()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsText", out db);
+            try
+            {
+                var form = Menu<Text>(main, "menuText");
+                Call(form, "btnAdd_Click", null, EventArgs.Empty);
+                Field<Control>(form, "textname1").Text = "Greeting";
+                Field<Control>(form, "richtext1").Text = "Dear customer";
+                Messages(() => Call(form, "add_Click", null, EventArgs.Empty));
+                Assert.Equal("Dear customer", Scalar(db, "SELECT Text FROM Text WHERE TextName = 'Greeting' AND PatternID = '1'"));
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
+        public void Company_adds_a_company()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsCompany", out db);
+            try
+            {
+                var form = Menu<Company>(main, "menuCompany");
+                Field<RadioButton>(form, "r1").Checked = true;
+                Call(form, "btnAdd_Click", null, EventArgs.Empty);
+                Field<Control>(form, "textaddchange").Text = "Acme";
+                var seen = Messages(() => Call(form, "add_Click", null, EventArgs.Empty));
+                Assert.Equal(1, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Company WHERE Company = 'Acme'")));
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -320,4 +320,34 @@ Public Class RightsJobsTests
         Assert.Equal(0, CInt(Scalar("Select Count(*) From pbUserLoginHost")))
     End Sub
 
+    <Fact>
+    Public Sub RoleIsPickedFromTheRoleListAsALookup()
+        UseDatabase("AppJobLookup")
+        ExecuteCommand("Insert Into pbRole(RoleID,RoleName,Remark,IsStopped) Values('R01','甲','',0)")
+        ExecuteCommand("Insert Into pbRole(RoleID,RoleName,Remark,IsStopped) Values('R02','乙','',0)")
+        WhenShown(Of frmRecordListForm)(Sub(f)
+                                             f.ListControl.Row = f.ListControl.Rows.Count - 1
+                                             Run(f, "DoAction", "OK")
+                                         End Sub)
+        Dim no As Integer = -1
+        Dim id As String = ""
+        Call New clsRoleEdit().ShowList(no, id, False, True)
+        Assert.Equal(CInt(Scalar("Select RoleNo From pbRole Where RoleID = 'R02'")), no)
+        Assert.Equal("R02", id)
+    End Sub
+
+    <Fact>
+    Public Sub GroupIsPickedFromTheSimpleList()
+        UseDatabase("AppJobSimpleList")
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('财务部')")
+        WhenShown(Of frmSimpleList)(Sub(f)
+                                        DirectCast(Field(f, "lst"), ListBox).SelectedIndex = 1
+                                        Click(f, "btnOK")
+                                    End Sub)
+        Dim no As Integer = -1
+        Call New clsUserGroup().ShowList(True, no)
+        Assert.Equal(2, no)
+    End Sub
+
 End Class

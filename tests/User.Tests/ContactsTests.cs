@@ -249,5 +249,23 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void ContactsAdmin_adds_a_contact_through_ContactsAdmin1()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsAdmin", out db);
+            try
+            {
+                var form = Menu<ContactsAdmin>(main, "menuContactsAdmin");
+                Call(form, "b1_Click", null, EventArgs.Empty);
+                var edit = Field<Panel>(form, "pn").Controls.OfType<ContactsAdmin1>().Single();
+                Field<TextBox>(edit, "contact").Text = "Jane Roe";
+                Field<TextBox>(edit, "email").Text = "jroe@example.org";
+                Messages(() => Call(edit, "add_Click", null, EventArgs.Empty));
+                Assert.Equal("jroe@example.org", Scalar(db, "SELECT Email FROM Contact WHERE Contact = 'Jane Roe' AND PatternID = '1'"));
+            }
+            finally { CloseAll(); }
+        }
     }
 }

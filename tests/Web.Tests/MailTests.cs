@@ -35,6 +35,7 @@ namespace Web.Tests
             c.Post("/Common/Login/LoginReg.aspx", "MemberId=mail1&LastName=" + Uri.EscapeDataString("山田") + "&FirstName=" + Uri.EscapeDataString("花子") + "&Birthday=1980/01/01");
             var body = c.Get("/Common/Mail/MailInfo.aspx?FID=12&PID=1110&CID=5&DATE=" + day + "&NUM=2");
             Assert.Contains("お知らせ待ちプラン", body);
+            Assert.Contains("ホテル新宿</span>の空室カレンダー", c.Post(Action(body, D), Form(body, "btnCalendar=x")));
             body = c.Post(Action(body, "/Common/Mail/"), Form(body, "btnMailReg=x"));
             Assert.Contains("山田 花子", body);
             body = c.Post(Action(body, D), Form(body, "chkMailAddress=on&txtMailAddress=pc%40example.com&chkMobileMailAddress=on&txtMobileMailAddress=m%40example.com&btnConf=x"));

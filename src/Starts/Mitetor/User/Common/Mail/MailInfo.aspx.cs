@@ -105,6 +105,7 @@ namespace Starts.Mitetor.User.Common.Mail
 		/// <summary>空室カレンダーへ</summary>
 		private void btnCalendar_Click(object sender, EventArgs e)
 		{
+			Session.Add("SS_RSV_CAL_FIRST_DATE", DateTime.Now.AddHours(new SystemSetup().OZDate).ToString("yyyy/MM/dd"));
 			Server.Transfer(ConfigurationSettings.AppSettings["URL_ROOT"] + "Calendar/Rsvlist.aspx");
 		}
 

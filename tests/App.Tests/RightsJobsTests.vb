@@ -350,4 +350,29 @@ Public Class RightsJobsTests
         Assert.Equal(2, no)
     End Sub
 
+    <Fact>
+    Public Sub GroupIsAddedFromTheUserListsTypeTree()
+        UseDatabase("AppJobTypeTree")
+        Using main As New frmMain
+            main.Show()
+            Call New clsUserEdit().ShowList(, , True, False, True)
+            Dim lst As frmRecordListForm = ListForm(main)
+            lst.ActiveControl = lst.TypeControl
+            ' the name is asked for with an input box
+            Dim tm As New Timer With {.Interval = 50}
+            AddHandler tm.Tick, Sub()
+                                    Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
+                                    If f Is Nothing Then Return
+                                    tm.Stop()
+                                    f.Controls.OfType(Of TextBox)().Single().Text = "财务部"
+                                    f.AcceptButton.PerformClick()
+                                End Sub
+            tm.Start()
+            Run(lst, "DoAction", "AddNew")
+            Assert.Equal("财务部", CStr(Scalar("Select GroupName From pbUserGroup")))
+            Assert.Equal("财务部", lst.TypeControl.ActiveNode.Text)
+            lst.Close()
+        End Using
+    End Sub
+
 End Class

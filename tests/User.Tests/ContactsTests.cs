@@ -267,5 +267,46 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        // A case of the pattern: one DataActivity row for a record, as DataInterface or DataActivity1 writes it.
+        static void Case(SqlConnectionStringBuilder db, string status)
+        {
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, Email, PatternID, Pattern) VALUES ('jdoe', 'John', 'jdoe@example.org', '1', 'Contacts')");
+            Exec(db, "INSERT INTO DataActivity (Username, FirstName, Email, Description, Activity, Status, PatternID, Pattern, DataInputID, DataID, DataDetailsID, InfoDate, Date, Year) VALUES ('jdoe', 'John', 'jdoe@example.org', 'Asked for an offer', 'Call', '" + status + "', '1', 'Contacts', '', '1', '1', '2020-01-02', '2020-01-01', '2020')");
+        }
+
+        [Fact]
+        public void DataHistory_follows_up_a_case_through_DataActivity2_and_ends_a_reminder_through_InfoWarning()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsHistory", out db);
+            Case(db, "INFO");
+            try
+            {
+                var form = Menu<DataHistory>(main, "menuDataHistory");
+                Assert.Equal(1, DataHistory.adg.Rows.Count);
+                DataHistory.adg.Rows[0].Selected = true;
+                DataHistory.bat1.PerformClick();
+                var follow = DataHistory.pan1.Controls.OfType<DataActivity2>().Single();
+                Field<Control>(follow, "txtDescription").Text = "Called back";
+                Field<ComboBox>(follow, "cmbStatus").Text = "OPEN";
+                Messages(() => Call(follow, "btnSave_Click", null, EventArgs.Empty));
+                Assert.Equal(2, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM DataActivity WHERE DataInputID = '2020_1' AND Status = 'OPEN'")));
+                Assert.Equal("Called back", Scalar(db, "SELECT Description FROM DataActivity WHERE ID = 2"));
+
+                Exec(db, "UPDATE DataActivity SET Status = 'INFO' WHERE ID = 1");
+                DataHistory.bat2.PerformClick();
+                var first = DataHistory.adg.Rows.Cast<DataGridViewRow>().Single(r => r.Cells["ID"].Value.ToString() == "1");
+                DataHistory.adg.CurrentCell = first.Cells.Cast<DataGridViewCell>().First(c => c.Visible);
+                DataHistory.bat3.PerformClick();
+                var info = DataHistory.pan1.Controls.OfType<InfoWarning>().Single();
+                Field<Control>(info, "txtSolution").Text = "Reached";
+                Messages(() => Call(info, "btnSave_Click", null, EventArgs.Empty));
+                Assert.StartsWith("Reached (", (string)Scalar(db, "SELECT Solution FROM DataActivity WHERE ID = 3"));
+                Assert.Equal("2020_1", Scalar(db, "SELECT DataInputID FROM DataActivity WHERE ID = 3"));
+                Assert.Equal(DBNull.Value, Scalar(db, "SELECT InfoDate FROM DataActivity WHERE ID = 1"));
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -375,4 +375,42 @@ Public Class RightsJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EmployeeListOpensOnceItsListRightIsGranted()
+        UseDatabase("AppJobEmpList")
+        ExecuteCommand("Insert Into pbEmployee(EmpID,EmpName,IsMarried,bFired) Values('E001','张三',0,0)")
+        CurUser.FillValue(CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Admin'")))
+        CurUser.PropertyValue("SystemID") = Enum_SystemID.ES_CRM
+        Dim employees As Object = Activator.CreateInstance(GetType(clsUserEdit).Assembly.GetType("User.clsEmployeeEdit"))
+        Using main As New frmMain
+            main.Show()
+            employees.ShowList(-1, "", True, False, True)
+            Assert.Empty(main.MdiChildren)
+            Assert.Equal("您没有在职员维护中进行查看列表的权限。", Messages.Last())
+
+            Using frm As New frmUserRight
+                frm.UserNo = CurUser.UserNo
+                frm.UserGroupNo = CurUser.UserGroupNo
+                frm.Show()
+                Application.DoEvents()
+                Dim vsRight As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsRight")
+                Dim row As Integer = -1
+                For i As Integer = vsRight.Rows.Fixed To vsRight.Rows.Count - 1
+                    If CStr(vsRight.Rows(i).UserData) = "M_Employee" Then row = i
+                Next
+                Dim col As Integer = vsRight.Cols("UR_ViewList").Index
+                Dim args As New C1.Win.C1FlexGrid.RowColEventArgs(row, col)
+                Run(frm, "vsRight_BeforeEdit", vsRight, args)
+                Assert.False(args.Cancel)
+                vsRight.SetCellCheck(row, col, C1.Win.C1FlexGrid.CheckEnum.Checked)
+                Run(frm, "vsRight_AfterEdit", vsRight, args)
+                frm.DoAction("AssignRight")
+            End Using
+            employees.ShowList(-1, "", True, False, True)
+            Dim lst As frmRecordListForm = ListForm(main)
+            Assert.Equal(1, lst.ListControl.Rows.Count - lst.ListControl.Rows.Fixed)
+            lst.Close()
+        End Using
+    End Sub
+
 End Class

@@ -1236,8 +1236,8 @@ namespace User
                     daOffice1.DeleteCommand.Parameters.Add("@companyID", SqlDbType.NVarChar).Value = companyIDcopy.Text;
                     cs.Open();
                     var row = daCompany1.DeleteCommand.ExecuteNonQuery();
-                    row = daDepartment1.DeleteCommand.ExecuteNonQuery();
-                    row = daOffice1.DeleteCommand.ExecuteNonQuery();
+                    row += daDepartment1.DeleteCommand.ExecuteNonQuery();
+                    row += daOffice1.DeleteCommand.ExecuteNonQuery();
                     cs.Close();
                     if (row >= 1) MessageBox.Show(successful);
                     cmbCompany.Hide();
@@ -1264,7 +1264,7 @@ namespace User
                     daOffice1.DeleteCommand.Parameters.Add("@departmentID", SqlDbType.NVarChar).Value = departmentIDcopy.Text;
                     cs.Open();
                     var row = daDepartment1.DeleteCommand.ExecuteNonQuery();
-                    row = daOffice1.DeleteCommand.ExecuteNonQuery();
+                    row += daOffice1.DeleteCommand.ExecuteNonQuery();
                     cs.Close();
                     if (row >= 1) MessageBox.Show(successful);
                     cmbCompany.Hide();

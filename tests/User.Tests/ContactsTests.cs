@@ -251,6 +251,35 @@ namespace User.Tests
         }
 
         [Fact]
+        public void Company_renames_a_company_in_its_records_and_deletes_it_with_its_departments()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsCompanyChange", out db);
+            Exec(db, "INSERT INTO Company (Company) VALUES ('Acme')");
+            Exec(db, "INSERT INTO Department (Department, companyID) VALUES ('Sales', '1')");
+            Exec(db, "INSERT INTO DataDetails (Username, Company, CompanyID, PatternID) VALUES ('jdoe', 'Acme', '1', '1')");
+            try
+            {
+                var form = Menu<Company>(main, "menuCompany");
+                Field<RadioButton>(form, "r1").Checked = true;
+                Call(form, "btnSave_Click", null, EventArgs.Empty);
+                Field<ComboBox>(form, "cmbCompany").SelectedIndex = 0;
+                Field<Control>(form, "textaddchange").Text = "Acme Ltd";
+                var seen = Messages(() => Call(form, "save_Click", null, EventArgs.Empty));
+                Assert.Equal("Acme Ltd", Scalar(db, "SELECT Company FROM Company WHERE ID = 1"));
+                Assert.Equal("Acme Ltd", Scalar(db, "SELECT Company FROM DataDetails WHERE Username = 'jdoe'"));
+
+                Call(form, "btnDelete_Click", null, EventArgs.Empty);
+                Field<ComboBox>(form, "cmbCompany").SelectedIndex = 0;
+                seen = Messages(() => Call(form, "delete_Click", null, EventArgs.Empty));
+                Assert.Equal(0, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Company")));
+                Assert.Equal(0, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Department")));
+                Assert.Equal(2, seen.Length);
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
         public void ContactsAdmin_adds_a_contact_through_ContactsAdmin1()
         {
             SqlConnectionStringBuilder db;

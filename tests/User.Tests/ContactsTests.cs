@@ -337,5 +337,54 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        // Presses a key in a form as the user would (ProcessCmdKey).
+        static void Key(Form form, Keys key)
+        {
+            var msg = new Message();
+            typeof(Form).GetMethod("ProcessCmdKey", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(form, new object[] { msg, key });
+        }
+
+        [Fact]
+        public void DataInterface_searches_records_and_history_by_the_columns_chosen_in_Filter1_and_Filter2()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsSearch", out db);
+            Case(db, "OPEN");
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, PatternID) VALUES ('mary', 'Jane', '1')");
+            Exec(db, "INSERT INTO DataActivity (Username, Description, Solution, Status, PatternID) VALUES ('mary', 'Offer sent', 'Call back', 'CLOSED', '1')");
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Call(form, "btnFilter_Click", null, EventArgs.Empty);
+                var choose = Application.OpenForms.OfType<Filter1>().Single();
+                Field<RadioButton>(choose, "r12").Checked = true;
+                choose.Close();
+                Assert.True(Field<CheckBox>(form, "r12").Checked);
+                var filter = Field<Control>(form, "filter");
+                filter.Text = "mary";
+                Call(form, "filter_Click", null, EventArgs.Empty);
+                Assert.Empty(Messages(() => Key(form, Keys.F1)));
+                Assert.Equal(0, Field<DataGridView>(form, "dg").Rows.Count);
+                filter.Text = "Jane";
+                Key(form, Keys.F1);
+                Assert.Equal("mary", Field<DataGridView>(form, "dg").Rows.Cast<DataGridViewRow>().Single().Cells["Username"].Value);
+
+                Call(form, "btnFilter1_Click", null, EventArgs.Empty);
+                var choose1 = Application.OpenForms.OfType<Filter2>().Single();
+                Field<RadioButton>(choose1, "t3").Checked = true;
+                choose1.Close();
+                var filter1 = Field<Control>(form, "filter1");
+                filter1.Text = "call";
+                Call(form, "filter1_Click", null, EventArgs.Empty);
+                Key(form, Keys.F1);
+                Assert.Equal(0, Field<DataGridView>(form, "dg1").Rows.Count);
+                filter1.Text = "sent";
+                Key(form, Keys.F1);
+                Assert.Equal("Offer sent", Field<DataGridView>(form, "dg1").Rows.Cast<DataGridViewRow>().Single().Cells["Description"].Value);
+                Assert.True((bool)Scalar(db, "SELECT r12 FROM Visibility WHERE ID = 1"));
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -264,6 +264,8 @@ CREATE TABLE Visibility (
     t43 bit NOT NULL DEFAULT 0
 )
 GO
+INSERT INTO Visibility (ID) VALUES (1)
+GO
 CREATE TABLE Visibility1 (
     ID int IDENTITY(1,1) NOT NULL PRIMARY KEY,
     dgDiplayindex int NULL,

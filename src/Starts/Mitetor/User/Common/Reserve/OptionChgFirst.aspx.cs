@@ -637,6 +637,8 @@ namespace Starts.Mitetor.User.Common.Reserve
 					pnlFirst.Visible = false;
 					Panel pnlScond = (Panel)e.Item.FindControl("pnlScond");
 					pnlScond.Visible = true;
+					// Mono の DataList は一度もバインドされないとポストバック時に Controls で例外になるため、空のまま結び付ける
+					DataList dlEmpty = (DataList)e.Item.FindControl("dlOptionSecond"); dlEmpty.DataSource = dt; dlEmpty.DataBind();
 				}
 				else
 				{

@@ -410,6 +410,8 @@ namespace Starts.Mitetor.User.Common.Reserve
 					// オプションなしの表示パネル
 					Panel pnlScond = (Panel)e.Item.FindControl("pnlScond");
 					pnlScond.Visible = true;	
+					// Mono の DataList は一度もバインドされないとポストバック時に Controls で例外になるため、空のまま結び付ける
+					DataList dlEmpty = (DataList)e.Item.FindControl("dlOptionSecond"); dlEmpty.DataSource = intable; dlEmpty.DataBind();
 				}
 				else
 				{

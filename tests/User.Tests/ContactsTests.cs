@@ -386,5 +386,68 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        // n records u1..un of the first pattern, each with one activity
+        static void Records(SqlConnectionStringBuilder db, int n)
+        {
+            Exec(db, "INSERT INTO DataDetails (Username, PatternID) VALUES " + string.Join(", ", Enumerable.Range(1, n).Select(i => "('u" + i + "', '1')")));
+            Exec(db, "INSERT INTO DataActivity (Username, Status, PatternID) VALUES " + string.Join(", ", Enumerable.Range(1, n).Select(i => "('u" + i + "', 'CLOSED', '1')")));
+        }
+
+        [Fact]
+        public void DataInterface_pages_records_and_history_by_buttons_and_page_box()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsPaging", out db);
+            Records(db, 60);
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                var grids = new[] { Field<DataGridView>(form, "dg"), Field<DataGridView>(form, "dg1") };
+                var pages = new[] { Field<TextBox>(form, "page"), Field<TextBox>(form, "page1") };
+                for (int g = 0; g < 2; g++)
+                {
+                    var suffix = g == 0 ? "" : "1";
+                    // records come oldest first, history newest first
+                    Func<int, string> firstUser = p => "u" + (g == 0 ? (p - 1) * 25 + 1 : 60 - (p - 1) * 25);
+                    Func<string> shown = () => (string)grids[g].Rows[0].Cells["Username"].Value;
+                    Assert.Equal("3", Field<Label>(form, "nlast" + suffix).Text);
+                    Call(form, "next" + suffix + "_Click", null, EventArgs.Empty);
+                    Assert.Equal(firstUser(2), shown());
+                    Call(form, "last" + suffix + "_Click", null, EventArgs.Empty);
+                    Assert.Equal(10, grids[g].Rows.Count);
+                    Call(form, "previous" + suffix + "_Click", null, EventArgs.Empty);
+                    Assert.Equal("2", pages[g].Text);
+                    Call(form, "first" + suffix + "_Click", null, EventArgs.Empty);
+                    Assert.Equal(firstUser(1), shown());
+                    pages[g].Text = "3";
+                    Call(form, "page" + suffix + "_KeyPress", pages[g], new KeyPressEventArgs((char)Keys.Enter));
+                    Assert.Equal(firstUser(3), shown());
+                }
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
+        public void DataInterface_past_100_records_unregistered_refuses_adding_and_searching_with_the_trial_message()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsTrial", out db);
+            Records(db, 101);
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Call(form, "btnNew_Click", null, EventArgs.Empty);
+                Field<DataGridView>(form, "dgadd").Rows[0].Cells["Username"].Value = "extra";
+                var trial = Messages(() => Call(form, "add_Click", null, EventArgs.Empty));
+                Assert.Equal(new[] { Field<System.Resources.ResourceManager>(form, "rm").GetString("trial") }, trial);
+                Assert.Equal(0, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM DataDetails WHERE Username = 'extra'")));
+                Field<Control>(form, "filter").Text = "u7";
+                Call(form, "filter_Click", null, EventArgs.Empty);
+                Assert.Equal(trial, Messages(() => Key(form, Keys.F1)));
+                Assert.Equal(25, Field<DataGridView>(form, "dg").Rows.Count);
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -26,9 +26,14 @@ namespace Web.Tests
                 host.Insert("T_PLAN", "N_PLAN_ID,N_FACILITY_ID,N_PLAN_CATEGORY_ID,S_PLAN_NAME,N_PLAN_TYPE_ID,N_ROOM_TYPE_ID,N_LODGING_MIN_NUMBER," +
                     "N_LODGING_MAX_NUMBER,N_NORMAL_PRICE,N_BASE_PRICE,N_DISP_PRICE,B_PUBLISH,N_ROOM_ID,S_CHECKIN_FROM,S_CHECKIN_TO,S_CHECKOUT,S_FREE_QUESTION1",
                     80010, 8001, 0, "予約ツイン", 1, 1, 1, 2, 20000, 12000, 13000, true, 1, "15:00", "22:00", "10:00", "ご要望は？");
-                for (var d = 0; d < 2; d++)
-                    for (var n = 1; n <= 2; n++)
-                        host.Insert("T_STOCK", "N_PLAN_ID,D_DATE,N_LODGING_NUM,N_STOCK,N_BASE_PRICE,N_DISP_PRICE", 80010, Night.AddDays(d), n, 9, 12000, 13000);
+                host.Insert("M_FACILITY", "N_FACILITY_ID,S_FACILITY_NAME,N_AREA_ID,N_SITE_CATEGORY,S_ADMIN_CATEGORY,B_PUBLISH", 8002, "予約旅館", 1, 1, "H", true);
+                host.Insert("T_PLAN", "N_PLAN_ID,N_FACILITY_ID,N_PLAN_CATEGORY_ID,S_PLAN_NAME,N_PLAN_TYPE_ID,N_ROOM_TYPE_ID,N_LODGING_MIN_NUMBER," +
+                    "N_LODGING_MAX_NUMBER,N_NORMAL_PRICE,N_BASE_PRICE,N_DISP_PRICE,B_PUBLISH,N_ROOM_ID,S_CHECKIN_FROM,S_CHECKIN_TO,S_CHECKOUT,S_FREE_QUESTION1",
+                    80020, 8002, 0, "予約和室", 1, 1, 1, 2, 20000, 12000, 13000, true, 1, "15:00", "22:00", "10:00", "ご要望は？");   // a hotel without options
+                foreach (var plan in new[] { 80010, 80020 })
+                    for (var d = 0; d < 2; d++)
+                        for (var n = 1; n <= 2; n++)
+                            host.Insert("T_STOCK", "N_PLAN_ID,D_DATE,N_LODGING_NUM,N_STOCK,N_BASE_PRICE,N_DISP_PRICE", plan, Night.AddDays(d), n, 9, 12000, 13000);
                 const string oc = "N_FACILITY_ID,S_OPTION_NAME,B_OPTION_TYPE,N_BASE_PRICE,N_DISP_PRICE,N_STOCK_NUM,B_SALE_STATE,B_PRERESERVE_FLAG," +
                     "S_PRICE_UNIT,S_COUNT_TYPE,B_TIME_FLAG,S_OPTION_TIME,N_USER_MIN_NUM,N_USER_MAX_NUM,S_SUB_QUESTION_TEXT,B_DISP_SUB_QUESTION";
                 host.Insert("T_OPTION", oc, 8001, "朝食", "0", 1000, 1200, 0, "0", "1", "1名", "0", "0", "", 1, 2, "", "0");
@@ -54,14 +59,14 @@ namespace Web.Tests
         }
 
         /// <summary>From the plan's night in the weekly calendar (Rsvlist) through the sign-in, the rooms page and the guest page.</summary>
-        static string GuestPage(SiteHost.Client c, string member, string email)
+        static string GuestPage(SiteHost.Client c, string member, string email, string planPage = "FID=8001&PID=80010", string planName = "予約ツイン")
         {
             c.Get("/Hotel/index.aspx");
-            const string plan = "/Common/Search/PlanDetail.aspx?FID=8001&PID=80010&CID=0&PSN=2";
+            var plan = "/Common/Search/PlanDetail.aspx?" + planPage + "&CID=0&PSN=2";
             SearchForm.Post(c, plan, c.Get(plan), "img:imgbtReserve1");
             const string cal = "/Common/Calendar/Rsvlist.aspx";
             var week = SearchForm.Post(c, cal, c.Get(cal), "lnk:lnkbtNext");
-            SearchForm.Post(c, cal, week, "lnk:" + SearchForm.After(week, "予約ツイン", "lbtStock" + (Night - DateTime.Today).Days % 7));
+            SearchForm.Post(c, cal, week, "lnk:" + SearchForm.After(week, planName, "lbtStock" + (Night - DateTime.Today).Days % 7));
             var page = c.Post(c.Location, Form("MemberId", member, "LastName", "山田", "FirstName", member, "Birthday", "1980/01/01"));
             Assert.Contains("宿泊内容の選択", page);
             page = SearchForm.Post(c, "/", page, "btn:btNext", "ddRoomNum", "1", "ddStayNum", "2", "ddMenNum", "1", "ddWomenNum", "1");
@@ -114,6 +119,15 @@ namespace Web.Tests
             Assert.Equal("19:00", Scalar("SELECT S_RESERVATION_TIME FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '夕食' AND S_RESERVE_NO = @no", no));
             Assert.Equal(2, Convert.ToInt32(Scalar("SELECT N_RESERVE_NUM FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '夕食' AND S_RESERVE_NO = @no", no)));
             Assert.Equal(before - 1, Stock());
+        }
+
+        [Fact]
+        public void ANightWithoutOptionsGoesOnToTheConfirmation()
+        {
+            var c = new SiteHost.Client(host);
+            var page = GuestPage(c, "r-noopt", "taro@example.com", "FID=8002&PID=80020", "予約和室");
+            Assert.Contains("この日のオプションはありません", page);
+            Assert.Contains("予約内容の確認", SearchForm.Post(c, "/", page, "btn:btNext"));
         }
 
         [Fact]

@@ -449,5 +449,34 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void DataInterface_shows_a_records_picture_in_Image1_and_deletes_the_record()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsPicture", out db);
+            var png = Path.Combine(Path.GetTempPath(), "contacts-" + Guid.NewGuid().ToString("N") + ".png");
+            using (var bmp = new System.Drawing.Bitmap(7, 5)) bmp.Save(png, System.Drawing.Imaging.ImageFormat.Png);
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Call(form, "btnNew_Click", null, EventArgs.Empty);
+                Field<DataGridView>(form, "dgadd").Rows[0].Cells["Username"].Value = "jdoe";
+                Field<TextBox>(form, "textBox21").Text = png;   // the file the picture dialog returns
+                Messages(() => Key(form, Keys.F1));   // F1 in the new row adds it and reloads the records
+                Call(form, "dg_MouseClick", null, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+                Assert.Equal(7, Field<PictureBox>(form, "image1").Image.Width);
+                Call(form, "image1_MouseDoubleClick", null, new MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0));
+                var picture = Application.OpenForms.OfType<Image1>().Single();
+                Assert.Equal(5, Field<PictureBox>(picture, "image").Image.Height);
+                picture.Close();
+
+                var seen = Messages(() => Call(form, "btnDelete_Click", null, EventArgs.Empty));
+                Assert.Equal(2, seen.Length);
+                Assert.Equal(0, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM DataDetails")));
+                Assert.Equal(0, Field<DataGridView>(form, "dg").Rows.Count);
+            }
+            finally { CloseAll(); File.Delete(png); }
+        }
     }
 }

@@ -478,5 +478,32 @@ namespace User.Tests
             }
             finally { CloseAll(); File.Delete(png); }
         }
+
+        [Fact]
+        public void DataInterface_searches_records_by_birthday_or_date_and_history_by_date()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsDates", out db);
+            Exec(db, "INSERT INTO DataDetails (Username, Birthday, Date, PatternID) VALUES ('jdoe', '1990-05-04', '2020-01-01', '1'), ('mroe', '1985-05-05', '2020-01-02', '1')");
+            Exec(db, "INSERT INTO DataActivity (Username, Date, Status, PatternID) VALUES ('jdoe', '2020-01-01', 'CLOSED', '1'), ('mroe', '2020-01-02', 'CLOSED', '1')");
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                var dg = Field<DataGridView>(form, "dg");
+                var datefilter = Field<DateTimePicker>(form, "datefilter");
+                foreach (var pick in new[] { new { Column = "r19", Day = new DateTime(2001, 5, 4) }, new { Column = "r21", Day = new DateTime(2020, 1, 2) } })
+                {
+                    Call(form, "btnFilter_Click", null, EventArgs.Empty);
+                    var choose = Application.OpenForms.OfType<Filter1>().Single();
+                    Field<RadioButton>(choose, pick.Column).Checked = true;
+                    choose.Close();
+                    datefilter.Value = pick.Day;
+                    Assert.Equal(pick.Column == "r19" ? "jdoe" : "mroe", dg.Rows.Cast<DataGridViewRow>().Single().Cells["Username"].Value);
+                }
+                Field<DateTimePicker>(form, "datefilter1").Value = new DateTime(2020, 1, 1);
+                Assert.Equal("jdoe", Field<DataGridView>(form, "dg1").Rows.Cast<DataGridViewRow>().Single().Cells["Username"].Value);
+            }
+            finally { CloseAll(); }
+        }
     }
 }

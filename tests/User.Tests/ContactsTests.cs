@@ -505,5 +505,50 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void DataInterface_hides_columns_of_both_grids_and_saves_the_layout_that_it_opens_with_next()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsLayout", out db);
+            var restart = Main.restart;
+            int restarts = 0;
+            Main.restart = new Button();   // the program would start again: counted instead
+            Main.restart.Click += (s, e) => restarts++;
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                var grids = new[] { Field<DataGridView>(form, "dg"), Field<DataGridView>(form, "dg1") };
+                var hidden = new[] { "FirstName", "Description" };
+                for (int g = 0; g < 2; g++)
+                {
+                    Call(form, g == 0 ? "btnHide_Click" : "btnHide1_Click", null, EventArgs.Empty);
+                    var hide = Application.OpenForms.Cast<Form>().Last(f => f is HideColumns || f is HideColumns1);
+                    var list = Field<CheckedListBox>(hide, "list");
+                    list.SetItemChecked(list.Items.IndexOf(grids[g].Columns[hidden[g]].HeaderText), false);
+                    hide.Close();
+                    Assert.False(grids[g].Columns[hidden[g]].Visible);
+                }
+                grids[0].Columns["Email"].Width = 222;
+                Messages(() => Call(form, "savecolumnorder_Click", null, EventArgs.Empty));
+                Assert.Equal(1, restarts);
+                Assert.Equal(false, Scalar(db, "SELECT dgVisibility FROM Visibility1 WHERE dgHeadertext = '" + grids[0].Columns["FirstName"].HeaderText + "' AND patternID = '1'"));
+                Assert.Equal(false, Scalar(db, "SELECT dgVisibility FROM Visibility2 WHERE dgHeadertext = '" + grids[1].Columns["Description"].HeaderText + "' AND patternID = '1'"));
+                form.Close();
+
+                form = Menu<DataInterface>(main, "menuDataInterface");
+                var dg = Field<DataGridView>(form, "dg");
+                Assert.False(dg.Columns["FirstName"].Visible);
+                Assert.Equal(222, dg.Columns["Email"].Width);
+                Assert.False(Field<DataGridView>(form, "dg1").Columns["Description"].Visible);
+            }
+            finally
+            {
+                Main.restart = restart;
+                Properties.Settings.Default.DataGridViewFormColumns = null;
+                Properties.Settings.Default.DataGridViewFormColumns1 = null;
+                CloseAll();
+            }
+        }
     }
 }

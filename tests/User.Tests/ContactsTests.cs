@@ -550,5 +550,38 @@ namespace User.Tests
                 CloseAll();
             }
         }
+
+        [Fact]
+        public void DataActivity1_takes_recipients_from_ContactChoice_and_field_text_into_the_mail_body()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsChoice", out db);
+            Exec(db, "UPDATE Activities SET Activity1 = 'Call' WHERE ID = 1");
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, Email, PatternID) VALUES ('jdoe', 'John', 'jdoe@example.org', '1')");
+            Exec(db, "INSERT INTO Contact (Contact, Email, PatternID) VALUES ('Jane Roe', 'jroe@example.org; jane@example.org', '1'), ('Other', 'other@example.org', '2')");
+            try
+            {
+                var form = Menu<DataActivity>(main, "menuDataActivity");
+                Field<ComboBox>(form, "member").SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
+                Field<ListBox>(form, "listmember").SelectedIndex = 0;
+                Field<ListBox>(form, "listActivity").SelectedItem = "Call";
+                Call(form, "listActivity_DoubleClick", null, EventArgs.Empty);
+                var mail = Field<Panel>(form, "panel1").Controls.OfType<DataActivity1>().Single();
+                Messages(() => Field<CheckBox>(mail, "checkmail").Checked = true);
+                var choice = Application.OpenForms.OfType<ContactChoice>().Single();
+                var list = Field<CheckedListBox>(choice, "list");
+                Assert.Equal(new[] { "jroe@example.org", "jane@example.org" }, list.Items.Cast<string>());
+                list.SetItemChecked(1, true);
+                Call(choice, "ok_Click", null, EventArgs.Empty);
+                Call(mail, "button1_Click", null, EventArgs.Empty);
+                Assert.Equal("jane@example.org", Field<TextBox>(mail, "to1").Text);
+
+                var first = Field<TextBox>(form, "txtFirstName");
+                first.Focus();
+                Call(form, "txtOffice_Click", first, EventArgs.Empty);
+                Assert.Equal("John", Field<Control>(mail, "message").Text);
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -109,6 +109,8 @@ Public Class clsUser
     Public Overrides Function ValidBeforeSave() As Boolean
         ClearValidInfo()
         If IsEmptyStr(UserID) Then AppendValidInfo("用户名不能为空。")
+        Dim lSame As Integer = CInt(GetFieldValue("pbSysUsers", "UserNo", "UserID", UserID))
+        If lSame <> 0 AndAlso lSame <> UserNo Then AppendValidInfo("用户名" & UserID & "已存在。")
         Return Not HasValidInfo()
     End Function
 

@@ -106,7 +106,7 @@ Public Class frmRecordListForm
                     Case ComFun.Enum_MoveButton.FindCurrentNo
                         Dim i As Integer
                         For i = 1 To .Rows.Count - 1
-                            If StrComp(CStr(.Item(i, 0)), strID, CompareMethod.Text) = 0 Then
+                            If StrComp(CStr(.Item(i, 1)), strID, CompareMethod.Text) = 0 Then
                                 .Row = i
                                 lNo = CInt(.Rows(.Row).UserData)
                                 Exit For
@@ -773,7 +773,7 @@ Public Class frmRecordListForm
                             End If
                         End If
                         If LookupID <> "" Then
-                            If StrComp(.Item(row, 0), LookupID, CompareMethod.Text) = 0 Then
+                            If StrComp(.Item(row, 1), LookupID, CompareMethod.Text) = 0 Then
                                 .Row = row
                                 Exit For
                             End If

@@ -86,11 +86,15 @@ Public Class RightsJobsTests
 
             ' add: the list's AddNew opens dlgUser, typed in and saved; the list shows the new row
             WhenShown(Of dlgUser)(Sub(d)
+                                      ' a name that is taken is refused
+                                      Field(d, "txtUserID").Text = "Admin"
+                                      Click(d, "btnSave")
                                       Field(d, "txtUserID").Text = "Newcomer"
                                       DirectCast(Field(d, "cmbGroup"), ComboBox).SelectedIndex = 0
                                       Click(d, "btnSave")
                                   End Sub)
             Run(lst, "DoAction", "AddNew")
+            Assert.Contains(Messages, Function(m) m.StartsWith("用户名Admin已存在。"))
             Assert.Equal(n + 1, lst.ListControl.Rows.Count - lst.ListControl.Rows.Fixed)
             Assert.Equal(1, CInt(Scalar("Select Count(*) From pbSysUsers Where UserID = 'Newcomer' And UserGroup = 1")))
 
@@ -325,12 +329,10 @@ Public Class RightsJobsTests
         UseDatabase("AppJobLookup")
         ExecuteCommand("Insert Into pbRole(RoleID,RoleName,Remark,IsStopped) Values('R01','甲','',0)")
         ExecuteCommand("Insert Into pbRole(RoleID,RoleName,Remark,IsStopped) Values('R02','乙','',0)")
-        WhenShown(Of frmRecordListForm)(Sub(f)
-                                             f.ListControl.Row = f.ListControl.Rows.Count - 1
-                                             Run(f, "DoAction", "OK")
-                                         End Sub)
+        ' the list opens on the row of the ID handed in
+        WhenShown(Of frmRecordListForm)(Sub(f) Run(f, "DoAction", "OK"))
         Dim no As Integer = -1
-        Dim id As String = ""
+        Dim id As String = "R02"
         Call New clsRoleEdit().ShowList(no, id, False, True)
         Assert.Equal(CInt(Scalar("Select RoleNo From pbRole Where RoleID = 'R02'")), no)
         Assert.Equal("R02", id)

@@ -1,20 +1,21 @@
 using System;
+using System.Collections.Generic;
 using System.Drawing;
-using System.Drawing.Printing;
+using System.Drawing.Imaging;
 using System.IO;
 using System.Windows.Forms;
 
 namespace User
 {
-    //Print preview of the lines a list form gathered (header, value, blank line per field); printed to a printer or a file
+    //Print preview of the lines a list form gathered (header, value, blank line per field); the pages are
+    //printed to image files (no printer here) and the lines can be saved as text
     public partial class Print1 : Form
     {
         ListBox lines;
         string name;
-        PrintDocument document = new PrintDocument();
-        PrintPreviewControl preview;
+        Panel preview;
         Button print, save, close;
-        int next;
+        List<Bitmap> pages = new List<Bitmap>();
 
         //The lines of TimeFrame's print
         public Print1() : this(TimeFrame.ltb, TimeFrame.exp.Text)
@@ -30,7 +31,7 @@ namespace User
 
         void InitializeComponent()
         {
-            preview = new PrintPreviewControl();
+            preview = new Panel();
             print = new Button();
             save = new Button();
             close = new Button();
@@ -38,7 +39,8 @@ namespace User
             preview.Location = new Point(10, 45);
             preview.Size = new Size(620, 560);
             preview.Anchor = AnchorStyles.Top | AnchorStyles.Left | AnchorStyles.Right | AnchorStyles.Bottom;
-            preview.Zoom = 0.75;
+            preview.AutoScroll = true;
+            preview.BackColor = Color.Gray;
             preview.Name = "preview";
             print.Location = new Point(10, 10); print.Size = new Size(90, 26); print.Text = "Print"; print.Name = "print";
             save.Location = new Point(110, 10); save.Size = new Size(90, 26); save.Text = "Save"; save.Name = "save";
@@ -55,43 +57,59 @@ namespace User
             this.ResumeLayout(false);
         }
 
+        //A4 pages at 100 dpi, as many lines on each as fit within the margins
         void Print1_Load(object sender, EventArgs e)
         {
-            document.DocumentName = name;
-            document.BeginPrint += new PrintEventHandler(document_BeginPrint);
-            document.PrintPage += new PrintPageEventHandler(document_PrintPage);
-            preview.Document = document;
-        }
-
-        void document_BeginPrint(object sender, PrintEventArgs e)
-        {
-            next = 0;
-        }
-
-        //As many lines as fit on the page, the rest on the next pages
-        void document_PrintPage(object sender, PrintPageEventArgs e)
-        {
+            this.Text = name;
+            int next = 0;
             using (Font font = new Font(FontFamily.GenericSansSerif, 10))
             {
-                float y = e.MarginBounds.Top;
-                float h = font.GetHeight(e.Graphics);
-                while (next < lines.Items.Count && y + h <= e.MarginBounds.Bottom)
+                do
                 {
-                    e.Graphics.DrawString(Convert.ToString(lines.Items[next]), font, Brushes.Black, e.MarginBounds.Left, y);
-                    y += h;
-                    next++;
-                }
+                    Bitmap page = new Bitmap(827, 1169);
+                    using (Graphics g = Graphics.FromImage(page))
+                    {
+                        g.Clear(Color.White);
+                        float y = 80, h = font.GetHeight(g);
+                        while (next < lines.Items.Count && y + h <= 1169 - 80)
+                        {
+                            g.DrawString(Convert.ToString(lines.Items[next]), font, Brushes.Black, 80, y);
+                            y += h;
+                            next++;
+                        }
+                    }
+                    pages.Add(page);
+                } while (next < lines.Items.Count);
             }
-            e.HasMorePages = next < lines.Items.Count;
+            int top = 10;
+            foreach (Bitmap page in pages)
+            {
+                PictureBox box = new PictureBox();
+                box.Image = page;
+                box.SizeMode = PictureBoxSizeMode.Zoom;
+                box.Location = new Point(10, top);
+                box.Size = new Size(580, 820);
+                preview.Controls.Add(box);
+                top += 830;
+            }
         }
 
         void print_Click(object sender, EventArgs e)
         {
-            PrintDialog dialog = new PrintDialog();
-            dialog.Document = document;
-            dialog.AllowPrintToFile = true;
+            SaveFileDialog dialog = new SaveFileDialog();
+            dialog.FileName = name + ".png";
             if (dialog.ShowDialog() == DialogResult.OK)
-                document.Print();
+                printTo(dialog.FileName);
+        }
+
+        //Page 1 to the file itself, the next pages beside it as name-2.png, name-3.png ...
+        public void printTo(string file)
+        {
+            for (int i = 0; i < pages.Count; i++)
+            {
+                string f = i == 0 ? file : Path.Combine(Path.GetDirectoryName(file), Path.GetFileNameWithoutExtension(file) + "-" + (i + 1) + Path.GetExtension(file));
+                pages[i].Save(f, ImageFormat.Png);
+            }
         }
 
         //The same lines as a text file

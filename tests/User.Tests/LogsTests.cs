@@ -110,6 +110,9 @@ namespace User.Tests
                 var file = Path.GetTempFileName();
                 print.write(file);
                 var lines = File.ReadAllLines(file);
+                var png = Path.ChangeExtension(file, ".png");
+                print.printTo(png);
+                Assert.True(new FileInfo(png).Length > 0);
                 Assert.Contains("Roe", lines);
                 Assert.Contains("10.0.0.9", lines);
             }

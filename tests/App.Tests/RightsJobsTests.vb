@@ -153,7 +153,8 @@ Public Class RightsJobsTests
             DirectCast(Field(frm, "chkIsDateLimited"), CheckBox).Checked = False
             frm.DoAction("AssignRight")
             Assert.Contains("授权成功。", Messages)
-            ' saved twice: the city row keeps its number and is not stored again
+            ' the city changed and saved again: the row keeps its number and is not stored again
+            Run(frm, "vsCity_PSAfterEdit", vsCity, New ReportSetup.PSEditEventArgs(vsCity.Rows.Count - 1, 1, "北京", "北京"))
             frm.DoAction("AssignRight")
             Assert.Equal(1, CInt(Scalar("Select Count(*) From pbUserRelativeToCity Where UserNo = " & no)))
         End Using
@@ -163,7 +164,7 @@ Public Class RightsJobsTests
         Assert.True(r.HasRight(Enum_UserRight.UR_View Or Enum_UserRight.UR_Modify, "M_OrderList", -1))
         Assert.False(r.HasRight(Enum_UserRight.UR_Delete, "M_OrderList", -1))
         Assert.Equal("PC-01", DirectCast(r.UserLoginHosts.ItemByEntry(1), clsUserLoginHost).HostName)
-        Assert.Equal("上海", DirectCast(r.UserRelativeToCitys.ItemByEntry(1), clsUserRelativeToCity).CityName)
+        Assert.Equal("北京", DirectCast(r.UserRelativeToCitys.ItemByEntry(1), clsUserRelativeToCity).CityName)
         Assert.True(r.LoginDateTime.IsDateLimited)
     End Sub
 

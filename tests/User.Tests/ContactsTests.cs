@@ -583,5 +583,36 @@ namespace User.Tests
             }
             finally { CloseAll(); }
         }
+
+        [Fact]
+        public void DataInterface_records_an_activity_for_the_selected_record_and_its_history_follows_the_selection()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsRecordActivity", out db);
+            Exec(db, "UPDATE Activities SET Activity1 = 'Call' WHERE ID = 1");
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, PatternID) VALUES ('jdoe', 'John', '1'), ('mroe', 'Mary', '1')");
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                var dg = Field<DataGridView>(form, "dg");
+                dg.CurrentCell = dg.Rows[1].Cells["Username"];
+                Field<ListBox>(form, "listActivity").SelectedItem = "Call";
+                Field<Control>(form, "txtDescription").Text = "Met at the fair";
+                Messages(() => Call(form, "btnSave_Click", null, EventArgs.Empty));
+                Assert.Equal("mroe", Scalar(db, "SELECT Username FROM DataActivity WHERE Description = 'Met at the fair' AND Activity = 'Call' AND Status = 'CLOSED' AND DataID = '2'"));
+                Assert.Equal(DateTime.Now.Year + "_1", Scalar(db, "SELECT DataInputID FROM DataActivity WHERE ID = 1"));
+                Assert.Equal(1, Field<DataGridView>(form, "dg1").Rows.Count);
+
+                Field<CheckBox>(form, "dgcheck").Checked = true;
+                dg.CurrentCell = dg.Rows[0].Cells["Username"];
+                Call(form, "dg_MouseClick", null, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+                Assert.Equal(0, Field<DataGridView>(form, "dg1").Rows.Count);
+            }
+            finally
+            {
+                Properties.Settings.Default.downfilter = false;
+                CloseAll();
+            }
+        }
     }
 }

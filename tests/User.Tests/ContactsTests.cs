@@ -614,5 +614,29 @@ namespace User.Tests
                 CloseAll();
             }
         }
+
+        [Fact]
+        public void DataActivity_pages_the_members_and_filters_them_by_the_display_column()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsMembers", out db);
+            Records(db, 30);
+            try
+            {
+                var form = Menu<DataActivity>(main, "menuDataActivity");
+                Field<ComboBox>(form, "member").SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
+                var members = Field<ListBox>(form, "listmember");
+                Assert.Equal(25, members.Items.Count);
+                Call(form, "next_Click", null, EventArgs.Empty);
+                Assert.Equal(5, members.Items.Count);
+                Call(form, "first_Click", null, EventArgs.Empty);
+                Assert.Equal(25, members.Items.Count);
+                Field<Control>(form, "filter").Text = "u2";
+                Call(form, "first_Click", null, EventArgs.Empty);
+                Assert.Equal(11, members.Items.Count);   // u2, u20..u29
+                Assert.Equal("1", Field<Control>(form, "nlast").Text);
+            }
+            finally { CloseAll(); }
+        }
     }
 }

@@ -429,7 +429,7 @@ namespace User.Tests
         }
 
         [Fact]
-        public void DataInterface_past_100_records_unregistered_refuses_adding_and_searching_with_the_trial_message()
+        public void Past_100_records_unregistered_adding_and_searching_stop_with_the_trial_message()
         {
             SqlConnectionStringBuilder db;
             var main = Start("ContactsTrial", out db);
@@ -446,6 +446,12 @@ namespace User.Tests
                 Call(form, "filter_Click", null, EventArgs.Empty);
                 Assert.Equal(trial, Messages(() => Key(form, Keys.F1)));
                 Assert.Equal(25, Field<DataGridView>(form, "dg").Rows.Count);
+
+                // DataActivity shows the first 100 members only, with the same message
+                DataActivity activity = null;
+                Assert.Equal(trial, Messages(() => activity = Menu<DataActivity>(main, "menuDataActivity")));
+                Field<ComboBox>(activity, "member").SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
+                Assert.Equal(100, Field<ListBox>(activity, "listmember").Items.Count);
             }
             finally { CloseAll(); }
         }

@@ -882,10 +882,10 @@ Namespace C1.Win.C1FlexGrid
         Private Sub View_DataError(ByVal sender As Object, ByVal e As DataGridViewDataErrorEventArgs) Handles View.DataError
             e.ThrowException = False
         End Sub
-        Private Sub View_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles View.Enter
+        Private Sub View_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles View.GotFocus
             OnGotFocus(e)
         End Sub
-        Private Sub View_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles View.Leave
+        Private Sub View_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles View.LostFocus
             OnLostFocus(e)
         End Sub
         Private Sub View_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles View.MouseEnter

@@ -170,5 +170,6 @@ BEGIN
     INSERT INTO Columns (ID) VALUES (@id)
     INSERT INTO Activities (ID) VALUES (@id)
     INSERT INTO Activities1 (ID) VALUES (@id)
+    INSERT INTO Visibility (ID) VALUES (@id)
 END
 GO

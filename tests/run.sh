@@ -11,7 +11,11 @@ status=0
 for dll in tests/*/bin/Release/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   echo "== $name"
-  timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noappdomain -xml "$out/$name.xml" || status=1
+  # Mono's WinForms may fail in finalizers at shutdown, after the results are written:
+  # the results file decides, and an assembly without one has failed.
+  timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noappdomain -xml "$out/$name.xml" \
+    || echo "(runner for $name exited with $?)"
+  [ -s "$out/$name.xml" ] || { echo "$name: no results"; status=1; }
 done
 python3 - "$out" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
@@ -20,5 +24,6 @@ for x in glob.glob(sys.argv[1] + "/*.xml"):
     for a in ET.parse(x).getroot().iter("assembly"):
         p += int(a.get("passed", 0)); f += int(a.get("failed", 0)) + int(a.get("errors", 0)); s += int(a.get("skipped", 0))
 print(f"{p} passed, {f} failed, {s} skipped")
+sys.exit(1 if f else 0)
 PY
 exit $status

@@ -137,6 +137,9 @@ namespace User
             string[] aa = new string[col.Count];
             col.CopyTo(aa, 0);
             Array.Sort(aa);
+            // In ascending order of the saved DisplayIndex each column moves behind the others. Mono sorts the columns
+            // by DisplayIndex after each change (a tie lands on either side) and takes an index past the last one; .NET wants Count - 1.
+            int end = grid.Columns.Count - (Type.GetType("Mono.Runtime") == null ? 1 : 0);
             foreach (string s1 in aa)
             {
                 string[] words = s1.Split(',');
@@ -145,7 +148,7 @@ namespace User
                 int t = int.Parse(words[3]);
                 if (t >= grid.Columns.Count)
                     continue;
-                grid.Columns[t].DisplayIndex = short.Parse(words[0]);
+                grid.Columns[t].DisplayIndex = end;
                 grid.Columns[t].Width = short.Parse(words[1]);
                 grid.Columns[t].Visible = bool.Parse(words[2]);
                 grid.Columns[t].HeaderText = words[5];

@@ -536,6 +536,9 @@ namespace User.Tests
                     Assert.False(grids[g].Columns[hidden[g]].Visible);
                 }
                 grids[0].Columns["Email"].Width = 222;
+                grids[0].Columns["Email"].DisplayIndex = 2;   // moved left, as a drag of its header does
+                Func<DataGridView, string> order = grid => string.Join(",", grid.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.DisplayIndex).Select(c => c.Name));
+                var saved = order(grids[0]);
                 Messages(() => Call(form, "savecolumnorder_Click", null, EventArgs.Empty));
                 Assert.Equal(1, restarts);
                 Assert.Equal(false, Scalar(db, "SELECT dgVisibility FROM Visibility1 WHERE dgHeadertext = '" + grids[0].Columns["FirstName"].HeaderText + "' AND patternID = '1'"));
@@ -546,6 +549,7 @@ namespace User.Tests
                 var dg = Field<DataGridView>(form, "dg");
                 Assert.False(dg.Columns["FirstName"].Visible);
                 Assert.Equal(222, dg.Columns["Email"].Width);
+                Assert.Equal(saved, order(dg));
                 Assert.False(Field<DataGridView>(form, "dg1").Columns["Description"].Visible);
             }
             finally

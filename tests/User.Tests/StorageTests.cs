@@ -213,6 +213,25 @@ namespace User.Tests
             finally { Ui.CloseAll(); }
         }
 
+        [Fact]
+        public void A_pattern_added_in_Pattern_has_the_storage_activities_and_search_row_of_the_first()
+        {
+            var cs = Ui.Connect("StoragePattern");
+            try
+            {
+                var form = new Pattern();
+                form.Show();
+                form.newpattern.Text = "Pattern 2";
+                Ui.Answering(() => form.btnAdd.PerformClick());
+                form.listPattern.SelectedIndex = form.listPattern.Items.Count - 1;
+                form.btnChoose.PerformClick();
+                Assert.Equal(1L, Convert.ToInt64(Ui.Scalar(cs, "SELECT COUNT(*) FROM VisibilityS WHERE ID = " + ApplicationData.getInstance().Pattern3)));
+                new StorageActivity().Show();
+                Assert.Equal(new[] { "IN", "OUT", "ORDER" }, StorageActivity.list.Items.Cast<string>().Skip(1).ToArray());
+            }
+            finally { Ui.CloseAll(); ApplicationData.getInstance().Pattern3 = "1"; }
+        }
+
         static StorageHistory OpenHistory(string activity)
         {
             var form = new StorageHistory();

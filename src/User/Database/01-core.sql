@@ -169,7 +169,8 @@ BEGIN
     SET @id = SCOPE_IDENTITY()
     INSERT INTO Columns (ID) VALUES (@id)
     INSERT INTO Activities (ID) VALUES (@id)
-    INSERT INTO Activities1 (ID) VALUES (@id)
+    INSERT INTO Activities1 (ID, Activity1, Activity2, Activity3) VALUES (@id, 'IN', 'OUT', 'ORDER')
     INSERT INTO Visibility (ID) VALUES (@id)
+    INSERT INTO VisibilityS (ID) VALUES (@id)
 END
 GO

@@ -4,15 +4,23 @@ using System.Windows.Forms;
 
 namespace User
 {
-    //Show or hide the columns of DataInterface's records grid
+    //Show or hide the columns of DataInterface's records grid; HideColumns1, HideColumnsS and HideColumnsS1 hand in their grids
     public partial class HideColumns : Form
     {
-        CheckedListBox list;
+        protected CheckedListBox list;
         Button close;
+        Func<DataGridView> grid, pattern;   // the grid whose columns are shown or hidden, and Main's grid of the pattern's columns
 
-        public HideColumns()
+        public HideColumns() : this("HideColumns", () => DataInterface.dgcopy, () => Main.dgdata1)
         {
+        }
+
+        protected HideColumns(string name, Func<DataGridView> grid, Func<DataGridView> pattern)
+        {
+            this.grid = grid;
+            this.pattern = pattern;
             InitializeComponent();
+            this.Name = name;
         }
 
         void InitializeComponent()
@@ -39,9 +47,9 @@ namespace User
         //Columns that Main shows for the pattern, checked when visible
         void HideColumns_Load(object sender, EventArgs e)
         {
-            foreach (DataGridViewColumn c in DataInterface.dgcopy.Columns)
+            foreach (DataGridViewColumn c in grid().Columns)
             {
-                DataGridViewColumn m = Main.dgdata1.Columns[c.Name];
+                DataGridViewColumn m = pattern().Columns[c.Name];
                 if (m == null || m.Visible == false)
                     continue;
                 list.Items.Add(c.HeaderText, c.Visible);
@@ -52,7 +60,7 @@ namespace User
         void list_ItemCheck(object sender, ItemCheckEventArgs e)
         {
             string header = list.Items[e.Index].ToString();
-            foreach (DataGridViewColumn c in DataInterface.dgcopy.Columns)
+            foreach (DataGridViewColumn c in grid().Columns)
                 if (c.HeaderText == header)
                     c.Visible = e.NewValue == CheckState.Checked;
         }

@@ -452,6 +452,7 @@ namespace User.Tests
                 Assert.Equal(trial, Messages(() => activity = Menu<DataActivity>(main, "menuDataActivity")));
                 Field<ComboBox>(activity, "member").SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
                 Assert.Equal(100, Field<ListBox>(activity, "listmember").Items.Count);
+                Assert.All(new[] { "first", "previous", "next", "last", "filter" }, n => Assert.False(Field<Control>(activity, n).Enabled));
             }
             finally { CloseAll(); }
         }

@@ -622,7 +622,7 @@ Namespace Infragistics.Win.UltraWinToolbars
             Next
             If top Is Nothing Then top = mContainer
             For i As Integer = top.Controls.Count - 1 To 0 Step -1
-                If TypeOf top.Controls(i) Is ToolStrip AndAlso top.Controls(i).Tag Is Me Then top.Controls.RemoveAt(i)
+                If TypeOf top.Controls(i) Is ToolStrip AndAlso top.Controls(i).Tag Is Me Then top.Controls(i).Dispose()
             Next
             Dim height As Integer = 0
             Dim strips As New List(Of ToolStrip)

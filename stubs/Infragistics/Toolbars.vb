@@ -332,6 +332,10 @@ Namespace Infragistics.Win.UltraWinToolbars
             Dim m As ToolStripDropDownItem = If(inMenu, CType(New ToolStripMenuItem, ToolStripDropDownItem), New ToolStripDropDownButton)
             Dim root As PopupControlContainerTool = If(TryCast(Manager.Tools.Find(Key), PopupControlContainerTool), Me)
             AddHandler m.DropDownOpening, Sub(s As Object, e As EventArgs)
+                                              ' a dropped host must not dispose the shared panel when it is finalized
+                                              For Each old As ToolStripItem In m.DropDownItems
+                                                  If TypeOf old Is ToolStripControlHost Then GC.SuppressFinalize(old)
+                                              Next
                                               m.DropDownItems.Clear()
                                               If root.Control IsNot Nothing Then m.DropDownItems.Add(New ToolStripControlHost(root.Control))
                                           End Sub

@@ -11,8 +11,7 @@ status=0
 for dll in tests/*/bin/Release/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
   echo "== $name"
-  # Mono's WinForms may fail in finalizers at shutdown, after the results are written:
-  # the results file decides, and an assembly without one has failed.
+  # The results file decides; an assembly without one (crashed, hung) has failed.
   timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noappdomain -xml "$out/$name.xml" \
     || echo "(runner for $name exited with $?)"
   [ -s "$out/$name.xml" ] || { echo "$name: no results"; status=1; }

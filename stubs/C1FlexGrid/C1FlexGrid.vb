@@ -400,6 +400,10 @@ Namespace C1.Win.C1FlexGrid
         Private mBorder As Util.BaseControls.BorderStyleEnum
         Private mSync As Boolean
         Protected WithEvents View As New DataGridView
+        ' the drop-down that edits a cell with a combo list, and the cell it edits (row -1: none)
+        Private WithEvents Combo As ComboBox
+        Private mComboRow As Integer = -1
+        Private mComboCol As Integer
 
         Public AllowEditing As Boolean = True
         Public AllowSorting As AllowSortingEnum
@@ -818,6 +822,65 @@ Namespace C1.Win.C1FlexGrid
                 Return
             End If
             RaiseEvent StartEdit(Me, New RowColEventArgs(e.RowIndex, e.ColumnIndex))
+            Dim list As String = If(ComboList <> "", ComboList, mCols(e.ColumnIndex).ComboList)
+            If Not String.IsNullOrEmpty(list) AndAlso Not list.StartsWith("...") Then
+                e.Cancel = True
+                ShowCombo(e.RowIndex, e.ColumnIndex, list)
+            End If
+        End Sub
+
+        ''' <summary>Edits the cell with a drop-down of the list's texts ("a|b", "#value;text|...", a header
+        ''' item before "#" items is not offered); a leading "|" lets other text be typed.</summary>
+        Private Sub ShowCombo(ByVal row As Integer, ByVal col As Integer, ByVal list As String)
+            If Combo Is Nothing Then
+                Combo = New ComboBox
+                Combo.Visible = False
+                View.Controls.Add(Combo)
+            End If
+            Combo.Items.Clear()
+            For Each it As String In list.Split("|"c)
+                If it.StartsWith("#") Then
+                    it = it.Substring(it.IndexOf(";"c) + 1)
+                ElseIf list.Contains("|#") Then
+                    Continue For
+                End If
+                If it <> "" Then Combo.Items.Add(it)
+            Next
+            Combo.DropDownStyle = If(list.StartsWith("|"), ComboBoxStyle.DropDown, ComboBoxStyle.DropDownList)
+            Combo.Font = View.Font
+            Combo.Bounds = View.GetCellDisplayRectangle(col, row, False)
+            Combo.SelectedIndex = Combo.Items.IndexOf(GetDataDisplay(row, col))
+            If Combo.DropDownStyle = ComboBoxStyle.DropDown Then Combo.Text = GetDataDisplay(row, col)
+            mComboRow = row
+            mComboCol = col
+            Combo.Visible = True
+            Combo.Focus()
+            Combo.DroppedDown = True
+        End Sub
+
+        ''' <summary>Ends the drop-down edit; a changed text is stored as the text box's would be.</summary>
+        Private Sub EndCombo(ByVal commit As Boolean)
+            If mComboRow < 0 Then Return
+            Dim row As Integer = mComboRow
+            mComboRow = -1
+            If commit AndAlso Combo.Text <> GetDataDisplay(row, mComboCol) Then
+                View_CellValuePushed(View, New DataGridViewCellValueEventArgs(mComboCol, row) With {.Value = Combo.Text})
+            End If
+            Combo.Visible = False
+            View.Focus()
+            RaiseEvent AfterEdit(Me, New RowColEventArgs(row, mComboCol))
+        End Sub
+        Private Sub Combo_SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles Combo.SelectionChangeCommitted
+            EndCombo(True)
+        End Sub
+        Private Sub Combo_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Combo.KeyDown
+            If e.KeyCode = Keys.Enter OrElse e.KeyCode = Keys.Escape Then
+                e.Handled = True
+                EndCombo(e.KeyCode = Keys.Enter)
+            End If
+        End Sub
+        Private Sub Combo_Leave(ByVal sender As Object, ByVal e As EventArgs) Handles Combo.LostFocus
+            EndCombo(True)
         End Sub
 
         Private Sub View_EditingControlShowing(ByVal sender As Object, ByVal e As DataGridViewEditingControlShowingEventArgs) Handles View.EditingControlShowing

@@ -13,19 +13,7 @@ namespace User
         //Get the last page number
         private void count()
         {
-            SqlCommand cmd = new SqlCommand("Count_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            cs.Open();
-            nlast.Text = cmd.ExecuteScalar().ToString();
-            cs.Close();
+            nlast.Text = PagedData.Count(cs, "Count_proc");
         }
 
         //Number of members shown

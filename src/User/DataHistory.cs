@@ -132,23 +132,7 @@ namespace User
         //One page (25 rows) of the activity history of the pattern
         void load()
         {
-            SqlCommand cmd = new SqlCommand("DataHistory_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageNum = new SqlParameter("@PageNum", SqlDbType.Int);
-            SqlParameter pageSize = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageNum.Direction = ParameterDirection.InputOutput;
-            pageSize.Direction = ParameterDirection.InputOutput;
-            patternId.Direction = ParameterDirection.InputOutput;
-            pageNum.Value = page.Text;
-            pageSize.Value = 25;
-            patternId.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageNum);
-            cmd.Parameters.Add(pageSize);
-            cmd.Parameters.Add(patternId);
-            daActivity.SelectCommand = cmd;
-            dsActivity.Clear();
-            daActivity.Fill(dsActivity, "DataActivity");
+            PagedData.Fill(cs, "DataHistory_proc", page.Text, daActivity, dsActivity, "DataActivity");
             ActivityBS.DataSource = dsActivity.Tables["DataActivity"];
             adg.DataSource = ActivityBS;
 
@@ -164,19 +148,7 @@ namespace User
                     c.Visible = false;
             }
 
-            SqlCommand cmdc = new SqlCommand("CountHistory_proc", cs);
-            cmdc.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSize1 = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternId1 = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSize1.Direction = ParameterDirection.InputOutput;
-            patternId1.Direction = ParameterDirection.InputOutput;
-            pageSize1.Value = 25;
-            patternId1.Value = maindata.Pattern3;
-            cmdc.Parameters.Add(pageSize1);
-            cmdc.Parameters.Add(patternId1);
-            cs.Open();
-            nlast.Text = cmdc.ExecuteScalar().ToString();
-            cs.Close();
+            nlast.Text = PagedData.Count(cs, "CountHistory_proc");
             adg_SelectionChanged(adg, EventArgs.Empty);
         }
 

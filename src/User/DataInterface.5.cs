@@ -164,23 +164,7 @@ namespace User
         //Details page of the records grid
         private void loadDetails()
         {
-            SqlCommand cmd = new SqlCommand("DataDetails2_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageNumParam = new SqlParameter("@PageNum", SqlDbType.Int);
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageNumParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageNumParam.Value = page.Text;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageNumParam);
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            daData.SelectCommand = cmd;
-            dsData.Clear();
-            daData.Fill(dsData, "DataDetails");
+            PagedData.Fill(cs, "DataDetails2_proc", page.Text, daData, dsData, "DataDetails");
             DataBS.DataSource = dsData.Tables["DataDetails"];
             source();
             records();
@@ -189,23 +173,7 @@ namespace User
         //History page of the activity grid
         private void loadHistory()
         {
-            SqlCommand cmd = new SqlCommand("DataHistory_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageNumParam = new SqlParameter("@PageNum", SqlDbType.Int);
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageNumParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageNumParam.Value = page1.Text;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageNumParam);
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            daActivity.SelectCommand = cmd;
-            dsActivity.Clear();
-            daActivity.Fill(dsActivity, "DataActivity");
+            PagedData.Fill(cs, "DataHistory_proc", page1.Text, daActivity, dsActivity, "DataActivity");
             ActivityBS.DataSource = dsActivity.Tables["DataActivity"];
             source1();
             records1();
@@ -214,72 +182,18 @@ namespace User
 
         private void count()
         {
-            SqlCommand cmd = new SqlCommand("Count_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            cs.Open();
-            nlast.Text = cmd.ExecuteScalar().ToString();
-            cs.Close();
+            nlast.Text = PagedData.Count(cs, "Count_proc");
         }
 
         private void count1()
         {
-            SqlCommand cmd = new SqlCommand("CountHistory_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            cs.Open();
-            nlast1.Text = cmd.ExecuteScalar().ToString();
-            cs.Close();
-        }
-
-        //Search the chosen columns of a table for the text, one page of 25 rows
-        private string search(string table, string[] columns, CheckBox[] chosen, string text, string pageText, SqlDataAdapter da, DataSet ds)
-        {
-            string where = "";
-            for (int i = 0; i < columns.Length; i++)
-                if (chosen[i].Checked)
-                    where += (where == "" ? "" : " OR ") + "CAST(" + columns[i] + " AS nvarchar(max)) LIKE @filter";
-            if (where == "")
-                foreach (string c in columns)
-                    where += (where == "" ? "" : " OR ") + "CAST(" + c + " AS nvarchar(max)) LIKE @filter";
-
-            SqlCommand cmd = new SqlCommand("SELECT * FROM " + table + " WHERE PatternID = @patternid AND (" + where + ") ORDER BY ID", cs);
-            cmd.Parameters.Add("@patternid", SqlDbType.NVarChar, -1).Value = maindata.Pattern3;
-            cmd.Parameters.Add("@filter", SqlDbType.NVarChar, -1).Value = "%" + text + "%";
-            int pageNum;
-            if (!int.TryParse(pageText, out pageNum) || pageNum < 1)
-                pageNum = 1;
-            da.SelectCommand = cmd;
-            ds.Clear();
-            da.Fill(ds, (pageNum - 1) * 25, 25, table);
-
-            SqlCommand cmdc = new SqlCommand("SELECT COUNT(*) FROM " + table + " WHERE PatternID = @patternid AND (" + where + ")", cs);
-            cmdc.Parameters.Add("@patternid", SqlDbType.NVarChar, -1).Value = maindata.Pattern3;
-            cmdc.Parameters.Add("@filter", SqlDbType.NVarChar, -1).Value = "%" + text + "%";
-            cs.Open();
-            int n = Convert.ToInt32(cmdc.ExecuteScalar());
-            cs.Close();
-            return n == 0 ? "1" : ((n + 24) / 25).ToString();
+            nlast1.Text = PagedData.Count(cs, "CountHistory_proc");
         }
 
         private void filtering()
         {
             CheckBox[] chosen = { r7, r8, r9, r10, r11, r12, r13, r14, r15, r16, r17, r18, r19, r20, r21, r22, r23, r24, r25, r26, r27, r28, r29, r30, r31, r32, r33, r34, r35, r36, r37, r38, r39, r40, r41, r42, r43 };
-            nlast.Text = search("DataDetails", dataColumns, chosen, filter.Text, page.Text, daData, dsData);
+            nlast.Text = PagedData.Search(cs, "DataDetails", dataColumns, chosen, filter.Text, page.Text, daData, dsData);
             DataBS.DataSource = dsData.Tables["DataDetails"];
             source();
             records();
@@ -288,7 +202,7 @@ namespace User
         private void filtering1()
         {
             CheckBox[] chosen = { t1, t2, t3, t4, t5, t6, t7, t8, t9, t10, t11, t12, t13, t14, t15, t16, t17, t18, t19, t20, t21, t22, t23, t24, t25, t26, t27, t28, t29, t30, t31, t32, t33, t34, t35, t36, t37, t38, t39, t40, t41, t42, t43 };
-            nlast1.Text = search("DataActivity", historyColumns, chosen, filter1.Text, page1.Text, daActivity, dsActivity);
+            nlast1.Text = PagedData.Search(cs, "DataActivity", historyColumns, chosen, filter1.Text, page1.Text, daActivity, dsActivity);
             ActivityBS.DataSource = dsActivity.Tables["DataActivity"];
             source1();
             records1();
@@ -298,18 +212,7 @@ namespace User
         //Color the history rows by status
         private void paint()
         {
-            if (dg1.Columns["Status"] == null)
-                return;
-            foreach (DataGridViewRow row in dg1.Rows)
-            {
-                string s = Convert.ToString(row.Cells["Status"].Value);
-                if (s == "OPEN")
-                    row.DefaultCellStyle.BackColor = Color.MistyRose;
-                else if (s == "INFO")
-                    row.DefaultCellStyle.BackColor = Color.LightYellow;
-                else
-                    row.DefaultCellStyle.BackColor = Color.White;
-            }
+            PagedData.Paint(dg1);
         }
 
         private void pageDetails()

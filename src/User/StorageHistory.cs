@@ -127,23 +127,7 @@ namespace User
         //One page (25 rows) of the storage activity history of the pattern, newest first
         void load()
         {
-            SqlCommand cmd = new SqlCommand("storagehistory_proc", cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageNum = new SqlParameter("@PageNum", SqlDbType.Int);
-            SqlParameter pageSize = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageNum.Direction = ParameterDirection.InputOutput;
-            pageSize.Direction = ParameterDirection.InputOutput;
-            patternId.Direction = ParameterDirection.InputOutput;
-            pageNum.Value = page.Text;
-            pageSize.Value = 25;
-            patternId.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageNum);
-            cmd.Parameters.Add(pageSize);
-            cmd.Parameters.Add(patternId);
-            daActivity.SelectCommand = cmd;
-            dsActivity.Clear();
-            daActivity.Fill(dsActivity, "StorageActivity");
+            PagedData.Fill(cs, "storagehistory_proc", page.Text, daActivity, dsActivity, "StorageActivity");
             ActivityBS.DataSource = dsActivity.Tables["StorageActivity"];
             adg.DataSource = ActivityBS;
 
@@ -165,19 +149,7 @@ namespace User
             details.Clear();
             new SqlDataAdapter(cmdd).Fill(details);
 
-            SqlCommand cmdc = new SqlCommand("countstoragehistory_proc", cs);
-            cmdc.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSize1 = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternId1 = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSize1.Direction = ParameterDirection.InputOutput;
-            patternId1.Direction = ParameterDirection.InputOutput;
-            pageSize1.Value = 25;
-            patternId1.Value = maindata.Pattern3;
-            cmdc.Parameters.Add(pageSize1);
-            cmdc.Parameters.Add(patternId1);
-            cs.Open();
-            nlast.Text = cmdc.ExecuteScalar().ToString();
-            cs.Close();
+            nlast.Text = PagedData.Count(cs, "countstoragehistory_proc");
             adg_SelectionChanged(adg, EventArgs.Empty);
         }
 

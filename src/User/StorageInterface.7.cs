@@ -88,71 +88,17 @@ namespace User
         //Last page numbers of both grids
         private void count()
         {
-            nlast.Text = scalar("storagecount_proc", null, null);
+            nlast.Text = PagedData.Count(cs, "storagecount_proc", null, null);
         }
 
         private void count1()
         {
-            nlast1.Text = scalar("countstoragehistory_proc", null, null);
-        }
-
-        private string scalar(string proc, string filterName, object filterValue)
-        {
-            SqlCommand cmd = new SqlCommand(proc, cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            if (filterName != null)
-            {
-                SqlParameter f = new SqlParameter(filterName, SqlDbType.Date);
-                f.Direction = ParameterDirection.InputOutput;
-                f.Value = filterValue;
-                cmd.Parameters.Add(f);
-            }
-            cs.Open();
-            string n = cmd.ExecuteScalar().ToString();
-            cs.Close();
-            return n;
-        }
-
-        //One page of a grid from a paging procedure
-        private void fill(string proc, string pageText, SqlDataAdapter da, DataSet ds, string table, object date)
-        {
-            SqlCommand cmd = new SqlCommand(proc, cs);
-            cmd.CommandType = CommandType.StoredProcedure;
-            SqlParameter pageNumParam = new SqlParameter("@PageNum", SqlDbType.Int);
-            SqlParameter pageSizeParam = new SqlParameter("@PageSize", SqlDbType.Int);
-            SqlParameter patternidParam = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            pageNumParam.Direction = ParameterDirection.InputOutput;
-            pageSizeParam.Direction = ParameterDirection.InputOutput;
-            patternidParam.Direction = ParameterDirection.InputOutput;
-            pageNumParam.Value = pageText;
-            pageSizeParam.Value = "25";
-            patternidParam.Value = maindata.Pattern3;
-            cmd.Parameters.Add(pageNumParam);
-            cmd.Parameters.Add(pageSizeParam);
-            cmd.Parameters.Add(patternidParam);
-            if (date != null)
-            {
-                SqlParameter f = new SqlParameter("@filter", SqlDbType.Date);
-                f.Direction = ParameterDirection.InputOutput;
-                f.Value = date;
-                cmd.Parameters.Add(f);
-            }
-            da.SelectCommand = cmd;
-            ds.Clear();
-            da.Fill(ds, table);
+            nlast1.Text = PagedData.Count(cs, "countstoragehistory_proc", null, null);
         }
 
         private void loadDetails()
         {
-            fill("storagedetails_proc", page.Text, daData, dsData, "StorageDetails", null);
+            PagedData.Fill(cs, "storagedetails_proc", page.Text, daData, dsData, "StorageDetails", null);
             DataBS.DataSource = dsData.Tables["StorageDetails"];
             source();
             records();
@@ -166,47 +112,17 @@ namespace User
                 dg_MouseClick(dg, null);
                 return;
             }
-            fill("storagehistory_proc", page1.Text, daActivity, dsActivity, "StorageActivity", null);
+            PagedData.Fill(cs, "storagehistory_proc", page1.Text, daActivity, dsActivity, "StorageActivity", null);
             ActivityBS.DataSource = dsActivity.Tables["StorageActivity"];
             source1();
             records1();
             paint();
         }
 
-        //Search the chosen columns of a table for the text, one page of 25 rows
-        private string search(string table, string[] columns, CheckBox[] chosen, string text, string pageText, SqlDataAdapter da, DataSet ds)
-        {
-            string where = "";
-            for (int i = 0; i < columns.Length; i++)
-                if (chosen[i].Checked)
-                    where += (where == "" ? "" : " OR ") + "CAST(" + columns[i] + " AS nvarchar(max)) LIKE @filter";
-            if (where == "")
-                foreach (string c in columns)
-                    where += (where == "" ? "" : " OR ") + "CAST(" + c + " AS nvarchar(max)) LIKE @filter";
-
-            SqlCommand cmd = new SqlCommand("SELECT * FROM " + table + " WHERE PatternID = @patternid AND (" + where + ") ORDER BY ID", cs);
-            cmd.Parameters.Add("@patternid", SqlDbType.NVarChar, -1).Value = maindata.Pattern3;
-            cmd.Parameters.Add("@filter", SqlDbType.NVarChar, -1).Value = "%" + text + "%";
-            int pageNum;
-            if (!int.TryParse(pageText, out pageNum) || pageNum < 1)
-                pageNum = 1;
-            da.SelectCommand = cmd;
-            ds.Clear();
-            da.Fill(ds, (pageNum - 1) * 25, 25, table);
-
-            SqlCommand cmdc = new SqlCommand("SELECT COUNT(*) FROM " + table + " WHERE PatternID = @patternid AND (" + where + ")", cs);
-            cmdc.Parameters.Add("@patternid", SqlDbType.NVarChar, -1).Value = maindata.Pattern3;
-            cmdc.Parameters.Add("@filter", SqlDbType.NVarChar, -1).Value = "%" + text + "%";
-            cs.Open();
-            int n = Convert.ToInt32(cmdc.ExecuteScalar());
-            cs.Close();
-            return n == 0 ? "1" : ((n + 24) / 25).ToString();
-        }
-
         private void filtering()
         {
             CheckBox[] chosen = { r6, r7, r8, r9, r10, r11, r12, r13, r14, r15, r16, r21, r22, r23, r24, r25, r26, r27, r28, r29, r30, r31, r32, r33, r34, r35, r36, r37, r38, r39, r40, r41, r42, r43 };
-            nlast.Text = search("StorageDetails", storageColumns, chosen, filter.Text, page.Text, daData, dsData);
+            nlast.Text = PagedData.Search(cs, "StorageDetails", storageColumns, chosen, filter.Text, page.Text, daData, dsData);
             DataBS.DataSource = dsData.Tables["StorageDetails"];
             source();
             records();
@@ -215,7 +131,7 @@ namespace User
         private void filtering1()
         {
             CheckBox[] chosen = { t1, t2, t3, t4, t5, t6, t7, t8, t9, t10, t11, t12, t13, t14, t15, t16, t17, t18, t19, t23, t24, t25, t26, t27, t28, t29, t30, t31, t32, t33, t34, t35, t36, t37, t38, t39, t40, t41, t42, t43 };
-            nlast1.Text = search("StorageActivity", storageHistoryColumns, chosen, filter1.Text, page1.Text, daActivity, dsActivity);
+            nlast1.Text = PagedData.Search(cs, "StorageActivity", storageHistoryColumns, chosen, filter1.Text, page1.Text, daActivity, dsActivity);
             ActivityBS.DataSource = dsActivity.Tables["StorageActivity"];
             source1();
             records1();
@@ -225,18 +141,7 @@ namespace User
         //Color the history rows by status
         private void paint()
         {
-            if (dg1.Columns["Status"] == null)
-                return;
-            foreach (DataGridViewRow row in dg1.Rows)
-            {
-                string s = Convert.ToString(row.Cells["Status"].Value);
-                if (s == "OPEN")
-                    row.DefaultCellStyle.BackColor = Color.MistyRose;
-                else if (s == "INFO")
-                    row.DefaultCellStyle.BackColor = Color.LightYellow;
-                else
-                    row.DefaultCellStyle.BackColor = Color.White;
-            }
+            PagedData.Paint(dg1);
         }
 
         private void pageDetails()
@@ -354,10 +259,10 @@ namespace User
         private void datefilter_ValueChanged(object sender, EventArgs e)
         {
             page.Text = "1";
-            fill("storagedate_proc", page.Text, daData, dsData, "StorageDetails", datefilter.Value.Date);
+            PagedData.Fill(cs, "storagedate_proc", page.Text, daData, dsData, "StorageDetails", datefilter.Value.Date);
             DataBS.DataSource = dsData.Tables["StorageDetails"];
             source();
-            nlast.Text = scalar("storagedatefilters_proc", "@filter", datefilter.Value.Date);
+            nlast.Text = PagedData.Count(cs, "storagedatefilters_proc", "@filter", datefilter.Value.Date);
             records();
         }
 
@@ -365,10 +270,10 @@ namespace User
         private void datefilter1_ValueChanged(object sender, EventArgs e)
         {
             page1.Text = "1";
-            fill("storagehistorydate_proc", page1.Text, daActivity, dsActivity, "StorageActivity", datefilter1.Value.Date);
+            PagedData.Fill(cs, "storagehistorydate_proc", page1.Text, daActivity, dsActivity, "StorageActivity", datefilter1.Value.Date);
             ActivityBS.DataSource = dsActivity.Tables["StorageActivity"];
             source1();
-            nlast1.Text = scalar("storagehistorydatefilters_proc", "@filter", datefilter1.Value.Date);
+            nlast1.Text = PagedData.Count(cs, "storagehistorydatefilters_proc", "@filter", datefilter1.Value.Date);
             records1();
             paint();
         }

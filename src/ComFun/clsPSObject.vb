@@ -376,23 +376,23 @@ Namespace ComFun
         End Function
     End Class
 
-    ''' <summary>A group of commands, found by key.</summary>
-    Public Class clsSqlCommands
+    ''' <summary>A list whose items are also found by their key.</summary>
+    Public MustInherit Class clsKeyedList(Of T As Class)
         Implements IEnumerable
-        Public Key As String = ""
-        Private ReadOnly mList As New List(Of clsSqlCommand)
-        Public Sub Add(ByVal cmd As clsSqlCommand)
-            mList.Add(cmd)
+        Private ReadOnly mList As New List(Of T)
+        Protected MustOverride Function KeyOf(ByVal item As T) As String
+        Public Sub Add(ByVal item As T)
+            mList.Add(item)
         End Sub
-        Default Public ReadOnly Property Item(ByVal key As String) As clsSqlCommand
+        Default Public ReadOnly Property Item(ByVal key As String) As T
             Get
-                For Each c As clsSqlCommand In mList
-                    If c.Key = key Then Return c
+                For Each c As T In mList
+                    If KeyOf(c) = key Then Return c
                 Next
                 Return Nothing
             End Get
         End Property
-        Default Public ReadOnly Property Item(ByVal index As Integer) As clsSqlCommand
+        Default Public ReadOnly Property Item(ByVal index As Integer) As T
             Get
                 Return mList(index)
             End Get
@@ -407,32 +407,19 @@ Namespace ComFun
         End Function
     End Class
 
+    ''' <summary>A group of commands, found by key.</summary>
+    Public Class clsSqlCommands
+        Inherits clsKeyedList(Of clsSqlCommand)
+        Public Key As String = ""
+        Protected Overrides Function KeyOf(ByVal item As clsSqlCommand) As String
+            Return item.Key
+        End Function
+    End Class
+
     Public Class clsSqlCommandsCollection
-        Implements IEnumerable
-        Private ReadOnly mList As New List(Of clsSqlCommands)
-        Public Sub Add(ByVal cmds As clsSqlCommands)
-            mList.Add(cmds)
-        End Sub
-        Default Public ReadOnly Property Item(ByVal key As String) As clsSqlCommands
-            Get
-                For Each c As clsSqlCommands In mList
-                    If c.Key = key Then Return c
-                Next
-                Return Nothing
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(ByVal index As Integer) As clsSqlCommands
-            Get
-                Return mList(index)
-            End Get
-        End Property
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return mList.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return mList.GetEnumerator()
+        Inherits clsKeyedList(Of clsSqlCommands)
+        Protected Overrides Function KeyOf(ByVal item As clsSqlCommands) As String
+            Return item.Key
         End Function
     End Class
 

@@ -17,8 +17,6 @@ namespace Microsoft.Practices.Prism.Commands
 
         public event EventHandler CanExecuteChanged { add { } remove { } }
 
-        public bool CanExecute() { return true; }
-
         public void Execute() { _execute(); }
 
         bool ICommand.CanExecute(object parameter) { return true; }
@@ -36,8 +34,6 @@ namespace Microsoft.Practices.Prism.Commands
         }
 
         public event EventHandler CanExecuteChanged { add { } remove { } }
-
-        public bool CanExecute(T parameter) { return true; }
 
         public void Execute(T parameter) { _execute(parameter); }
 

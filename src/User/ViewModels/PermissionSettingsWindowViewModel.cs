@@ -89,7 +89,10 @@ namespace User.ViewModels
             List<string> perm = new List<string>();
             if(PermissionRoot != null)
             {
-                perm.AddRange(FindNode(PermissionRoot.ToList()).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries));
+                foreach (var item in PermissionRoot)
+                {
+                    perm.AddRange(FindNode(item.Children.ToList()).Split(new[] { ',' }, StringSplitOptions.RemoveEmptyEntries));
+                }
             }
             if (perm.Count == 0)
             {
@@ -98,7 +101,7 @@ namespace User.ViewModels
             }
             try
             {
-                string res = string.Join(",", perm.ToArray());
+                string res = string.Join(",", perm.ToArray()).Replace(",,", ",");
                 var p = new { id = Id, permitions = res };
                 string data = JsonConvert.SerializeObject(p);
                 var result = DataRequest.Post<int?>("/role/update", data, 300000);

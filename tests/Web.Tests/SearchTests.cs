@@ -199,6 +199,34 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void TheHotelLinkOfTheResultsThePlanAndTheWeekOpensTheHotelPage()
+        {
+            var c = Hotel();
+            OpensHotel9001(c, c.Get("/Common/Search/Search_Purple.aspx?ACT=NODATE&AREAID=901&LODGNUM=3"));
+            const string path = "/Common/Search/PlanDetail.aspx?FID=9001&PID=90011&CID=5&PSN=2";
+            var page = c.Get(path);
+            OpensHotel9001(c, page);
+            SearchForm.Post(c, path, page, "img:imgbtReserve1");
+            OpensHotel9001(c, c.Get(c.Location));
+        }
+
+        /// <summary>Follows the page's link to hotel 9001's folder (/Hotel/9001 or /Hotel/9001/) as a browser does.</summary>
+        void OpensHotel9001(SiteHost.Client c, string page)
+        {
+            var href = Regex.Match(page, "href=\"(/Hotel/9001/?)\"").Groups[1].Value;
+            Assert.NotEqual("", href);
+            c.Get(href);
+            if (c.Location != null)
+            {
+                Assert.Equal("http://127.0.0.1:" + host.Port + "/Hotel/9001/", c.Location);   // the folder, on the port the browser used
+                c.Get("/Hotel/9001/");
+            }
+            Assert.Equal(System.Net.HttpStatusCode.OK, c.Status);
+            Assert.Contains("検索ホテル9001(ホテルTOP)", c.Body);
+            Assert.Contains("検索プラン90011", c.Body);
+        }
+
+        [Fact]
         public void WeekChangesPersonsAndWeeksAndAPriceStartsTheBooking()
         {
             var c = Hotel();

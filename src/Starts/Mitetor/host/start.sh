@@ -66,8 +66,12 @@ http {
     listen 127.0.0.1:$port;
     root $site;
     location / {
+      # a folder URL serves the folder's index.aspx (a facility folder /Hotel/NNNN/ through SitePathProvider)
+      rewrite ^(.*/)\$ \$1index.aspx last;
       fastcgi_pass 127.0.0.1:$fcgi;
       include /etc/nginx/fastcgi_params;
+      # the Host the browser sent, port included (fastcgi_params passes \$host): the server's redirects keep it
+      fastcgi_param HTTP_HOST \$http_host;
       fastcgi_param PATH_INFO "";
       fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
     }

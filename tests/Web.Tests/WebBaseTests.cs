@@ -74,11 +74,14 @@ namespace Web.Tests
         public void UnknownFacility_GoesToTheErrorPage()
         {
             var c = NewClient();
-            c.Get("/Hotel/0099/index.aspx");
-            Assert.Equal(System.Net.HttpStatusCode.Found, c.Status);
-            Assert.Contains("/Common/Error/Error.aspx?ScrErr", c.Location);
-            c.Get("/Common/Error/Error.aspx?ScrErr30002=");
-            Assert.Contains("ご指定の施設・プランは見つかりませんでした。", c.Body);
+            foreach (var page in new[] { "/Hotel/0099/index.aspx", "/Hotel/0099/data.aspx" })
+            {
+                c.Get(page);
+                Assert.Equal(System.Net.HttpStatusCode.Found, c.Status);
+                Assert.Contains("/Common/Error/Error.aspx?ScrErr", c.Location);
+                c.Get(new Uri(new Uri("http://h"), c.Location).PathAndQuery);   // the page the browser is sent to
+                Assert.Contains("ご指定の施設・プランは見つかりませんでした。", c.Body);
+            }
         }
 
         [Fact]

@@ -1,6 +1,6 @@
 // The reservation flow, history, option change and cancel (Common/Reserve) through HTTP: a member
 // signed in by the sign-in stand-in books hotel 8001's plan 80010 (1-2 persons) for two nights from
-// Night, with a breakfast (no details) and a dinner (count, time and a required question).
+// Night (the second night's stock costs more), with a breakfast (no details) and a dinner (count, time and a required question).
 using System;
 using System.Linq;
 using System.Text.RegularExpressions;
@@ -33,7 +33,7 @@ namespace Web.Tests
                 foreach (var plan in new[] { 80010, 80020 })
                     for (var d = 0; d < 2; d++)
                         for (var n = 1; n <= 2; n++)
-                            host.Insert("T_STOCK", "N_PLAN_ID,D_DATE,N_LODGING_NUM,N_STOCK,N_BASE_PRICE,N_DISP_PRICE", plan, Night.AddDays(d), n, 9, 12000, 13000);
+                            host.Insert("T_STOCK", "N_PLAN_ID,D_DATE,N_LODGING_NUM,N_STOCK,N_BASE_PRICE,N_DISP_PRICE", plan, Night.AddDays(d), n, 9, 12000 + d * 3000, 13000 + d * 3300);
                 const string oc = "N_FACILITY_ID,S_OPTION_NAME,B_OPTION_TYPE,N_BASE_PRICE,N_DISP_PRICE,N_STOCK_NUM,B_SALE_STATE,B_PRERESERVE_FLAG," +
                     "S_PRICE_UNIT,S_COUNT_TYPE,B_TIME_FLAG,S_OPTION_TIME,N_USER_MIN_NUM,N_USER_MAX_NUM,S_SUB_QUESTION_TEXT,B_DISP_SUB_QUESTION";
                 host.Insert("T_OPTION", oc, 8001, "朝食", "0", 1000, 1200, 0, "0", "1", "1名", "0", "0", "", 1, 2, "", "0");
@@ -88,7 +88,11 @@ namespace Web.Tests
 
         static string Book(SiteHost.Client c, string member)
         {
-            var page = SearchForm.Post(c, "/", ToConfirmation(c, member), "btn:btNext");
+            return Number(SearchForm.Post(c, "/", ToConfirmation(c, member), "btn:btNext"));
+        }
+
+        static string Number(string page)
+        {
             var no = Regex.Match(page, "予約番号：\\s*(?:<[^>]*>)*\\s*(\\d+)").Groups[1].Value;
             Assert.True(no != "", page);
             return no;
@@ -112,8 +116,7 @@ namespace Web.Tests
             var confirmation = ToConfirmation(c, "r-book");
             Assert.Contains("予約内容の確認", confirmation);
             Assert.Contains("合計", confirmation);
-            var no = Regex.Match(SearchForm.Post(c, "/", confirmation, "btn:btNext"), "予約番号：\\s*(?:<[^>]*>)*\\s*(\\d+)").Groups[1].Value;
-            Assert.NotEqual("", no);
+            var no = Number(SearchForm.Post(c, "/", confirmation, "btn:btNext"));
             Assert.Equal("r-book", Scalar("SELECT S_UNIQUE_ID FROM T_RESERVE WHERE S_RESERVE_NO = @no", no));
             Assert.Equal(2L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM T_RESERVE_DATE WHERE S_RESERVE_NO = @no", no)));
             Assert.Equal("19:00", Scalar("SELECT S_RESERVATION_TIME FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '夕食' AND S_RESERVE_NO = @no", no));
@@ -134,16 +137,21 @@ namespace Web.Tests
         public void TheHistoryListsTheReservationAndItsDetailPopup()
         {
             var c = new SiteHost.Client(host);
-            var no = Book(c, "r-hist");
+            var confirmation = ToConfirmation(c, "r-hist");
+            Assert.Contains("アレルギーは？</span> あり", confirmation);   // the question and the answer chosen
+            var total = Regex.Match(confirmation, "lblTotalMoney\">([\\d,]+)<").Groups[1].Value;
+            var no = Number(SearchForm.Post(c, "/", confirmation, "btn:btNext"));
             var list = SignIn(c, "r-hist", "R", "");
             Assert.Contains(no, list);
+            Assert.Matches("lblSum[^\"]*\">" + total + "<", list);       // the same total as confirmed, second night dearer
             Assert.Contains("予約ホテル", list);
             var clicked = SearchForm.Post(c, "/", list, "btn:" + SearchForm.After(list, no, "btnDetail"));
             Assert.Contains("ReservePopupShow.aspx", clicked);
             var popup = c.Get("/Common/Reserve/ReservePopupShow.aspx");
             Assert.Contains("予約ツイン", popup);
             Assert.Contains("東京都新宿区1-1", popup);
-            Assert.Contains("アレルギーは？", popup);
+            Assert.Contains("アレルギーは？</span> あり", popup);
+            Assert.Contains(total + " 円", popup);
         }
 
         [Fact]
@@ -161,6 +169,8 @@ namespace Web.Tests
             page = SearchForm.Post(c, "/", page, "btn:btNext", "dlOptionFirst$ctl00$dlOptionSecond$ctl00$rblNesQuestion", "1",
                 "dlOptionFirst$ctl01$dlOptionSecond$ctl00$rblNesQuestion", "2");
             Assert.Contains("オプション変更の確認", page);
+            Assert.Contains("アレルギーは？</span> なし", page);
+            Assert.Contains("アレルギーは？</span> あり", page);
             page = SearchForm.Post(c, "/", page, "btn:btNext");
             Assert.Contains("オプションを変更しました", page);
             Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '朝食' AND S_RESERVE_NO = @no", no)));

@@ -175,8 +175,10 @@ namespace Starts.Mitetor.User.Common.Reserve
 
 					optionItem.D_CHECKIN_DATE     = strChk_Day;
 
-					optionItem.N_SPECIAL_BASE_PRICE = "0";
-					optionItem.N_SPECIAL_DISP_PRICE = "0";
+					// 宿泊日の在庫料金とプラン料金の差（特別日料金）
+					DataTable dtStock = new Stock().GetPlanStockPrice(int.Parse(_arg.formbase.N_PLAN_ID), DateTime.Parse(strChk_Day));
+					optionItem.N_SPECIAL_BASE_PRICE = string.Format("{0}", Utility.ToInt(dtStock.Rows[0]["PLAN_STOCK_N_BASE_PRICE"]) - int.Parse(_arg.formbase.N_PLAN_BASE_PRICE));
+					optionItem.N_SPECIAL_DISP_PRICE = string.Format("{0}", Utility.ToInt(dtStock.Rows[0]["PLAN_STOCK_N_DISP_PRICE"]) - int.Parse(_arg.formbase.N_PLAN_DISP_PRICE));
 				}
 
 				for(int cnt2 = 0; cnt2 < dlOptionSecond.Controls.Count; cnt2++)

@@ -273,7 +273,8 @@ Namespace ComFun
         End Function
 
         Public Sub Remove(ByVal item As Object)
-            If TypeOf item Is String Then item = Me.Item(item)
+            ' A key is looked up by the collection's own Item, whatever type the caller passes.
+            If Not TypeOf item Is clsPSCollectionItem Then item = CObj(Me).Item(item)
             If item IsNot Nothing AndAlso List.Contains(item) Then List.Remove(item)
         End Sub
 

@@ -14,7 +14,7 @@ CREATE TABLE pbSysUsers (
 GO
 
 INSERT INTO pbSysUsers (UserID, Password, UserGroup, CCID, IsStopped, IsAllowRepeatLogin, IsManager)
-VALUES ('Admin', 'admin', 0, '', 0, 1, 1)
+VALUES ('Admin', 'admin', 1, '', 0, 1, 1)
 GO
 
 CREATE TABLE pbSystemParam (

@@ -8,6 +8,10 @@ CREATE TABLE pbUserGroup (
 )
 GO
 
+-- Admin's user group (UserGroup 1 in 01-login.sql).
+INSERT INTO pbUserGroup (GroupName) VALUES (N'系统管理')
+GO
+
 CREATE TABLE pbDepartment (
     DepartmentNo int IDENTITY(1,1) PRIMARY KEY,
     DepartmentID nvarchar(20) NULL,

@@ -53,8 +53,12 @@ Namespace Infragistics.Win.UltraWinTree
             node.ApplyPending()
             Return node
         End Function
+        ''' <summary>A removed active node hands the activation to its previous sibling, else its parent.</summary>
         Public Sub Remove(ByVal node As TreeNode)
+            Dim tree As TreeView = If(node.IsSelected, node.TreeView, Nothing)
+            Dim nextActive As TreeNode = If(node.PrevNode, node.Parent)
             mNodes.Remove(node)
+            If tree IsNot Nothing Then tree.SelectedNode = nextActive
         End Sub
         Public Sub Clear()
             mNodes.Clear()

@@ -142,6 +142,12 @@ Public Class RightsJobsTests
             vsRight.SetCellCheck(row, vsRight.Cols("UR_Delete").Index, C1.Win.C1FlexGrid.CheckEnum.Unchecked)
             Run(frm, "vsRight_AfterEdit", vsRight, New C1.Win.C1FlexGrid.RowColEventArgs(row, vsRight.Cols("UR_Delete").Index))
             Assert.Equal(C1.Win.C1FlexGrid.CheckEnum.TSGrayed, vsRight.GetCellCheck(row, vsRight.Cols("AllRight").Index))
+            ' the view right's scope chosen three times: the last choice is kept
+            vsRight.Row = row
+            vsRight.Col = vsRight.Cols("UR_View").Index
+            For Each opt As String In {"optRightApplySameGroup", "optRightApplyAll", "optRightApplySelf"}
+                DirectCast(Field(frm, opt), RadioButton).Checked = True
+            Next
             ' a login host, a city, and a date limit
             Click(frm, "btnAddHostRow")
             Dim vsHost As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsHost")
@@ -163,6 +169,9 @@ Public Class RightsJobsTests
         Assert.True(r.FillUserRight(no))
         Assert.True(r.HasRight(Enum_UserRight.UR_View Or Enum_UserRight.UR_Modify, "M_OrderList", -1))
         Assert.False(r.HasRight(Enum_UserRight.UR_Delete, "M_OrderList", -1))
+        Dim scopes As clsFunRightApplys = r.FunRights.ItemByDept(-1, "M_OrderList").FunRightApplys
+        Assert.Equal(1, scopes.Count)
+        Assert.Equal(Enum_UserRightApply.URA_Self, scopes.Item(Enum_UserRight.UR_View).UserRightApply)
         Assert.Equal("PC-01", DirectCast(r.UserLoginHosts.ItemByEntry(1), clsUserLoginHost).HostName)
         Assert.Equal("北京", DirectCast(r.UserRelativeToCitys.ItemByEntry(1), clsUserRelativeToCity).CityName)
         Assert.True(r.LoginDateTime.IsDateLimited)
@@ -353,8 +362,21 @@ Public Class RightsJobsTests
         Assert.Equal(2, no)
     End Sub
 
+    ''' <summary>Types text into the next input box and accepts it.</summary>
+    Private Shared Sub Answer(ByVal text As String)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
+                                If f Is Nothing Then Return
+                                tm.Stop()
+                                f.Controls.OfType(Of TextBox)().Single().Text = text
+                                f.AcceptButton.PerformClick()
+                            End Sub
+        tm.Start()
+    End Sub
+
     <Fact>
-    Public Sub GroupIsAddedFromTheUserListsTypeTree()
+    Public Sub GroupIsAddedRenamedAndDeletedInTheUserListsTypeTree()
         UseDatabase("AppJobTypeTree")
         Using main As New frmMain
             main.Show()
@@ -362,26 +384,28 @@ Public Class RightsJobsTests
             Dim lst As frmRecordListForm = ListForm(main)
             lst.ActiveControl = lst.TypeControl
             ' the name is asked for with an input box
-            Dim tm As New Timer With {.Interval = 50}
-            AddHandler tm.Tick, Sub()
-                                    Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Modal)
-                                    If f Is Nothing Then Return
-                                    tm.Stop()
-                                    f.Controls.OfType(Of TextBox)().Single().Text = "财务部"
-                                    f.AcceptButton.PerformClick()
-                                End Sub
-            tm.Start()
+            Answer("财务部")
             Run(lst, "DoAction", "AddNew")
-            Assert.Equal("财务部", CStr(Scalar("Select GroupName From pbUserGroup")))
-            Assert.Equal("财务部", lst.TypeControl.ActiveNode.Text)
+            Answer("财务科")
+            Run(lst, "DoAction", "Modify")
+            Dim no As Integer = CInt(Val(lst.TypeControl.ActiveNode.Key))
+            Assert.Equal("财务科", lst.TypeControl.ActiveNode.Text)
+            Assert.Equal("财务科", CStr(Scalar("Select GroupName From pbUserGroup Where GroupNo = " & no)))
+            ' deleted: the row is gone and another node is active
+            Run(lst, "DoAction", "Delete")
+            Assert.Equal(0, CInt(Scalar("Select Count(*) From pbUserGroup Where GroupNo = " & no)))
+            Assert.NotNull(lst.TypeControl.ActiveNode)
             lst.Close()
         End Using
     End Sub
 
     <Fact>
-    Public Sub EmployeeListOpensOnceItsListRightIsGranted()
+    Public Sub EmployeeListOpensOnceTheManagerGrantsHimselfItsListRight()
         UseDatabase("AppJobEmpList")
         ExecuteCommand("Insert Into pbEmployee(EmpID,EmpName,IsMarried,bFired) Values('E001','张三',0,0)")
+        ' a group of other users: the rights form must not fall back to it
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Select 'Clerk','',Max(GroupNo),'',0,0,0 From pbUserGroup")
         CurUser.FillValue(CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Admin'")))
         CurUser.PropertyValue("SystemID") = Enum_SystemID.ES_CRM
         Dim employees As Object = Activator.CreateInstance(GetType(clsUserEdit).Assembly.GetType("User.clsEmployeeEdit"))
@@ -391,24 +415,26 @@ Public Class RightsJobsTests
             Assert.Empty(main.MdiChildren)
             Assert.Equal("您没有在职员维护中进行查看列表的权限。", Messages.Last())
 
-            Using frm As New frmUserRight
-                frm.UserNo = CurUser.UserNo
-                frm.UserGroupNo = CurUser.UserGroupNo
-                frm.Show()
-                Application.DoEvents()
-                Dim vsRight As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsRight")
-                Dim row As Integer = -1
-                For i As Integer = vsRight.Rows.Fixed To vsRight.Rows.Count - 1
-                    If CStr(vsRight.Rows(i).UserData) = "M_Employee" Then row = i
-                Next
-                Dim col As Integer = vsRight.Cols("UR_ViewList").Index
-                Dim args As New C1.Win.C1FlexGrid.RowColEventArgs(row, col)
-                Run(frm, "vsRight_BeforeEdit", vsRight, args)
-                Assert.False(args.Cancel)
-                vsRight.SetCellCheck(row, col, C1.Win.C1FlexGrid.CheckEnum.Checked)
-                Run(frm, "vsRight_AfterEdit", vsRight, args)
-                frm.DoAction("AssignRight")
-            End Using
+            ' 授权 on Admin's row of the user list opens the rights form on Admin
+            Call New clsUserEdit().ShowList()
+            Dim users As frmRecordListForm = ListForm(main)
+            users.ListControl.Row = users.ListControl.Rows.Fixed
+            WhenShown(Of frmUserRight)(Sub(frm)
+                                           Dim vsRight As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsRight")
+                                           Dim row As Integer = -1
+                                           For i As Integer = vsRight.Rows.Fixed To vsRight.Rows.Count - 1
+                                               If CStr(vsRight.Rows(i).UserData) = "M_Employee" Then row = i
+                                           Next
+                                           Dim col As Integer = vsRight.Cols("UR_ViewList").Index
+                                           Dim args As New C1.Win.C1FlexGrid.RowColEventArgs(row, col)
+                                           Run(frm, "vsRight_BeforeEdit", vsRight, args)
+                                           Assert.False(args.Cancel)
+                                           vsRight.SetCellCheck(row, col, C1.Win.C1FlexGrid.CheckEnum.Checked)
+                                           Run(frm, "vsRight_AfterEdit", vsRight, args)
+                                           frm.DoAction("AssignRight")
+                                       End Sub)
+            Run(users, "DoAction", "AssignRight")
+            users.Close()
             employees.ShowList(-1, "", True, False, True)
             Dim lst As frmRecordListForm = ListForm(main)
             Assert.Equal(1, lst.ListControl.Rows.Count - lst.ListControl.Rows.Fixed)

@@ -2,6 +2,7 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace User
@@ -318,7 +319,7 @@ namespace User
         {
             listBox1.Items.Clear();
             string[] names = { "Date", "Time", "DataBaseUsername", "EmailFrom", "EmailTo", "Username", "FirstName", "LastName", "Subject", "Message", "Company", "Department", "Office", "Pattern" };
-            foreach (DataGridViewRow row in dg.SelectedRows)
+            foreach (DataGridViewRow row in dg.Rows.Cast<DataGridViewRow>().Where(r => r.Cells.Cast<DataGridViewCell>().Any(c => c.Selected)))
             {
                 foreach (string n in names)
                 {

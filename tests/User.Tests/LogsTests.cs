@@ -89,6 +89,32 @@ namespace User.Tests
         }
 
         [Fact]
+        public void SentEmail_prints_the_mails_whose_cells_are_selected()
+        {
+            var cs = Ui.Connect("LogsMailPrint");
+            try
+            {
+                Mail(cs, "sa", "Invoice 1", "Ann");
+                Mail(cs, "sa", "Offer", "Bob");
+                Mail(cs, "sa", "Invoice 2", "Cid");
+                var form = new SentEmail();
+                form.Show();
+                var dg = Ui.Get<DataGridView>(form, "dg");
+                dg.ClearSelection();
+                foreach (var r in dg.Rows.Cast<DataGridViewRow>().Where(r => (string)r.Cells["Subject"].Value != "Offer"))
+                    r.Cells["Subject"].Selected = true;
+                Ui.Call(form, "print_Click", form, EventArgs.Empty);
+                var file = Path.GetTempFileName();
+                Application.OpenForms.OfType<Print1>().Single().write(file);
+                var lines = File.ReadAllLines(file);
+                Assert.Contains("Invoice 1", lines);
+                Assert.Contains("Invoice 2", lines);
+                Assert.DoesNotContain("Offer", lines);
+            }
+            finally { Ui.CloseAll(); }
+        }
+
+        [Fact]
         public void TimeFrame_filters_the_logins_and_prints_the_selected_ones()
         {
             var cs = Ui.Connect("LogsTime");
@@ -98,6 +124,10 @@ namespace User.Tests
                 var form = new TimeFrame();
                 form.Show();
                 var dg = Ui.Get<DataGridView>(form, "dg");
+                Assert.Equal(2, dg.Rows.Count);
+                Ui.Call(form, "first_Click", form, EventArgs.Empty);
+                Ui.Call(form, "previous_Click", form, EventArgs.Empty);
+                Assert.Equal("1", Ui.Get<TextBox>(form, "page").Text);
                 Assert.Equal(2, dg.Rows.Count);
                 Ui.Get<CheckBox>(form, "ch12").Checked = true;
                 Ui.Get<TextBox>(form, "username").Text = "bo";

@@ -618,7 +618,10 @@ namespace User
             dgadd.BringToFront();
             foreach (DataGridViewColumn dc in dg.Columns)
             {
-                dgadd.Columns.Add((DataGridViewColumn)dc.Clone());
+                DataGridViewColumn c = (DataGridViewColumn)dc.Clone();
+                //Mono's Clone shares dg's header cell: after dgadd.Columns.Clear() it keeps dgadd's column index and dg cannot paint it
+                c.HeaderCell = new DataGridViewColumnHeaderCell { Value = dc.HeaderText };
+                dgadd.Columns.Add(c);
             }
             dgadd.Rows.Add();
             dgadd.Columns["Username"].HeaderCell.Style.ForeColor = Color.Red;

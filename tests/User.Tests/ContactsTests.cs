@@ -627,6 +627,28 @@ namespace User.Tests
         }
 
         [Fact]
+        public void DataInterface_searches_after_New_and_Quit_and_its_grid_still_paints()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsNewQuit", out db);
+            Exec(db, "INSERT INTO DataDetails (Username, FirstName, PatternID) VALUES ('mary', 'Jane', '1')");
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Call(form, "btnNew_Click", null, EventArgs.Empty);
+                Call(form, "btnQuit_Click", null, EventArgs.Empty);
+                Field<CheckBox>(form, "r12").Checked = true;
+                Field<Control>(form, "filter").Text = "Jane";
+                Call(form, "filter_Click", null, EventArgs.Empty);
+                Key(form, Keys.F1);
+                var dg = Field<DataGridView>(form, "dg");
+                dg.DrawToBitmap(new System.Drawing.Bitmap(dg.Width, dg.Height), dg.ClientRectangle);
+                Assert.Equal("mary", dg.Rows.Cast<DataGridViewRow>().Single().Cells["Username"].Value);
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
         public void DataActivity_pages_the_members_and_filters_them_by_the_display_column()
         {
             SqlConnectionStringBuilder db;
@@ -635,6 +657,7 @@ namespace User.Tests
             try
             {
                 var form = Menu<DataActivity>(main, "menuDataActivity");
+                Assert.Equal("Other activity", Field<ListBox>(form, "listActivity").Items[0]);
                 Field<ComboBox>(form, "member").SelectedItem = Main.dgdata1.Columns["Username"].HeaderText;
                 var members = Field<ListBox>(form, "listmember");
                 Assert.Equal(25, members.Items.Count);

@@ -140,7 +140,7 @@ namespace Starts.Mitetor.User.Common.Reserve
             DataTable dt = null;
             MitetorOption objMitetorOption = new MitetorOption();
             DateTime dtUserBday = (DateTime)Session["SSMEMBERBIRTHDAY"];//利用者誕生
-            DateTime dtArrivalDate = DateTime.Parse(_arg.formbase.D_RESERVE_DATE);//入場日
+            DateTime dtArrivalDate = _arg.formbase.D_RESERVE_DATE.Length == 8 ? DateTime.ParseExact(_arg.formbase.D_RESERVE_DATE, "yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) : DateTime.Parse(_arg.formbase.D_RESERVE_DATE);//入場日
             if (DateTime.IsLeapYear(dtUserBday.Year))
             {
                 if (dtUserBday.Month.Equals(2))
@@ -158,10 +158,10 @@ namespace Starts.Mitetor.User.Common.Reserve
                 }
             }
 
-            if (dtUserBday.Month.Equals(dtArrivalDate.Month))
+            if (dtUserBday.Month.Equals(dtArrivalDate.Month) || dtUserBday.Month.Equals(dtArrivalDate.Date.AddDays(1).Month))
             {
                 //利用者の誕生日の前日か当日 チェックイン日と誕生日が等しいもしくは、チェックイン日-1日と誕生日が等しい場合
-                if (dtArrivalDate.Day.Equals(dtUserBday.Day) || dtArrivalDate.Date.AddDays(1).Day.Equals(dtUserBday.Day))
+                if ((dtArrivalDate.Month.Equals(dtUserBday.Month) && dtArrivalDate.Day.Equals(dtUserBday.Day)) || (dtArrivalDate.Date.AddDays(1).Month.Equals(dtUserBday.Month) && dtArrivalDate.Date.AddDays(1).Day.Equals(dtUserBday.Day)))
                 {
 
                     dt = objMitetorOption.GetDateBirthdayListByFacility(int.Parse(_arg.formbase.N_FACILITY_ID),

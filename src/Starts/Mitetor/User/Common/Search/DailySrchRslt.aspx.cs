@@ -53,7 +53,7 @@ namespace Starts.Mitetor.User.Common.Search
 				this.lblLodgingDate.Text = Request.QueryString.Get(PARA_TARGET_DATE);
 				targetDate = DateTime.Parse(this.lblLodgingDate.Text);
 
-				string category = Session["SSHEADKIND"].ToString();
+				string category = Convert.ToString(Session["SSHEADKIND"]);
 				switch (category)
 				{
 					case "H":

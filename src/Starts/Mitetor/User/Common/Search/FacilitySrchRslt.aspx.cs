@@ -52,7 +52,7 @@ namespace Starts.Mitetor.User.Common.Search
         {
             if (!FLAG_TEST)
             {
-                switch (Session["SSHEADKIND"].ToString())
+                switch (Convert.ToString(Session["SSHEADKIND"]))
                 {
                     case "H":
                         categoryId = 1;

@@ -114,6 +114,8 @@ namespace Starts.Mitetor.User.Common.Search
 		{
 			drpdlYear.Items.Add(DateTime.Now.AddHours(sysDate.OZDate).Year.ToString());
 			drpdlYear.Items.Add(DateTime.Now.AddHours(sysDate.OZDate).AddYears(1).Year.ToString());
+			if(drpdlYear.Items.FindByValue(m_dtCheckInDay.Year.ToString()) != null)
+				drpdlYear.SelectedValue = m_dtCheckInDay.Year.ToString();
 			drpdlMonth.DataSource = GetDataTable(1, 12);
 			drpdlMonth.DataTextField = "Text";
 			drpdlMonth.DataValueField = "Value";

@@ -196,7 +196,7 @@ namespace Starts.Mitetor.User.Common.Search
 		/// </summary>
 		private int GetCategoryIdFromSession()
 		{
-			string strKind = Session["SSHEADKIND"].ToString();
+			string strKind = Convert.ToString(Session["SSHEADKIND"]);
 			switch (strKind)
 			{
 				case "H":

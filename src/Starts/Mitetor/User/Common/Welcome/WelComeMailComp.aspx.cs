@@ -22,7 +22,7 @@ namespace Starts.Mitetor.User.Common.Welcome
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 			// 在这里放置使用代码以初始化页面
-			strAdminCategory = Session["SSHEADKIND"].ToString();
+			strAdminCategory = Convert.ToString(Session["SSHEADKIND"]);
 
 		}
 

@@ -37,7 +37,8 @@ namespace Starts.Mitetor.User.Common.include
 				{
 					strFID = Request.QueryString["FID"];
 					if( strFID == null){
-						strFID = Session["SSFACILITYID"].ToString().PadLeft(4,'0');
+						object objSessionFID = Session["SSFACILITYID"];
+						strFID = objSessionFID == null ? "" : objSessionFID.ToString().PadLeft(4,'0');
 					}else{
 						strFID = strFID.PadLeft(4,'0');
 					}
@@ -73,10 +74,13 @@ namespace Starts.Mitetor.User.Common.include
 			result = result.ToUpper();
 			// FID探す
 			int fIDIndex = result.IndexOf("/HOTEL/");
-			if(fIDIndex >=0 && result.Length >= 10){
+			if(fIDIndex >=0 && result.Length >= fIDIndex + 11){
 				string fID = result.Substring(fIDIndex + 7,4);
-				if(int.Parse(fID) > 0){
-					return fID;
+				try{
+					if(int.Parse(fID) > 0){
+						return fID;
+					}
+				}catch(FormatException){
 				}
 			}
 			return null;

@@ -13,7 +13,7 @@ namespace Starts.Mitetor.User.Common.include
 
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			if( Session["SSHEADKIND"].ToString().Equals("O") )
+			if( Convert.ToString(Session["SSHEADKIND"]).Equals("O") )
 				this.Visible = true;
 			else
 				this.Visible = false;

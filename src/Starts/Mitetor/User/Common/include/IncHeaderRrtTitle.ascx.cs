@@ -14,7 +14,7 @@ namespace Starts.Mitetor.User.Common.include
 
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			if( Session["SSHEADKIND"].ToString().Equals("R") )
+			if( Convert.ToString(Session["SSHEADKIND"]).Equals("R") )
 				this.Visible = true;
 			else
 				this.Visible = false;

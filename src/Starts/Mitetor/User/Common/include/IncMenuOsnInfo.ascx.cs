@@ -328,6 +328,7 @@ namespace Starts.Mitetor.User.Common.include
             Session.Add(PARA_KEY_PLAN_TYPE_NAME, this.PlanTypeDropDownList.SelectedItem.Text);
             string Price = this.PriceDropDownList.SelectedValue;
             Session.Add(PARA_INDEX_PRICE, this.PriceDropDownList.SelectedIndex.ToString());
+            Session.Remove(PARA_KEY_TO_PRICE);
             if (!string.Empty.Equals(Price))
             {
                 string[] range = Price.Split('～');

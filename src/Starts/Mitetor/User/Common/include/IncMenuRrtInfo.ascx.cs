@@ -134,12 +134,14 @@ namespace Starts.Mitetor.User.Common.include
 
 					YearDropDownList.SelectedValue = strYear;
 					MonthDropDownList.SelectedValue = strMonth;
+					this.FreshDaysList(int.Parse(YearDropDownList.SelectedValue), int.Parse(MonthDropDownList.SelectedValue));
 					DayDropDownList.SelectedValue = strDay;
 				}
 				else
 				{
 					YearDropDownList.SelectedValue = DateTime.Now.Year.ToString();
 					MonthDropDownList.SelectedValue = DateTime.Now.Month.ToString();
+					this.FreshDaysList(int.Parse(YearDropDownList.SelectedValue), int.Parse(MonthDropDownList.SelectedValue));
 					DayDropDownList.SelectedValue = DateTime.Now.Day.ToString();
 				}
 
@@ -346,6 +348,7 @@ namespace Starts.Mitetor.User.Common.include
 				if (1 == strPrices.Length)
 				{
 					Session.Add(PARA_KEY_FROM_PRICE, strPrices[0]);
+					Session.Remove(PARA_KEY_TO_PRICE);
 				}
 				else if (2 == strPrices.Length)
 				{

@@ -58,7 +58,7 @@ namespace Starts.Mitetor.User.Common.include
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 
-			if (Request["paraF"]!=null)
+			if (!IsPostBack && Request["paraF"]!=null)
 				lblFirstDate.Text = Request["paraF"].ToString();
 			else if (lblFirstDate.Text =="")
 				lblFirstDate.Text = Session["SS_RSV_CAL_FIRST_DATE"].ToString();

@@ -670,6 +670,7 @@ namespace Starts.Mitetor.User.Hotel._0000
             Session.Remove("SS_ROOMCLASS_ID");
             Session.Remove("SS_ROOMCLASS_NAME");
 
+            Session.Remove("SS_PLANTYPE_ID");
             Session.Remove("SS_PLANTYPE_NAME");
 
             Session.Remove("SS_ROOMTYPE_ID");

@@ -733,8 +733,9 @@ namespace User
                         daCompany1.InsertCommand = new SqlCommand("INSERT INTO Company VALUES (@Company)", cs);
                         daCompany1.InsertCommand.Parameters.Add("@Company", SqlDbType.NVarChar).Value = textaddchange.Text;
                         cs.Open();
-                        var row = daCompany1.InsertCommand.ExecuteNonQuery();
-                        cs.Close();
+                        int row;
+                        try { row = daCompany1.InsertCommand.ExecuteNonQuery(); }
+                        finally { cs.Close(); }
                         if (row >= 1) MessageBox.Show(successful);
                         textaddchange.Clear();
                         textaddchange.Hide();
@@ -1231,9 +1232,9 @@ namespace User
                     daCompany1.DeleteCommand = new SqlCommand("DELETE FROM Company WHERE ID = @ID", cs);
                     daCompany1.DeleteCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = IDcopy.Text;
                     daDepartment1.DeleteCommand = new SqlCommand("DELETE FROM Department WHERE companyID = @companyID", cs);
-                    daDepartment1.DeleteCommand.Parameters.Add("@companyID", SqlDbType.NVarChar).Value = companyIDcopy.Text;
+                    daDepartment1.DeleteCommand.Parameters.Add("@companyID", SqlDbType.NVarChar).Value = IDcopy.Text;
                     daOffice1.DeleteCommand = new SqlCommand("DELETE FROM Office WHERE companyID = @companyID", cs);
-                    daOffice1.DeleteCommand.Parameters.Add("@companyID", SqlDbType.NVarChar).Value = companyIDcopy.Text;
+                    daOffice1.DeleteCommand.Parameters.Add("@companyID", SqlDbType.NVarChar).Value = IDcopy.Text;
                     cs.Open();
                     var row = daCompany1.DeleteCommand.ExecuteNonQuery();
                     row += daDepartment1.DeleteCommand.ExecuteNonQuery();
@@ -1261,7 +1262,7 @@ namespace User
                     daDepartment1.DeleteCommand = new SqlCommand("DELETE FROM Department WHERE ID = @ID", cs);
                     daDepartment1.DeleteCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = IDdepartmentcopy.Text;
                     daOffice1.DeleteCommand = new SqlCommand("DELETE FROM Office WHERE departmentID = @departmentID", cs);
-                    daOffice1.DeleteCommand.Parameters.Add("@departmentID", SqlDbType.NVarChar).Value = departmentIDcopy.Text;
+                    daOffice1.DeleteCommand.Parameters.Add("@departmentID", SqlDbType.NVarChar).Value = IDdepartmentcopy.Text;
                     cs.Open();
                     var row = daDepartment1.DeleteCommand.ExecuteNonQuery();
                     row += daOffice1.DeleteCommand.ExecuteNonQuery();

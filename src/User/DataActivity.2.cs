@@ -562,8 +562,14 @@ namespace User
             daAct.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = ID1.Text;
             daAct.UpdateCommand.Parameters.Add("@DataInputID", SqlDbType.NVarChar).Value = datainputID.Text;
             cs.Open();
-            daAct.UpdateCommand.ExecuteNonQuery();
-            cs.Close();
+            try
+            {
+                daAct.UpdateCommand.ExecuteNonQuery();
+            }
+            finally
+            {
+                cs.Close();
+            }
         }
 
 

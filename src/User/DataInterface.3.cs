@@ -172,6 +172,8 @@ namespace User
 
 
                         cs.Open();
+                        try
+                        {
                         byte[] picture = null;
                         if (textBox21.Text != "")
                         {
@@ -508,7 +510,11 @@ namespace User
                                 cmd.ExecuteNonQuery();
                             }
                         }
-                        cs.Close();
+                        }
+                        finally
+                        {
+                            cs.Close();
+                        }
 
                         MessageBox.Show(successful);
 
@@ -527,7 +533,7 @@ namespace User
                             DataSet ds = new DataSet();
                             cmda.Fill(ds);
                             object imageResult = imageshow.ExecuteScalar();
-                            if (imageResult != DBNull.Value)
+                            if (imageResult != null && imageResult != DBNull.Value)
                             {
                                 image1.Show();
                                 Byte[] data1 = new Byte[0];

@@ -63,7 +63,7 @@ namespace User
                 DataSet myDs = new DataSet();
                 da.Fill(myDs);
 
-                if (cmd.ExecuteScalar() != DBNull.Value)
+                if (myDs.Tables[0].Rows.Count > 0 && cmd.ExecuteScalar() != DBNull.Value)
                 {
                     image1.Show();
                     // in the byte[] we retrive the image from database 
@@ -161,7 +161,7 @@ namespace User
                 SqlDataAdapter da = new SqlDataAdapter(cmd);
                 DataSet myDs = new DataSet();
                 da.Fill(myDs);
-                if (cmd.ExecuteScalar() != DBNull.Value)
+                if (myDs.Tables[0].Rows.Count > 0 && cmd.ExecuteScalar() != DBNull.Value)
                 {
                     image1.Show();
                     // in the byte[] we retrive the image from database 

@@ -134,6 +134,8 @@ namespace User
                     insertCommand.Parameters.Add(new SqlParameter("@typeID", SqlDbType.NVarChar));
                
                     cs.Open();
+                    SqlTransaction tran = cs.BeginTransaction();
+                    insertCommand.Transaction = tran;
                     try
                     {
                     foreach (DataGridViewRow row in dg.Rows)
@@ -184,6 +186,12 @@ namespace User
                             insertCommand.ExecuteNonQuery();
                         }
                     }
+                    tran.Commit();
+                    }
+                    catch
+                    {
+                        tran.Rollback();
+                        throw;
                     }
                     finally
                     {

@@ -173,9 +173,13 @@ namespace User {
 				daDetails.UpdateCommand.Parameters.Add ("@SN", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t3.Text;
 				daDetails.UpdateCommand.Parameters.Add ("@ID", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t37.Text;
 
+            System.Data.SqlClient.SqlTransaction tr = null;
+            try
+            {
             cs.Open();
+            tr = cs.BeginTransaction();
+            daDetails.UpdateCommand.Transaction = tr;
             daDetails.UpdateCommand.ExecuteNonQuery();
-            cs.Close();
 				  
 				  daActivity.InsertCommand = new System.Data.SqlClient.SqlCommand("INSERT INTO StorageActivity VALUES (@Code, @Date, @Time, @Amount, @SN, @Supplier, @Manufacturer, @Type, @Tax, @Purchase, @Selling, @VAT, @Discount, @Remark, @DataBaseUser, @Description, @Solution, @Activity, @OtherActivity, @Status, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @supplierID, @manufacturerID, @typeID, @InfoDate)", cs);
             daActivity.InsertCommand.Parameters.Add ("@Code", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t1.Text;
@@ -236,9 +240,14 @@ namespace User {
 				    daActivity.InsertCommand.Parameters.Add ("@InfoDate", System.Data.SqlDbType.Date).Value = System.DBNull.Value;
 				}
 				
-            cs.Open();
+            daActivity.InsertCommand.Transaction = tr;
             daActivity.InsertCommand.ExecuteNonQuery();
+            tr.Commit();
+            }
+            finally
+            {
             cs.Close();
+            }
 				  
 				  Close();
 				}
@@ -289,9 +298,13 @@ namespace User {
 				 daDetails.UpdateCommand.Parameters.Add ("@SN", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t3.Text;
 				daDetails.UpdateCommand.Parameters.Add ("@ID", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t37.Text;
 
+                System.Data.SqlClient.SqlTransaction tr = null;
+                try
+                {
                 cs.Open();
+                tr = cs.BeginTransaction();
+                daDetails.UpdateCommand.Transaction = tr;
                 daDetails.UpdateCommand.ExecuteNonQuery();
-                cs.Close();
 				  
 				  daActivity.InsertCommand = new System.Data.SqlClient.SqlCommand("INSERT INTO StorageActivity VALUES (@Code, @Date, @Time, @Amount, @SN, @Supplier, @Manufacturer, @Type, @Tax, @Purchase, @Selling, @VAT, @Discount, @Remark, @DataBaseUser, @Description, @Solution, @Activity, @OtherActivity, @Status, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @supplierID, @manufacturerID, @typeID, @InfoDate)", cs);
                 daActivity.InsertCommand.Parameters.Add ("@Code", System.Data.SqlDbType.NVarChar).Value = StorageActivity.t1.Text;
@@ -352,9 +365,14 @@ namespace User {
 				    daActivity.InsertCommand.Parameters.Add ("@InfoDate", System.Data.SqlDbType.Date).Value = System.DBNull.Value;
 				  }
 				  
-                cs.Open();
+                daActivity.InsertCommand.Transaction = tr;
                 daActivity.InsertCommand.ExecuteNonQuery();
+                tr.Commit();
+                }
+                finally
+                {
                 cs.Close();
+                }
 
 				  Close();
 				}

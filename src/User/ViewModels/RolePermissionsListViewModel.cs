@@ -116,12 +116,12 @@ namespace User.ViewModels
                 string sql = string.Format(BaseSql, condition);
                 if (!string.IsNullOrEmpty(sql))
                 {
+                    DataTable?.Clear();
                     BackgroundWorker backgroundWorker = new BackgroundWorker();
                     backgroundWorker.DoWork += (sender, e) =>
                     {
                         try
                         {
-                            DataTable?.Clear();
                             IsLoading = true;
                             var dataTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse);
                             e.Result = dataTable;
@@ -153,13 +153,13 @@ namespace User.ViewModels
             {
                 if (!string.IsNullOrEmpty(BaseSql))
                 {
+                    DataTable?.Clear();
                     BackgroundWorker backgroundWorker = new BackgroundWorker();
                     backgroundWorker.DoWork += (sender, e) =>
                     {
                         try
                         {
                             string sql = string.Format(BaseSql, "");
-                            DataTable?.Clear();
                             IsLoading = true;
                             var dataTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse);
                             e.Result = dataTable;
@@ -258,7 +258,7 @@ namespace User.ViewModels
         public void SettingPerm()
         {
             Dictionary<string, string> ids = new Dictionary<string, string>();
-            for (int i = 0; i < DataTable.Rows.Count; i++)
+            for (int i = 0; DataTable != null && i < DataTable.Rows.Count; i++)
             {
                 if (bool.Parse(DataTable.Rows[i]["IsSelected"].ToString()))
                 {

@@ -125,10 +125,10 @@ namespace User.ViewModels
 
             // The query runs on a BackgroundWorker. When it is started from the UI thread,
             // RunWorkerCompleted runs back on that thread, which is where DataTable is assigned.
+            DataTable?.Clear();
             var worker = new BackgroundWorker();
             worker.DoWork += (sender, e) =>
             {
-                DataTable?.Clear();
                 IsLoading = true;
                 var dataTable = DataRequest.Query(Sql, searchParams, DataColumnUtils.IsSelectedDefaultFalse, true);
                 e.Result = dataTable;
@@ -156,7 +156,7 @@ namespace User.ViewModels
             string where = "";
             List<object> queryParams = new List<object>();
             //是否有查询功能
-            if (UserPermition.HasPermition("Q_User"))
+            if (!UserPermition.HasPermition("Q_User"))
             {
                 where += " and s. account =?";
                 queryParams.Add(Application.Current.Properties[ "Name"].ToString());
@@ -170,10 +170,10 @@ namespace User.ViewModels
                 return;
             }
 
+            DataTable?.Clear();
             var worker = new BackgroundWorker();
             worker.DoWork += (sender, e) =>
             {
-                DataTable?.Clear();
                 IsLoading = true;
                 var dataTable = DataRequest.Query(sql, queryParams.ToArray(), DataColumnUtils.IsSelectedDefaultFalse, true);
                 e.Result = dataTable;
@@ -398,7 +398,7 @@ namespace User.ViewModels
             var where = string.Format("and s.id={0}", id);
             string sql = string.Format(BaseSql, where);
             DataTable tempTable = DataTable.Clone();
-            tempTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultTrue, true);
+            tempTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
             var newRow = tempTable?.Rows[0];
             // The refreshed values are copied onto the existing row in place, which keeps its
             // position in the grid. Rows[0] throws if the user is no longer returned.

@@ -280,6 +280,38 @@ namespace User.Tests
         }
 
         [Fact]
+        public void Company_deletes_a_company_or_department_without_children_and_keeps_those_of_the_one_shown_before()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsCompanyDelete", out db);
+            Exec(db, "INSERT INTO Company (Company) VALUES ('Acme')");
+            Exec(db, "INSERT INTO Company (Company) VALUES ('Bolt')");
+            Exec(db, "INSERT INTO Department (Department, companyID) VALUES ('Sales', '1')");
+            Exec(db, "INSERT INTO Department (Department, companyID) VALUES ('Support', '1')");
+            Exec(db, "INSERT INTO Office (Office, departmentID, companyID) VALUES ('Desk', '1', '1')");
+            try
+            {
+                var form = Menu<Company>(main, "menuCompany");
+                Field<RadioButton>(form, "r1").Checked = true;
+                Call(form, "btnDelete_Click", null, EventArgs.Empty);
+                Field<ComboBox>(form, "cmbCompany").SelectedIndex = 1;   // Bolt, no departments; Acme was shown first
+                Messages(() => Call(form, "delete_Click", null, EventArgs.Empty));
+                Assert.Equal(1, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Company")));
+                Assert.Equal(2, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Department")));
+                Assert.Equal(1, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Office")));
+
+                Field<RadioButton>(form, "r2").Checked = true;
+                Call(form, "btnDelete_Click", null, EventArgs.Empty);
+                Field<ComboBox>(form, "cmbCompany").SelectedIndex = 0;
+                Field<ComboBox>(form, "cmbDepartment").SelectedIndex = 1;   // Support, no offices; Sales was shown first
+                Messages(() => Call(form, "delete_Click", null, EventArgs.Empty));
+                Assert.Equal("Sales", Scalar(db, "SELECT Department FROM Department"));
+                Assert.Equal(1, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM Office")));
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
         public void ContactsAdmin_adds_a_contact_through_ContactsAdmin1()
         {
             SqlConnectionStringBuilder db;

@@ -519,6 +519,23 @@ namespace User.Tests
         }
 
         [Fact]
+        public void DataInterface_click_on_the_grid_after_its_last_record_is_deleted_hides_the_picture()
+        {
+            SqlConnectionStringBuilder db;
+            var main = Start("ContactsDeleteLast", out db);
+            Exec(db, "INSERT INTO DataDetails (Username, PatternID) VALUES ('jdoe', '1')");
+            try
+            {
+                var form = Menu<DataInterface>(main, "menuDataInterface");
+                Messages(() => Call(form, "btnDelete_Click", null, EventArgs.Empty));
+                Assert.Equal(0, Convert.ToInt32(Scalar(db, "SELECT COUNT(*) FROM DataDetails")));
+                Call(form, "dg_MouseClick", null, new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+                Assert.False(Field<PictureBox>(form, "image1").Visible);
+            }
+            finally { CloseAll(); }
+        }
+
+        [Fact]
         public void DataInterface_searches_records_by_birthday_or_date_and_history_by_date()
         {
             SqlConnectionStringBuilder db;

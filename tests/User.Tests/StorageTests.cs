@@ -151,6 +151,24 @@ namespace User.Tests
             finally { Ui.CloseAll(); }
         }
 
+        [Fact]
+        public void Import1_saves_no_item_when_a_row_fails_midway()
+        {
+            var cs = Ui.Connect("StorageImportFail");
+            try
+            {
+                var bad = Item("A-2", "4");
+                bad[1] = "not a date";
+                var form = new Import1();
+                form.Show();
+                Ui.Get<TextBox>(form, "textBox1").Text = Ui.Xlsx(Header, Item("A-1", "10"), bad, Item("A-3", "1"));
+                Ui.Get<Button>(form, "btnload").PerformClick();
+                Assert.Throws<FormatException>(() => Ui.Answering(() => Ui.Get<Button>(form, "btndatadetails").PerformClick()));
+                Assert.Equal(0, Convert.ToInt32(Ui.Scalar(cs, "SELECT COUNT(*) FROM StorageDetails")));
+            }
+            finally { Ui.CloseAll(); }
+        }
+
         static StorageInterface OpenStorage(string code, string activity, string amount)
         {
             var form = new StorageInterface();

@@ -232,6 +232,27 @@ namespace User.Tests
         }
 
         [Fact]
+        public void StorageActivity1_keeps_the_stock_when_the_history_insert_fails()
+        {
+            var cs = Ui.Connect("StorageActivityFail");
+            try
+            {
+                AddItem(cs, "C-2", "7");
+                Ui.Exec(cs, "CREATE UNIQUE INDEX StorageActivityCode ON StorageActivity (Code)");
+                Ui.Exec(cs, "INSERT INTO StorageActivity (Code, Activity, Status) VALUES ('C-2', 'ORDER', 'OPEN')");
+                var form = new StorageActivity();
+                form.Show();
+                StorageActivity.list.SelectedIndex = StorageActivity.list.Items.IndexOf("OUT");
+                Ui.Call(form, "list_DoubleClick", StorageActivity.list, EventArgs.Empty);
+                var child = StorageActivity.panel.Controls.OfType<StorageActivity1>().Single();
+                Ui.Get<TextBox>(child, "amount").Text = "2";
+                Assert.Throws<SqlException>(() => Ui.Answering(() => Ui.Get<Button>(child, "btnSave").PerformClick()));
+                Assert.Equal("7", Ui.Scalar(cs, "SELECT Amount FROM StorageDetails WHERE Code = 'C-2'"));
+            }
+            finally { Ui.CloseAll(); }
+        }
+
+        [Fact]
         public void A_pattern_added_in_Pattern_has_the_storage_activities_and_search_row_of_the_first()
         {
             var cs = Ui.Connect("StoragePattern");

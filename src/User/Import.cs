@@ -166,7 +166,11 @@ namespace User
                     myCommand.Parameters.Add(new SqlParameter("@ImageName", SqlDbType.NVarChar));
 
                     cs.Open();
+                    SqlTransaction tran = cs.BeginTransaction();
+                    myCommand.Transaction = tran;
 
+                    try
+                    {
                     foreach (DataGridViewRow row in dg.Rows)
                     {
                         if (!row.IsNewRow)
@@ -219,7 +223,17 @@ namespace User
                             myCommand.ExecuteNonQuery();
                         }
                     }
-                    cs.Close();
+                    tran.Commit();
+                    }
+                    catch
+                    {
+                        tran.Rollback();
+                        throw;
+                    }
+                    finally
+                    {
+                        cs.Close();
+                    }
                     MessageBox.Show(lsg5);
                     btnClear.PerformClick();
                 }

@@ -58,9 +58,13 @@ namespace User
                             daDetails.UpdateCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = this.amount2.Text;
                             daDetails.UpdateCommand.Parameters.Add("@SN", SqlDbType.NVarChar).Value = s.Cells["SN"].Value.ToString();
                             daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = s.Cells["ID"].Value.ToString();
+                            SqlTransaction tr = null;
+                            try
+                            {
                             cs.Open();
+                            tr = cs.BeginTransaction();
+                            daDetails.UpdateCommand.Transaction = tr;
                             daDetails.UpdateCommand.ExecuteNonQuery();
-                            cs.Close();
 
                             //for each code selected in datagridview
                             //data input in storageactivity table for each code
@@ -130,9 +134,14 @@ namespace User
                             daActivity.InsertCommand.Parameters.Add("@manufacturerID", SqlDbType.NVarChar).Value = s.Cells["manufacturerID"].Value.ToString();
                             daActivity.InsertCommand.Parameters.Add("@typeID", SqlDbType.NVarChar).Value = s.Cells["typeID"].Value.ToString();
                             daActivity.InsertCommand.Parameters.Add("@InfoDate", SqlDbType.Date).Value = DBNull.Value;
-                            cs.Open();
+                            daActivity.InsertCommand.Transaction = tr;
                             daActivity.InsertCommand.ExecuteNonQuery();
+                            tr.Commit();
+                            }
+                            finally
+                            {
                             cs.Close();
+                            }
                             update();
                         }
                     }
@@ -184,9 +193,13 @@ namespace User
                                 daDetails.UpdateCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = this.amount2.Text;
                                 daDetails.UpdateCommand.Parameters.Add("@SN", SqlDbType.NVarChar).Value = s.Cells["SN"].Value.ToString();
                                 daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = s.Cells["ID"].Value.ToString();
+                                SqlTransaction tr = null;
+                                try
+                                {
                                 cs.Open();
+                                tr = cs.BeginTransaction();
+                                daDetails.UpdateCommand.Transaction = tr;
                                 daDetails.UpdateCommand.ExecuteNonQuery();
-                                cs.Close();
 
                                 //for each code selected in datagridview
                                 //data input in storageactivity table for each code
@@ -256,9 +269,14 @@ namespace User
                                 daActivity.InsertCommand.Parameters.Add("@manufacturerID", SqlDbType.NVarChar).Value = s.Cells["manufacturerID"].Value.ToString();
                                 daActivity.InsertCommand.Parameters.Add("@typeID", SqlDbType.NVarChar).Value = s.Cells["typeID"].Value.ToString();
                                 daActivity.InsertCommand.Parameters.Add("@InfoDate", SqlDbType.Date).Value = DBNull.Value;
-                                cs.Open();
+                                daActivity.InsertCommand.Transaction = tr;
                                 daActivity.InsertCommand.ExecuteNonQuery();
+                                tr.Commit();
+                                }
+                                finally
+                                {
                                 cs.Close();
+                                }
                                 update();
                             }
                         }

@@ -206,9 +206,13 @@ namespace User
 					daDetails.UpdateCommand.Parameters.Add("@Code", SqlDbType.NVarChar).Value = code.Text;
 					daDetails.UpdateCommand.Parameters.Add("@Amount", SqlDbType.NVarChar).Value = sum.Text;
 					daDetails.UpdateCommand.Parameters.Add("@ID", SqlDbType.NVarChar).Value = codeID.Text;
+					SqlTransaction tr = null;
+					try
+					{
 					cs.Open();
+					tr = cs.BeginTransaction();
+					daDetails.UpdateCommand.Transaction = tr;
 					daDetails.UpdateCommand.ExecuteNonQuery();
-					cs.Close();
 					
 					daActivity.InsertCommand = new SqlCommand("INSERT INTO StorageActivity VALUES (@Code, @Date, @Time, @Amount, @SN, @Supplier, @Manufacturer, @Type, @Tax, @Purchase, @Selling, @VAT, @Discount, @Remark, @DataBaseUser, @Description, @Solution, @Activity, @OtherActivity, @Status, @Pattern, @PatternID, @Collumn1, @Collumn2, @Collumn3, @Collumn4, @Collumn5, @Collumn6, @Collumn7, @Collumn8, @Collumn9, @Collumn10, @Collumn11, @Collumn12, @Collumn13, @Collumn14, @Collumn15, @Collumn16, @Collumn17, @Collumn18, @Collumn19, @Collumn20, @DataInputID, @DataID, @Year, @supplierID, @manufacturerID, @typeID, @InfoDate)", cs);
 
@@ -279,9 +283,8 @@ namespace User
 						{
 							daActivity.InsertCommand.Parameters.Add("@InfoDate", SqlDbType.Date).Value = DBNull.Value;
 						}
-						cs.Open();
+						daActivity.InsertCommand.Transaction = tr;
 						daActivity.InsertCommand.ExecuteNonQuery();
-						cs.Close();
 					}
 
 					daActivity.UpdateCommand = new SqlCommand("UPDATE StorageActivity SET Status = @Status WHERE DataInputID = @DataInputID", cs);
@@ -294,9 +297,14 @@ namespace User
 						daActivity.UpdateCommand.Parameters.Add("@Status", SqlDbType.NVarChar).Value = "OPEN";
 					}
 					daActivity.UpdateCommand.Parameters.Add("@DataInputID", SqlDbType.NVarChar).Value = datainputID.Text;
-					cs.Open();
+					daActivity.UpdateCommand.Transaction = tr;
 					daActivity.UpdateCommand.ExecuteNonQuery();
+					tr.Commit();
+					}
+					finally
+					{
 					cs.Close();
+					}
 					this.Close();
 				}
 			}

@@ -49,7 +49,7 @@ namespace Starts.Mitetor.User.Common.Search
 		}
 		private void Page_Load(object sender, System.EventArgs e)
 		{
-			string category = Session["SSHEADKIND"].ToString();
+			string category = Convert.ToString(Session["SSHEADKIND"]);
 			switch (category)
 			{
 				case "H":

@@ -58,14 +58,14 @@ namespace Starts.Mitetor.User.Common.Search {
 				return;
 			}
 			// パラメータ解析
-			m_sFacilityId = Request.Params["FID"].ToString().PadLeft(4, '0');
+			m_sFacilityId = ("" + Request.Params["FID"]).PadLeft(4, '0');
 			try {
 				m_nFacilityId = int.Parse(m_sFacilityId);
 			} catch (Exception) {
 				m_sFacilityId = "0000";
 				m_nFacilityId = 0;
 			}
-			m_sPlanId = Request.Params["PID"].ToString().PadLeft(5, '0');
+			m_sPlanId = ("" + Request.Params["PID"]).PadLeft(5, '0');
 			try {
 				m_nPlanId = int.Parse(m_sPlanId);
 			} catch (Exception) {

@@ -67,7 +67,7 @@ namespace Starts.Mitetor.User.Common.Mail
 		private void Page_Load(object sender, System.EventArgs e)
 		{
 			//新着メール
-			string strHeaderKind = Session["SSHEADKIND"].ToString();
+			string strHeaderKind = Convert.ToString(Session["SSHEADKIND"]);
 
 			switch (strHeaderKind)
 			{

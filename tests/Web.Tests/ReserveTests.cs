@@ -52,10 +52,10 @@ namespace Web.Tests
             return string.Join("&", Enumerable.Range(0, kv.Length / 2).Select(i => Uri.EscapeDataString(kv[2 * i]) + "=" + Uri.EscapeDataString(kv[2 * i + 1])));
         }
 
-        static string SignIn(SiteHost.Client c, string member, string paraP, string paraO)
+        static string SignIn(SiteHost.Client c, string member, string paraP, string paraO, string birthday = "1980/01/01")
         {
             return c.Post("/Common/Login/LoginReg.aspx?paraP=" + paraP + "&paraO=" + Uri.EscapeDataString(paraO),
-                Form("MemberId", member, "LastName", "山田", "FirstName", member, "Birthday", "1980/01/01"));
+                Form("MemberId", member, "LastName", "山田", "FirstName", member, "Birthday", birthday));
         }
 
         /// <summary>From the plan's night in the weekly calendar (Rsvlist) through the sign-in, the rooms page and the guest page.</summary>
@@ -175,6 +175,35 @@ namespace Web.Tests
             Assert.Contains("オプションを変更しました", page);
             Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '朝食' AND S_RESERVE_NO = @no", no)));
             Assert.Equal(2L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM T_RESERVE_OPTION o JOIN T_OPTION m ON m.N_OPTION_ID = o.N_OPTION_ID WHERE m.S_OPTION_NAME = '夕食' AND S_RESERVE_NO = @no", no)));
+        }
+
+        [Fact]
+        public void AnOptionChangeOffersTheBirthdayPresentOnlyForTheBirthdayOrTheDayBefore()
+        {
+            // hotel 8003 with a birthday present; a member born on the 1st of a month stays from the last day of the month before
+            // (the day before the birthday) and from the last day of the birthday's month (a month after it)
+            host.Insert("M_FACILITY", "N_FACILITY_ID,S_FACILITY_NAME,N_AREA_ID,N_SITE_CATEGORY,S_ADMIN_CATEGORY,B_PUBLISH", 8003, "誕生ホテル", 1, 1, "H", true);
+            host.Insert("T_PLAN", "N_PLAN_ID,N_FACILITY_ID,N_PLAN_CATEGORY_ID,S_PLAN_NAME,N_PLAN_TYPE_ID,N_ROOM_TYPE_ID,N_LODGING_MIN_NUMBER," +
+                "N_LODGING_MAX_NUMBER,N_NORMAL_PRICE,N_BASE_PRICE,N_DISP_PRICE,B_PUBLISH,N_ROOM_ID", 80030, 8003, 0, "誕生ツイン", 1, 1, 1, 2, 20000, 12000, 13000, true, 1);
+            host.Insert("T_OPTION", "N_FACILITY_ID,S_OPTION_NAME,B_OPTION_TYPE,N_BASE_PRICE,N_DISP_PRICE,N_STOCK_NUM,B_SALE_STATE,B_PRERESERVE_FLAG,S_PRICE_UNIT,S_COUNT_TYPE,B_TIME_FLAG,N_USER_MIN_NUM,N_USER_MAX_NUM,B_DISP_SUB_QUESTION",
+                8003, "誕生ケーキ", "1", 0, 0, 0, "0", "0", "1個", "0", "0", 1, 2, "0");
+            var first = new DateTime(DateTime.Today.AddDays(40).Year, DateTime.Today.AddDays(40).Month, 1);
+            var birthday = first.AddMonths(1);
+            var c = new SiteHost.Client(host);
+            foreach (var arrival in new[] { birthday.AddDays(-1), birthday.AddMonths(1).AddDays(-1) })
+            {
+                var no = arrival.ToString("yyMMdd") + "800300";
+                host.Insert("T_RESERVE", "S_RESERVE_NO,N_FACILITY_ID,N_PLAN_ID,N_ROOM_ID,N_ROOM_NUM,N_STAY_NUM,N_MEN_NUM,N_WOMEN_NUM,B_CHILD_FLAG,S_CHECKIN_DATE,S_CHECKIN_TIME," +
+                    "S_ACCESS_TYPE,S_UNIQUE_ID,S_LASTNAME,S_FIRSTNAME,S_TEL,S_EMAIL,S_RESERVE_STATE,S_CANCEL_PRICE,D_CANCELSTOP_DATE_TIME,D_ENTRY_DATE",
+                    no, 8003, 80030, 1, 1, 1, 1, 1, "0", arrival.ToString("yyyy/MM/dd"), "18:00", "T", "r-bday", "山田", "r-bday", "03-1234-5678",
+                    "taro@example.com", "0", "", arrival.AddDays(-1), DateTime.Now);
+                host.Insert("T_RESERVE_DATE", "S_RESERVE_NO,S_RESERVE_DATE,N_PLAN_STOCK_BASE_PRICE,N_PLAN_STOCK_DISP_PRICE", no, arrival.ToString("yyyy/MM/dd"), 12000, 13000);
+                var list = SignIn(c, "r-bday", "R", "", birthday.AddYears(-30).ToString("yyyy/MM/dd"));
+                var page = SearchForm.Post(c, "/", list, "lnk:" + SearchForm.After(list, no, "lbUpOption"));
+                page = SearchForm.Post(c, "/", page, "btn:btNext");
+                Assert.Contains("オプション変更", page);
+                Assert.Equal(arrival.AddDays(1) == birthday, page.Contains("誕生ケーキ"));
+            }
         }
 
         [Fact]

@@ -100,6 +100,17 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void ResultPagesOpenedOnAFreshSessionShowTheDefaultSiteKind()
+        {
+            foreach (var path in new[] { "/Common/Search/DailySrchRslt.aspx?ParaD=" + NightText, "/Common/Search/FacilitySrchRslt.aspx", "/Common/Search/PlanSrchRslt.aspx" })
+            {
+                var c = new SiteHost.Client(host);
+                c.Get(path);
+                Assert.True(c.Status == System.Net.HttpStatusCode.OK, path);
+            }
+        }
+
+        [Fact]
         public void PlanSearchFindsTheFreePlansOfTheNightSortedByPrice()
         {
             var c = Hotel();

@@ -102,7 +102,8 @@ namespace Web.Tests
         [Fact]
         public void ResultPagesOpenedOnAFreshSessionShowTheDefaultSiteKind()
         {
-            foreach (var path in new[] { "/Common/Search/DailySrchRslt.aspx?ParaD=" + NightText, "/Common/Search/FacilitySrchRslt.aspx", "/Common/Search/PlanSrchRslt.aspx" })
+            foreach (var path in new[] { "/Common/Search/DailySrchRslt.aspx?ParaD=" + NightText, "/Common/Search/FacilitySrchRslt.aspx", "/Common/Search/PlanSrchRslt.aspx",
+                "/Common/Search/AreaSrchRslt.aspx" })
             {
                 var c = new SiteHost.Client(host);
                 c.Get(path);

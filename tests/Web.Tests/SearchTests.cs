@@ -211,6 +211,17 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void PlanDetailWithoutItsIdsGoesToTheErrorPage()
+        {
+            foreach (var path in new[] { "/Common/Search/PlanDetail.aspx" })
+            {
+                var c = new SiteHost.Client(host);
+                c.Get(path);
+                Assert.True(c.Location != null && c.Location.Contains("/Common/Error/Error.aspx"), path);
+            }
+        }
+
+        [Fact]
         public void TheHotelLinkOfTheResultsThePlanAndTheWeekOpensTheHotelPage()
         {
             var c = Hotel();

@@ -213,7 +213,7 @@ namespace Web.Tests
         [Fact]
         public void PlanDetailWithoutItsIdsGoesToTheErrorPage()
         {
-            foreach (var path in new[] { "/Common/Search/PlanDetail.aspx" })
+            foreach (var path in new[] { "/Common/Search/PlanDetail.aspx", "/Common/Search/PlanDetail_pre.aspx" })
             {
                 var c = new SiteHost.Client(host);
                 c.Get(path);

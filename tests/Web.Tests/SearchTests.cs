@@ -144,6 +144,14 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void DetailedSearchFromADayOfNextYearPreselectsThatYear()
+        {
+            var year = (DateTime.Today.Year + 1).ToString();
+            var form = Hotel().Get("/Common/Search/HotelSearch.aspx?paraD=" + year + "/01/05");
+            Assert.Contains("<option selected=\"selected\" value=\"" + year + "\">" + year + "<", form);
+        }
+
+        [Fact]
         public void HotelsOfAnAreaPageThirtyAtATime()
         {
             var c = new SiteHost.Client(host);

@@ -52,6 +52,17 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void EndPagesOpenedOnAnExpiredSession_Show()
+        {
+            foreach (var path in new[] { "/Common/Welcome/WelComeMailComp.aspx" })
+            {
+                var c = new SiteHost.Client(host);
+                c.Get(path);
+                Assert.True(c.Status == HttpStatusCode.OK, path);
+            }
+        }
+
+        [Fact]
         public void Questionnaire_RefusesTooLongText_StoresAGoodAnswer()
         {
             const string D = "/Common/Welcome/";

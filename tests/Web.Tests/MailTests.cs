@@ -54,7 +54,7 @@ namespace Web.Tests
         [Fact]
         public void EndPagesOpenedOnAnExpiredSession_Show()
         {
-            foreach (var path in new[] { "/Common/Welcome/WelComeMailComp.aspx", "/Common/Mail/MailRegComp.aspx" })
+            foreach (var path in new[] { "/Common/Welcome/WelComeMailComp.aspx", "/Common/Mail/MailRegComp.aspx", "/Common/Mail/MailRegConf.aspx" })
             {
                 var c = new SiteHost.Client(host);
                 c.Get(path);

@@ -95,8 +95,9 @@ namespace Starts.Mitetor.User.Hotel._0000
 				} 
 				Session.Add("SSHEADKIND", "H");
 				Session.Add("SSFACILITYID", m_nFacilityId.ToString());
+				ViewState["FACILITYID"] = m_nFacilityId.ToString();
 			}else{
-				m_sFacilityId = Convert.ToString(Session["SSFACILITYID"]).PadLeft(4,'0');
+				m_sFacilityId = Convert.ToString(ViewState["FACILITYID"]).PadLeft(4,'0');
 				m_nFacilityId = int.Parse(m_sFacilityId);
 			}
 			

@@ -96,10 +96,11 @@ namespace Starts.Mitetor.User.Hotel._0000
 				// セッションに初期値を設定
 				Session.Add("SSHEADKIND",    "H");                    // ①ヘッダ区分：Ｈ
 				Session.Add("SSFACILITYID",  m_nFacilityId.ToString());   // ②施設コード
+				ViewState["SSFACILITYID"] = m_nFacilityId.ToString();
 			}
 			else
 			{
-				m_sFacilityId = Convert.ToString(Session["SSFACILITYID"]).PadLeft(4,'0');
+				m_sFacilityId = Convert.ToString(ViewState["SSFACILITYID"]).PadLeft(4,'0');
 				m_nFacilityId = int.Parse(m_sFacilityId);
 			}
 	

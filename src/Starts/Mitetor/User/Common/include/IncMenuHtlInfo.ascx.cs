@@ -265,6 +265,7 @@ namespace Starts.Mitetor.User.Common.include
 			Session.Add(IncMenuHtlInfo.PARA_KEY_PLAN_TYPE_NAME, PlanTypeDropDownList.SelectedItem.Text);
 			String price = PriceDropDownList.SelectedValue;
 			Session.Add(IncMenuHtlInfo.PARA_INDEX_PRICE, PriceDropDownList.SelectedIndex.ToString());
+			Session.Remove(IncMenuHtlInfo.PARA_KEY_TO_PRICE);
 			if (!string.Empty.Equals(price))
 			{
 				String[] prices = price.Split(new char[]{'～'});

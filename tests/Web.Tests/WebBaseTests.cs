@@ -61,6 +61,17 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void SpecialPlanPage_ReserveAfterAnotherHotelsPage_BooksItsOwnHotel()
+        {
+            var c = NewClient();
+            var page = c.Get("/Hotel/0012/girls.aspx");
+            c.Get("/Hotel/0013/index.aspx");                     // another hotel opened in a second tab
+            SearchForm.Post(c, "/Hotel/0012/girls.aspx", page, "img:imgbtReserve1");
+            Assert.Contains("/Common/Calendar/Rsvlist.aspx", c.Location);
+            Assert.Contains("ガールズステイ", c.Get("/Common/Calendar/Rsvlist.aspx"));
+        }
+
+        [Fact]
         public void DataAndFacilityPages_ShowTheHotel()
         {
             var c = NewClient();

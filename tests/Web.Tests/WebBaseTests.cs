@@ -112,6 +112,17 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void ResortMenu_AfterASearchInFebruary_OffersOnlyFebruarysDays()
+        {
+            var c = NewClient();
+            var page = c.Get("/Resort/index.aspx");
+            SearchForm.Post(c, "/Resort/index.aspx", page, "btn:ucMenu$btnSearch", "ucMenu$MonthDropDownList", "2", "ucMenu$DayDropDownList", "10");
+            var days = Regex.Match(c.Get("/Resort/index.aspx"), "DayDropDownList\"[^>]*>(.*?)</select>", RegexOptions.Singleline).Value;
+            Assert.Contains("value=\"28\"", days);
+            Assert.DoesNotContain("value=\"30\"", days);
+        }
+
+        [Fact]
         public void SignInStandIn_SignsTheMemberIn_TopShowsBirthdayBanner()
         {
             var c = NewClient();

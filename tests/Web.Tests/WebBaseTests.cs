@@ -123,6 +123,16 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void OnsenMenu_ASearchWithoutPriceAfterAPriceRange_HasNoPriceCap()
+        {
+            var c = NewClient();
+            var page = c.Get("/Onsen/index.aspx");
+            Assert.Contains("5000円～10000円", SearchForm.Post(c, "/Onsen/index.aspx", page, "btn:ucMenu$btnSearch", "ucMenu$PriceDropDownList", "5000～10000"));
+            page = c.Get("/Onsen/index.aspx");
+            Assert.DoesNotContain("10000円", SearchForm.Post(c, "/Onsen/index.aspx", page, "btn:ucMenu$btnSearch", "ucMenu$PriceDropDownList", "-1"));
+        }
+
+        [Fact]
         public void SignInStandIn_SignsTheMemberIn_TopShowsBirthdayBanner()
         {
             var c = NewClient();

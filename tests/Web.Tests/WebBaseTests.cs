@@ -72,6 +72,15 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void PreviewFromTheTemplateFolder_ShowsTheMenuBarOfItsHotel()
+        {
+            var c = NewClient();
+            var body = c.Get("/Hotel/_0000/girls_pre.aspx?FID=12");
+            Assert.Equal(System.Net.HttpStatusCode.OK, c.Status);
+            Assert.Contains("href=\"/Hotel/0012/index.aspx\"", body);
+        }
+
+        [Fact]
         public void DataAndFacilityPages_ShowTheHotel()
         {
             var c = NewClient();

@@ -81,6 +81,18 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void ReservationCalendarOpenedAtADate_PagesOnThreeMonthsAtATime()
+        {
+            var c = NewClient();
+            var page = c.Get("/Hotel/0012/girls.aspx");
+            SearchForm.Post(c, "/Hotel/0012/girls.aspx", page, "img:imgbtReserve1");
+            const string path = "/Common/Calendar/Rsvlist.aspx?paraF=2030/01/01";
+            page = c.Get(path);
+            for (var i = 0; i < 2; i++) page = SearchForm.Post(c, path, page, "lnk:ucOZPlanCal$NextLnk");
+            Assert.Contains(">2030年7月<", page);
+        }
+
+        [Fact]
         public void DataAndFacilityPages_ShowTheHotel()
         {
             var c = NewClient();

@@ -47,6 +47,15 @@ namespace Web.Tests
         }
 
         [Fact]
+        public void FacilityTopPage_WithoutFilters_ForgetsTheEarlierPlanType()
+        {
+            var c = NewClient();
+            Assert.DoesNotContain("限定ひとり旅", c.Get("/Hotel/0012/index.aspx?ACT=ACT&PLANTYPEID=1"));
+            c.Get("/Hotel/0012/index.aspx");
+            Assert.Contains("限定ひとり旅", c.Get("/Hotel/0012/index.aspx?ACT=ACT&LODGNUM=1"));
+        }
+
+        [Fact]
         public void SpecialPlanPages_ShowThePublishedPlan_PreviewShowsUnpublished_NoneGoesToError()
         {
             var c = NewClient();

@@ -7,7 +7,10 @@ using Newtonsoft.Json;
 using System;
 using System.Data;
 using System.Linq;
+using System.Reflection;
+using System.Runtime.Serialization;
 using User.Data;
+using User.ViewModels;
 using Xunit;
 
 namespace ViewModels.Tests
@@ -108,6 +111,19 @@ namespace ViewModels.Tests
             Assert.Equal("1", data["STATUS"]);
             Assert.Equal(2, Converter.Convert<int?>(data["GENDER"]));
             Assert.Equal("secret", DataRequest.QueryDictionary("select s.password from t_user s where s.id=?", new object[] { id }, true)["PASSWORD"]);
+        }
+
+        // UserManagementListViewModel.update re-reads the edited row through UpdateRow (its constructor
+        // needs WPF, so it is skipped); a row it leaves ticked is swept into the next Delete.
+        [Fact]
+        public void EditUser_RefreshedRowStaysUnticked()
+        {
+            int id = AddUser("ue", "");
+            var vm = (UserManagementListViewModel)FormatterServices.GetUninitializedObject(typeof(UserManagementListViewModel));
+            vm.BaseSql = UserListSql;
+            vm.DataTable = ListedUser("ue").Table;
+            typeof(UserManagementListViewModel).GetMethod("UpdateRow", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(vm, new object[] { (int?)id });
+            Assert.False((bool)vm.DataTable.Rows[0]["IsSelected"]);
         }
 
         [Fact]

@@ -151,6 +151,19 @@ namespace ViewModels.Tests
             Assert.Equal(1L, DataRequest.QueryDictionary(RoleSql, new object[] { id }, true)["STATUS"]);
         }
 
+        // RolePermissionsListViewModel.update re-reads the edited row the same way; a ticked row
+        // is swept into the next Delete or SettingPerm.
+        [Fact]
+        public void EditRole_RefreshedRowStaysUnticked()
+        {
+            int id = AddRole("rt-role");
+            var vm = (RolePermissionsListViewModel)FormatterServices.GetUninitializedObject(typeof(RolePermissionsListViewModel));
+            vm.BaseSql = RoleListSql;
+            vm.DataTable = DataRequest.Query(string.Format(RoleListSql, "and t.name like '%rt-role%'"), DataColumnUtils.IsSelectedDefaultFalse);
+            typeof(RolePermissionsListViewModel).GetMethod("UpdateRow", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(vm, new object[] { (int?)id });
+            Assert.False((bool)vm.DataTable.Rows[0]["IsSelected"]);
+        }
+
         [Fact]
         public void RolePermissions_SavedAndReadBackKeepingName()
         {

@@ -196,7 +196,7 @@ namespace User.ViewModels
 
             DataTable dh = DataTable.Clone();
 
-            dh = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultTrue, true);
+            dh = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
 
             var dRow = dh?.Rows[0];
 

@@ -174,7 +174,7 @@ namespace Microsoft.VisualBasic.PowerPacks
 
 namespace Microsoft.VisualBasic.PowerPacks.Printing
 {
-    // The program imports this namespace (StorageInterface.5.cs) without using its types.
+    // The program imports this namespace (StorageInterface.Save.cs) without using its types.
     internal static class NamespaceMarker { }
 }
 

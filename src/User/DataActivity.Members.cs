@@ -532,23 +532,23 @@ namespace User
 
         private void timer1_Tick(object sender, EventArgs e)
         {
-            SqlCommand GetStudentsTEACHER = new SqlCommand("infowarningupdatedatainputid_proc", cs);
+            SqlCommand command = new SqlCommand("infowarningupdatedatainputid_proc", cs);
             // specify command as a stored procedure
-            GetStudentsTEACHER.CommandType =  CommandType.StoredProcedure;
-            SqlParameter Param_RetVal = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-            SqlParameter Param_RetVal1 = new SqlParameter("@Pagesize", SqlDbType.NVarChar, -1);
-            SqlParameter Param_RetVal2 = new SqlParameter("@Pagenum", SqlDbType.NVarChar, -1);
-            Param_RetVal.Direction = ParameterDirection.InputOutput;
-            Param_RetVal1.Direction = ParameterDirection.InputOutput;
-            Param_RetVal2.Direction = ParameterDirection.InputOutput;
+            command.CommandType =  CommandType.StoredProcedure;
+            SqlParameter patternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
+            SqlParameter pageSize = new SqlParameter("@Pagesize", SqlDbType.NVarChar, -1);
+            SqlParameter pageNum = new SqlParameter("@Pagenum", SqlDbType.NVarChar, -1);
+            patternId.Direction = ParameterDirection.InputOutput;
+            pageSize.Direction = ParameterDirection.InputOutput;
+            pageNum.Direction = ParameterDirection.InputOutput;
 
-            Param_RetVal.Value = maindata.Pattern3;
-            Param_RetVal1.Value = "1";
-            Param_RetVal2.Value = "1";
-            GetStudentsTEACHER.Parameters.Add(Param_RetVal);
-            GetStudentsTEACHER.Parameters.Add(Param_RetVal1);
-            GetStudentsTEACHER.Parameters.Add(Param_RetVal2);
-            daAct.SelectCommand = GetStudentsTEACHER;
+            patternId.Value = maindata.Pattern3;
+            pageSize.Value = "1";
+            pageNum.Value = "1";
+            command.Parameters.Add(patternId);
+            command.Parameters.Add(pageSize);
+            command.Parameters.Add(pageNum);
+            daAct.SelectCommand = command;
             dsAct.Clear();
             daAct.Fill(dsAct, "DataActivity");
             ActBS.DataSource = dsAct.Tables["DataActivity"];

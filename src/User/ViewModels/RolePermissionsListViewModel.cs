@@ -308,7 +308,7 @@ namespace User.ViewModels
                             var x = new Dictionary<string, long>();
                             x.Add(
                                 "id"
-                                , long.Parse(row["ID"].ToString().ToString())
+                                , long.Parse(row["ID"].ToString())
                             );
                             endObj.Add(x);
                             deletDataRows.Add(row);

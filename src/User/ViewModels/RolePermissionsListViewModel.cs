@@ -194,9 +194,7 @@ namespace User.ViewModels
 
             string sql = string.Format(BaseSql, condition);
 
-            DataTable dh = DataTable.Clone();
-
-            dh = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
+            DataTable dh = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
 
             var dRow = dh?.Rows[0];
 

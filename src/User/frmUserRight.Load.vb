@@ -54,7 +54,7 @@ Partial Public Class frmUserRight
         FillcmbUser()
         objComboEditor = Nothing
     End Sub
-    Private Sub dlgUserRight_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUserRight_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This stays True until the end of Load, so utvDept_AfterActivate lays out and fills the
         ' grid even for the first node.
         bFormLoading = True
@@ -160,7 +160,7 @@ Partial Public Class frmUserRight
         RemoveHandler udtSundayBegin.ValueChanged, AddressOf DateTimeEditControl_ValueChanged
         RemoveHandler udtSundayEnd.ValueChanged, AddressOf DateTimeEditControl_ValueChanged
     End Sub
-    Private Sub dlgUserRight_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub frmUserRight_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         UserRight = Nothing
         CopyUserRight = Nothing
     End Sub

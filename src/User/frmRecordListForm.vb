@@ -873,13 +873,13 @@ Public Class frmRecordListForm
         DoAction(e.Tool.Key)
     End Sub
 
-    Private Sub dlgMainList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmRecordListForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = System.Windows.Forms.Keys.Escape Then
             DoAction("Close")
         End If
     End Sub
 
-    Private Sub dlgMainList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRecordListForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bFormLoading = True
 
         Try
@@ -909,7 +909,7 @@ Public Class frmRecordListForm
         bFormLoading = False
     End Sub
 
-    Private Sub dlgMainList_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmRecordListForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If ReportFormat.WholeModified Then
             Dim btn As MsgBoxResult = ConfirmCancel("当前报表格式已经被修改，是否保存？", True)
             If btn = MsgBoxResult.Yes Then

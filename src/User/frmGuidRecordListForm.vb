@@ -665,7 +665,7 @@ Partial Public Class frmGuidRecordListForm
 
     End Sub
 
-    Private Sub dlgMainList_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub frmGuidRecordListForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 
         If e.KeyCode = Keys.Escape Then
             DoAction("Close")
@@ -674,7 +674,7 @@ Partial Public Class frmGuidRecordListForm
     End Sub
 
     ' 功能： 窗体加载过程
-    Private Sub dlgMainList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGuidRecordListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
             bFormLoading = True
@@ -702,7 +702,7 @@ Partial Public Class frmGuidRecordListForm
 
     End Sub
 
-    Private Sub dlgMainList_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmGuidRecordListForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         Dim meb As MsgBoxResult
         Dim r As Boolean

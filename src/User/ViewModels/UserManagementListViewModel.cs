@@ -397,8 +397,7 @@ namespace User.ViewModels
 
             var where = string.Format("and s.id={0}", id);
             string sql = string.Format(BaseSql, where);
-            DataTable tempTable = DataTable.Clone();
-            tempTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
+            DataTable tempTable = DataRequest.Query(sql, DataColumnUtils.IsSelectedDefaultFalse, true);
             var newRow = tempTable?.Rows[0];
             // The refreshed values are copied onto the existing row in place, which keeps its
             // position in the grid. Rows[0] throws if the user is no longer returned.

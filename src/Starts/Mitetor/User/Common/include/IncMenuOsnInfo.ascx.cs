@@ -293,12 +293,12 @@ namespace Starts.Mitetor.User.Common.include
         /// <param name="e"></param>
         private void AreaDropDownList_SelectedIndexChanged(object sender, System.EventArgs e)
         {
-            string Hoge = this.AreaDropDownList.SelectedItem.Text;
+            string selectedItemText = this.AreaDropDownList.SelectedItem.Text;
             char[] str = { '┣', '┗' };
-            if (string.Empty.Equals(Hoge)) return;
+            if (string.Empty.Equals(selectedItemText)) return;
             if ("-1" == this.AreaDropDownList.SelectedItem.Value)
                 Response.Redirect(ConfigurationSettings.AppSettings["URL_ROOT"] + "Search/FacilitySrchRslt.aspx");
-            else if (Hoge.IndexOfAny(str) > -1)
+            else if (selectedItemText.IndexOfAny(str) > -1)
             {
                 Session.Add(PARA_CONDITION_FLAG, "2");
                 Session.Add(PARA_CONDITION_ID, this.AreaDropDownList.SelectedItem.Value.Substring(0,this.AreaDropDownList.SelectedValue.Length-2));
@@ -308,7 +308,7 @@ namespace Starts.Mitetor.User.Common.include
             {
                 Session.Add(PARA_CONDITION_FLAG, "1");
                 Session.Add(PARA_CONDITION_ID, this.AreaDropDownList.SelectedItem.Value);
-                Session.Add(PARA_PREFECTURE_NAME, Hoge.Substring(0,Hoge.IndexOf("(")));
+                Session.Add(PARA_PREFECTURE_NAME, selectedItemText.Substring(0,selectedItemText.IndexOf("(")));
                 Server.Transfer(ConfigurationSettings.AppSettings["URL_ROOT"] + "Search/AreaSrchRslt.aspx", false);
             }
         }

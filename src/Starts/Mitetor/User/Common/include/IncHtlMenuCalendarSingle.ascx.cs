@@ -113,13 +113,13 @@ namespace Starts.Mitetor.User.Common.include
         private void AreaDropDownList_SelectedIndexChanged(object sender, System.EventArgs e)
         {
             var directionUrl = ConfigurationSettings.AppSettings["URL_ROOT"] + "Search/EachPlanAreaSrchRslt.aspx?paraC=" + planCategory;
-            var des = AreaDropDownList.SelectedItem.Text;
+            var selectedItemText = AreaDropDownList.SelectedItem.Text;
             var strList = new[] { '┣', '┗' };
 
-            if (string.Empty.Equals(des)) return;
+            if (string.Empty.Equals(selectedItemText)) return;
             if ("-1" == AreaDropDownList.SelectedItem.Value) Response.Redirect(directionUrl);
             //全掲載ホテル選択時
-            else if (des.IndexOfAny(strList) > -1)
+            else if (selectedItemText.IndexOfAny(strList) > -1)
             {
                 Session.Add(PARA_CONDITION_FLAG, "2");
                 Session.Add(PARA_CONDITION_ID, AreaDropDownList.SelectedItem.Value.Substring(0, AreaDropDownList.SelectedValue.Length - 2));
@@ -133,7 +133,7 @@ namespace Starts.Mitetor.User.Common.include
             {
                 Session.Add(PARA_CONDITION_FLAG, "1");
                 Session.Add(PARA_CONDITION_ID, AreaDropDownList.SelectedItem.Value);
-                Session.Add(PARA_PREFECTURE_NAME, des.Substring(0, des.IndexOf("(")));
+                Session.Add(PARA_PREFECTURE_NAME, selectedItemText.Substring(0, selectedItemText.IndexOf("(")));
                 var prefId = AreaDropDownList.SelectedItem.Value;
                 if (prefId != null && prefId.ToString().Length > 0)
                     Response.Redirect(directionUrl + "&PREFECTUREID=" + prefId);

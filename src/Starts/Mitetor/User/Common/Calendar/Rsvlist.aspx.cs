@@ -91,7 +91,7 @@ namespace Starts.Mitetor.User.Common.Calendar
 			{
 				if (Page.IsPostBack == false)
 				{
-                    m_dtFrom = m_dtFrom.AddHours((double)sysOZDate.OZDate);
+                    m_dtFrom = m_dtFrom.AddHours(sysOZDate.OZDate);
 					GetConditions();
 					ColorInit();
 					ShowFormInfo();
@@ -186,7 +186,7 @@ namespace Starts.Mitetor.User.Common.Calendar
 			lblRsrvDate.Text = m_dtFrom.ToString("yyyy/MM/dd");
 
 			//現在日付をチェックして、前へのリンク使用可、不可の処理
-			if (m_dtFrom.AddDays(-7).Date < DateTime.Now.AddHours((double)sysOZDate.OZDate).Date)
+			if (m_dtFrom.AddDays(-7).Date < DateTime.Now.AddHours(sysOZDate.OZDate).Date)
                 lnkbtPrev.Enabled = false;
 			else
                 lnkbtPrev.Enabled = true;
@@ -521,8 +521,8 @@ namespace Starts.Mitetor.User.Common.Calendar
         private void lnkbtPrev_Click(object sender, System.EventArgs e)
         {
             //現在日付より前へは行かないように
-            if (m_dtFrom.AddDays(-7).Date < DateTime.Now.AddHours((double)sysOZDate.OZDate).Date)
-                Session.Add("SS_RSV_STAY_FROM_DAY", DateTime.Now.AddHours((double)sysOZDate.OZDate).ToString("yyyy/MM/dd"));
+            if (m_dtFrom.AddDays(-7).Date < DateTime.Now.AddHours(sysOZDate.OZDate).Date)
+                Session.Add("SS_RSV_STAY_FROM_DAY", DateTime.Now.AddHours(sysOZDate.OZDate).ToString("yyyy/MM/dd"));
             else
                 Session.Add("SS_RSV_STAY_FROM_DAY", m_dtFrom.AddDays(-7).ToString("yyyy/MM/dd"));
 
@@ -534,7 +534,7 @@ namespace Starts.Mitetor.User.Common.Calendar
         #region ■lnkbtNow_Click
         private void lnkbtNow_Click(object sender, System.EventArgs e)
         {
-            Session.Add("SS_RSV_STAY_FROM_DAY", DateTime.Now.AddHours((double)sysOZDate.OZDate).ToString("yyyy/MM/dd"));
+            Session.Add("SS_RSV_STAY_FROM_DAY", DateTime.Now.AddHours(sysOZDate.OZDate).ToString("yyyy/MM/dd"));
             ////遷移
             Server.Transfer(root_url + "Calendar/Rsvlist.aspx" + "?paraD=");
         }

@@ -437,13 +437,13 @@ namespace Torlato.Mitetor.User.Common.Reserve
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtStDisp"))).Text = Convert.ToString(stageDisp);
 
 				//宿泊人数
-				int men =	(int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_MEN_NUM"]);
-				int women = (int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_WOMEN_NUM"]);
+				int men =	Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_MEN_NUM"]);
+				int women = Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_WOMEN_NUM"]);
 				((System.Web.UI.WebControls.Label)(e.Item.FindControl("lblDtStayNum"))).Text = 
 					(men + women).ToString();
 
                 //特別日料金
-                int spPriece = (int)Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_PLAN_STOCK_DISP_PRICE"]);
+                int spPriece = Starts.Mitetor.Common.User.Utility.ToInt(drv["DATE_N_PLAN_STOCK_DISP_PRICE"]);
                 int spCost = spPriece - stageDisp;
                 if (spCost != 0)
                 {

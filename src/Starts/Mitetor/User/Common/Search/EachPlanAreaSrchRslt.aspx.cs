@@ -187,8 +187,8 @@ namespace Starts.Mitetor.User.Common.Search
 		{
 			m_iTotalCount = tb.Rows.Count;
 			//PageNum
-			int StrtSubscrpt = ((m_iCurPageNum - 1) * 30) + 1;		//開始位置
-			int EndSubscrpt = ((m_iCurPageNum ) * 30);				//末尾位置
+			int StrtSubscrpt = ((m_iCurPageNum - 1) * CNT_INPAGE) + 1;		//開始位置
+			int EndSubscrpt = ((m_iCurPageNum ) * CNT_INPAGE);				//末尾位置
 
 			//末尾位置の微調整
 			if( EndSubscrpt >= m_iTotalCount )

@@ -250,8 +250,7 @@ namespace Starts.Mitetor.User.Common.Search
 				}
 			}
 
-			DataView DV = new DataView(DT);
-			return DV;
+			return new DataView(DT);
 
 		}
 		#endregion

@@ -336,8 +336,7 @@ namespace Starts.Mitetor.User.Common.Search
 			}		
 
 			//	データビューを作成
-			DataView view = new DataView( table );
-			return view;
+			return new DataView( table );
 		}
 
 		//****************************************************************************

@@ -362,8 +362,7 @@ namespace Starts.Mitetor.User.Hotel.GiriGiri
 
 			//検索結果テーブルの取得
 			Search mscSearch = new Search();
-			System.Data.DataTable rsltSet = mscSearch.GetGiriListBySearch(1,checkInFrom, lodgingNum, minPrice, maxPrice, facilityIdArr, roomTypeIdArr );
-			return rsltSet;
+			return mscSearch.GetGiriListBySearch(1,checkInFrom, lodgingNum, minPrice, maxPrice, facilityIdArr, roomTypeIdArr );
 		}
 
 		/// <summary>

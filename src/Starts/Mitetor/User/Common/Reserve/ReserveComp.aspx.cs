@@ -266,10 +266,10 @@ namespace Starts.Mitetor.User.Common.Reserve
 
             FormQuestion questionForm;
             int i = 0;
-            string wk = "RESERVE_S_FREE_ANSWER1".Substring(0, "RESERVE_S_FREE_ANSWER1".Length - 1);
+            string freeAnswerColumnPrefix = "RESERVE_S_FREE_ANSWER1".Substring(0, "RESERVE_S_FREE_ANSWER1".Length - 1);
             while ((questionForm = _arg.getQuestion(i)) != null)
             {
-                rsvRow[wk + Starts.Mitetor.Common.User.Utility.ToInt(questionForm.N_ANSWER_ID).ToString()] = questionForm.S_ANSWER_NAME;
+                rsvRow[freeAnswerColumnPrefix + Starts.Mitetor.Common.User.Utility.ToInt(questionForm.N_ANSWER_ID).ToString()] = questionForm.S_ANSWER_NAME;
                 i++;
             }
 

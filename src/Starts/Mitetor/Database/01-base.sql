@@ -1,5 +1,5 @@
 -- Site schema, base: areas, facilities, plans and their masters, plan pages' scenes, facility
--- institutions, rankings, view log, system setup. Later files (02-..., 10-..., 12-...) add the
+-- institutions, rankings, view log, system setup. Later files (10-... to 13-...) add the
 -- tables of the search, mail, reservation and birthday pages.
 -- Codes: N_SITE_CATEGORY 1 hotel / 2 onsen / 3 resort (S_ADMIN_CATEGORY H / O / R);
 -- N_PLAN_CATEGORY_ID 0 8800 / 3 single / 4 girls / 5 limited (purple); B_PUBLISH 1 = published.

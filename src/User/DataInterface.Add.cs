@@ -565,25 +565,25 @@ namespace User
                         if (dgcheck.Checked == true && dgID.Text != "")
                         {
                             dsActivity.Clear();
-                            SqlCommand cmd22 = new SqlCommand("historydatadetailsid_proc", cs);
-                            cmd22.CommandType = CommandType.StoredProcedure;
-                            SqlParameter ddl = new SqlParameter("@filter", SqlDbType.NVarChar, -1);
+                            SqlCommand historyCommand = new SqlCommand("historydatadetailsid_proc", cs);
+                            historyCommand.CommandType = CommandType.StoredProcedure;
+                            SqlParameter pHistoryFilter = new SqlParameter("@filter", SqlDbType.NVarChar, -1);
                             SqlParameter pPageSize = new SqlParameter("@PageSize", SqlDbType.Int);
-                            SqlParameter ppp = new SqlParameter("@PageNum", SqlDbType.Int);
+                            SqlParameter pPageNum = new SqlParameter("@PageNum", SqlDbType.Int);
                             SqlParameter pPatternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-                            ddl.Direction = ParameterDirection.InputOutput;
+                            pHistoryFilter.Direction = ParameterDirection.InputOutput;
                             pPageSize.Direction = ParameterDirection.InputOutput;
-                            ppp.Direction = ParameterDirection.InputOutput;
+                            pPageNum.Direction = ParameterDirection.InputOutput;
                             pPatternId.Direction = ParameterDirection.InputOutput;
-                            ddl.Value = dgID.Text;
+                            pHistoryFilter.Value = dgID.Text;
                             pPageSize.Value = "25";
-                            ppp.Value = page1.Text;
+                            pPageNum.Value = page1.Text;
                             pPatternId.Value = maindata.Pattern3;
-                            cmd22.Parameters.Add(ddl);
-                            cmd22.Parameters.Add(pPageSize);
-                            cmd22.Parameters.Add(ppp);
-                            cmd22.Parameters.Add(pPatternId);
-                            daActivity.SelectCommand = cmd22;
+                            historyCommand.Parameters.Add(pHistoryFilter);
+                            historyCommand.Parameters.Add(pPageSize);
+                            historyCommand.Parameters.Add(pPageNum);
+                            historyCommand.Parameters.Add(pPatternId);
+                            daActivity.SelectCommand = historyCommand;
                             daActivity.Fill(dsActivity, "DataActivity");
                             ActivityBS.DataSource = dsActivity.Tables["DataActivity"];
                             source1();
@@ -592,25 +592,25 @@ namespace User
 
 
 
-                            SqlCommand cmd331 = new SqlCommand("historycountdatadetailsid_proc", cs);
+                            SqlCommand countCommand = new SqlCommand("historycountdatadetailsid_proc", cs);
 
-                            cmd331.CommandType = CommandType.StoredProcedure;
+                            countCommand.CommandType = CommandType.StoredProcedure;
 
-                            SqlParameter ppv = new SqlParameter("@PageSize", SqlDbType.Int);
-                            SqlParameter ddvl = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
+                            SqlParameter pCountPageSize = new SqlParameter("@PageSize", SqlDbType.Int);
+                            SqlParameter pCountPatternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
                             SqlParameter pFilter = new SqlParameter("@filter", SqlDbType.NVarChar, -1);
-                            ppv.Direction = ParameterDirection.InputOutput;
-                            ddvl.Direction = ParameterDirection.InputOutput;
+                            pCountPageSize.Direction = ParameterDirection.InputOutput;
+                            pCountPatternId.Direction = ParameterDirection.InputOutput;
                             pFilter.Direction = ParameterDirection.InputOutput;
-                            ppv.Value = "25";
-                            ddvl.Value = maindata.Pattern3;
+                            pCountPageSize.Value = "25";
+                            pCountPatternId.Value = maindata.Pattern3;
                             pFilter.Value = dgID.Text;
 
-                            cmd331.Parameters.Add(ppv);
-                            cmd331.Parameters.Add(ddvl);
-                            cmd331.Parameters.Add(pFilter);
+                            countCommand.Parameters.Add(pCountPageSize);
+                            countCommand.Parameters.Add(pCountPatternId);
+                            countCommand.Parameters.Add(pFilter);
                             cs.Open();
-                            nlast1.Text = cmd331.ExecuteScalar().ToString();
+                            nlast1.Text = countCommand.ExecuteScalar().ToString();
                             cs.Close();
                             records1();
 
@@ -654,21 +654,21 @@ namespace User
             if (dgcheck.Checked == false)
             {
                 dsActivity.Clear();
-                SqlCommand cmdss = new SqlCommand("DataHistory_proc", cs);
-                cmdss.CommandType = CommandType.StoredProcedure;
-                SqlParameter pp = new SqlParameter("@PageNum", SqlDbType.Int);
-                SqlParameter ppp = new SqlParameter("@PageSize", SqlDbType.Int);
+                SqlCommand historyCommand = new SqlCommand("DataHistory_proc", cs);
+                historyCommand.CommandType = CommandType.StoredProcedure;
+                SqlParameter pPageNum = new SqlParameter("@PageNum", SqlDbType.Int);
+                SqlParameter pPageSize = new SqlParameter("@PageSize", SqlDbType.Int);
                 SqlParameter pPatternId = new SqlParameter("@patternid", SqlDbType.NVarChar, -1);
-                pp.Direction = ParameterDirection.InputOutput;
-                ppp.Direction = ParameterDirection.InputOutput;
+                pPageNum.Direction = ParameterDirection.InputOutput;
+                pPageSize.Direction = ParameterDirection.InputOutput;
                 pPatternId.Direction = ParameterDirection.InputOutput;
-                pp.Value = "1";
-                ppp.Value = "25";
+                pPageNum.Value = "1";
+                pPageSize.Value = "25";
                 pPatternId.Value = maindata.Pattern3;
-                cmdss.Parameters.Add(pp);
-                cmdss.Parameters.Add(ppp);
-                cmdss.Parameters.Add(pPatternId);
-                daActivity.SelectCommand = cmdss;
+                historyCommand.Parameters.Add(pPageNum);
+                historyCommand.Parameters.Add(pPageSize);
+                historyCommand.Parameters.Add(pPatternId);
+                daActivity.SelectCommand = historyCommand;
                 daActivity.Fill(dsActivity, "DataActivity");
                 ActivityBS.DataSource = dsActivity.Tables["DataActivity"];
                 source1();

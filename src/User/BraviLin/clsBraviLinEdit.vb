@@ -89,6 +89,7 @@ Namespace User.BraviLin
         ''' 该函数要求列表中要包含RecNo,RecID,Status 等字段，如果不包含，则函数出错</remarks>
         Public Overridable Sub BatchCheck(ByVal NewStatus As Integer) Implements IPSNoteEdit.BatchCheck
             Dim mFrm As New frmBatchCheck
+            Try
             Dim oClass As IPSNote
             Dim vsList As C1.Win.C1FlexGrid.C1FlexGrid
             Dim LastRec As Integer, OldStatus As Integer, CurRec As Integer, i As Integer
@@ -162,6 +163,9 @@ Namespace User.BraviLin
             vs = Nothing
 
             mFrm.ShowDialog()
+            Finally
+                mFrm.Dispose()
+            End Try
         End Sub
         '-----------------添加审核事件2008-07-16---------------------'
         ''' <summary>

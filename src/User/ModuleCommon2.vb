@@ -306,12 +306,14 @@ Module ModuleCommon2
 
     '除法，返回商，并带出余数
     '************************************************************
-    Public Function StrDIV(ByVal Num1 As String, ByVal Num2 As String, ByVal ModNum As String) As String
+    Public Function StrDIV(ByVal Num1 As String, ByVal Num2 As String, ByRef ModNum As String) As String
         '************************************************************
         '功能：将普通字符串型数字转换成字符数组，并竖式相除，返回商，并带出余数
         StrDIV = ""
         DelSpace(Num1)
         DelSpace(Num2)
+        If Trim(Num1) = "" Then Num1 = "0"
+        If Trim(Num2) = "" Then Num2 = "0"
         Dim Len1 As Integer
         Dim j As Integer
         Dim Len2 As Integer
@@ -518,7 +520,7 @@ Module ModuleCommon2
     End Function
 
     '删除数字字符串前导零
-    Public Function DelSpace(ByVal Num As String) As Boolean
+    Public Function DelSpace(ByRef Num As String) As Boolean
         '************************************************************
         Dim jj As Integer
         For jj = 0 To Len(Num) - 1
@@ -784,7 +786,7 @@ Module ModuleCommon2
         Dim i As Integer
         Dim Result() As Integer
         ReDim Result(UBound(Num) - n)
-        For i = 0 To UBound(Num)
+        For i = n To UBound(Num)
             Result(i - n) = Num(i)
         Next
         ArrShr = Result
@@ -889,7 +891,7 @@ Module ModuleCommon2
         End If
     End Function
 
-    Public Function ArrDelSpace(ByVal Num() As Integer) As Boolean
+    Public Function ArrDelSpace(ByRef Num() As Integer) As Boolean
         '************************************************************
         Dim j As Integer
         Dim N4 As Integer
@@ -900,6 +902,7 @@ Module ModuleCommon2
             End If
         Next
         ReDim Preserve Num(N4)
+        ArrDelSpace = True
     End Function
 
     Public Function HexToArr(ByVal Str As String) As Integer()

@@ -272,7 +272,7 @@ Namespace User.PSGuidNote
             ElseIf Not CurUser.HasRight(Enum_UserRight.UR_ViewList, Title, -1, True) Then
                 Exit Sub
             End If
-            If IsMdiChild Then '如果作为MDI子窗体，查找子窗体
+            If IsMdiChild AndAlso MDIForm IsNot Nothing Then '如果作为MDI子窗体，查找子窗体
                 Dim cfms() As Form = MDIForm.MdiChildren
                 Dim i As Integer
                 For i = 0 To cfms.Length - 1

@@ -215,8 +215,8 @@ Class clsRole
                     Return False
             End Select
             For Each master As clsRoleDetail In Me.Details
-                ' Rows with no document type (0 or less) are rejected before the duplicate check.
-                If master.NoteTypeNo <= 0 Then
+                ' Undeleted rows with no document type (0 or less) are rejected before the duplicate check.
+                If master.Deleted = False AndAlso master.NoteTypeNo <= 0 Then
                     Alert("第" & master.EntryNo & "行的单据类别不正确，请检查。")
                     Return False
                 End If
@@ -224,7 +224,7 @@ Class clsRole
                     ' The Key test stops a row from matching itself. CityNo 0 counts as a value,
                     ' so two rows with the same type and no city are duplicates. With n rows this
                     ' makes n×n comparisons.
-                    If (master.Key <> c.Key) And (master.NoteTypeNo = c.NoteTypeNo) And (master.CityNo = c.CityNo) Then
+                    If (master.Deleted = False) And (c.Deleted = False) And (master.Key <> c.Key) And (master.NoteTypeNo = c.NoteTypeNo) And (master.CityNo = c.CityNo) Then
                         Alert("第" & master.EntryNo & "行与第" & c.EntryNo & "行内容相同，请检查。")
                         Return False
                     End If

@@ -229,6 +229,7 @@ Public MustInherit Class clsPSSimpleNote
             End If
         Next
         Items = Nothing
+        Return True
     End Function
 
     Public Function Fillucmb(ByVal cmb As Infragistics.Win.UltraWinEditors.UltraComboEditor, Optional ByVal DefaultRecNo As Integer = -1, Optional ByVal bAddAll As Boolean = False) As Boolean
@@ -253,6 +254,7 @@ Public MustInherit Class clsPSSimpleNote
             End If
         Next
         Items = Nothing
+        Return True
     End Function
 
     ''' <summary>
@@ -266,6 +268,7 @@ Public MustInherit Class clsPSSimpleNote
         If ds.Tables(0).Rows.Count = 0 Then Exit Function
         Me.TypeNo = TypeNo
         Me.TypeName = ds.Tables(0).Rows(0).Item(Me.RecNameFieldName)
+        Return True
     End Function
 
     ''' <summary>
@@ -285,6 +288,7 @@ Public MustInherit Class clsPSSimpleNote
                 RecNo = .cRecord.TypeNo
             End If
         End With
+        frm.Dispose()
         frm = Nothing
     End Sub
 

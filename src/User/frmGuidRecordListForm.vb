@@ -377,6 +377,7 @@ Partial Public Class frmGuidRecordListForm
             Dim startRow As Integer
             If ReportFormat.FindString.FindFrom = Enum_FindFrom.Begin Then
                 startRow = .Rows.Fixed
+                LastFindCol = .Cols.Fixed
             Else
                 If LastFindRow >= .Rows.Count - 1 And _
                     LastFindCol >= .Cols.Count - 1 Then

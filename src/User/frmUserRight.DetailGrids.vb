@@ -506,6 +506,9 @@ Partial Public Class frmUserRight
                         UserRelativeToSaleArea.CityName = citySel
                     End If
 
+                    UserRelativeToSaleArea.AreaNo = 0
+                    UserRelativeToSaleArea.AreaName = ""
+                    .SetData(e.Row, 2, UserRelativeToSaleArea.AreaName)
                     .SetData(e.Row, e.Col, UserRelativeToSaleArea.CityName)
                 Case 2
                     Area = New clsArea

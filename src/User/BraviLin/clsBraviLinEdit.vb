@@ -175,6 +175,7 @@ Namespace User.BraviLin
         ''' 该函数要求列表中要包含RecNo,RecID,Status 等字段，如果不包含，则函数出错</remarks>
         Public Overridable Sub BatchCheck2(ByVal NewStatus As Integer, ByVal NewMehthod As Integer) Implements IPSNoteEdit.BatchCheck2
             Dim mFrm As New frmBatchCheck
+            Try
             Dim oClass As IPSNote
             Dim vsList As C1.Win.C1FlexGrid.C1FlexGrid
             Dim LastRec As Integer, OldStatus As Integer, CurRec As Integer, i As Integer
@@ -248,6 +249,9 @@ Namespace User.BraviLin
             vs = Nothing
 
             mFrm.ShowDialog()
+            Finally
+                mFrm.Dispose()
+            End Try
         End Sub
         '-------------------------------------------------------------'
         Public Overridable Function Delete(ByVal RecNo As Integer) As Boolean Implements IPSNoteEdit.Delete

@@ -316,7 +316,7 @@ Namespace User.BraviLin
                 If ModulePublic.CurUser.HasRight(Enum_UserRight.UR_ViewList, Title, -1, True) = False Then Exit Sub
             End If
 
-            If IsMdiChild Then
+            If IsMdiChild AndAlso ModuleMDIForm.MDIForm IsNot Nothing Then
                 Form1 = ModuleMDIForm.MDIForm.MdiChildren
                 For i = 0 To Form1.Length - 1
                     f = Form1(i)

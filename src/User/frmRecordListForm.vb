@@ -519,6 +519,7 @@ Public Class frmRecordListForm
 
             If ReportFormat.FindString.FindFrom = Enum_FindFrom.AllContent Then
                 lRowNo = .Rows.Fixed
+                LastFindCol = .Cols.Fixed
             Else
                 If LastFindRow >= .Rows.Count - 1 And LastFindCol >= .Cols.Count - 1 Then
                     lRowNo = .Rows.Fixed

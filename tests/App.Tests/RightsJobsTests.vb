@@ -59,8 +59,12 @@ Public Class RightsJobsTests
     End Function
 
     Private Shared Sub Click(ByVal f As Form, ByVal name As String)
-        ' raised as a click would, also on a tab page that is not shown
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Field(f, name), New Object() {EventArgs.Empty})
+        Click(Field(f, name))
+    End Sub
+
+    Private Shared Sub Click(ByVal c As Control)
+        ' raised as a click would, also on a tab page or drop-down that is not shown
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
     Private Shared Function ListForm(ByVal main As Form) As frmRecordListForm
@@ -178,6 +182,30 @@ Public Class RightsJobsTests
     End Sub
 
     <Fact>
+    Public Sub SaleAreaRowLosesItsAreaWhenItsCityChanges()
+        UseDatabase("AppJobSaleArea")
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('Clerk','',1,'',0,0,0)")
+        Dim no As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Clerk'"))
+        Using frm As New frmUserRight
+            frm.UserNo = no
+            frm.UserGroupNo = 1
+            frm.Show()
+            Application.DoEvents()
+            Click(frm, "btnSAAddRow")
+            Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsSaleArea")
+            Dim row As Integer = vs.Rows.Count - 1
+            ' 北京 and its area 海淀, then the city changed to 上海
+            Run(frm, "vsSaleArea_PSAfterEdit", vs, New ReportSetup.PSEditEventArgs(row, 1, "北京", "北京"))
+            Run(frm, "vsSaleArea_PSAfterEdit", vs, New ReportSetup.PSEditEventArgs(row, 2, "海淀", "1"))
+            Run(frm, "vsSaleArea_PSAfterEdit", vs, New ReportSetup.PSEditEventArgs(row, 1, "上海", "上海"))
+            Assert.Equal("", CStr(vs.GetData(row, 2)))
+            frm.DoAction("AssignRight")
+        End Using
+        Assert.Equal(0, CInt(Scalar("Select AreaNo From pbUserRelativeToSaleArea Where UserNo = " & no & " And CityNo = 2")))
+    End Sub
+
+    <Fact>
     Public Sub RoleIsAddedWithItsDetailsFromTheRoleList()
         UseDatabase("AppJobRole")
         Using main As New frmMain
@@ -209,6 +237,55 @@ Public Class RightsJobsTests
         Assert.Equal("订单", first.NoteTypeName)
         Assert.Equal("上海", first.CityName)
         Assert.Equal(0, CType(role.Details.ItemByEntry(2), clsRoleDetail).CityNo)
+    End Sub
+
+    <Fact>
+    Public Sub RoleDetailRemovedAndAddedAgainIsSaved()
+        UseDatabase("AppJobRoleDetail")
+        ExecuteCommand("Insert Into pbRole(RoleID,RoleName,Remark,IsStopped) Values('R01','甲','',0)")
+        ExecuteCommand("Insert Into pbRoleDetail(RoleNo,EntryNo,NoteTypeNo,CityNo) Values(1,1,1,2)")
+        Using main As New frmMain
+            main.Show()
+            Call New clsRoleEdit().ShowList()
+            Dim lst As frmRecordListForm = ListForm(main)
+            lst.ListControl.Row = lst.ListControl.Rows.Fixed
+            ' the row taken out and typed in again the same: no duplicate of a deleted row
+            WhenShown(Of dlgRole)(Sub(d)
+                                      Dim vs As DataGridView = Field(d, "vsDetail")
+                                      vs.CurrentCell = vs.Rows(0).Cells(0)
+                                      Click(d, "btnRemoveDetail")
+                                      Click(d, "btnAddDetail")
+                                      vs.Rows(0).Cells(0).Value = "订单"
+                                      vs.Rows(0).Cells(1).Value = "上海"
+                                      Click(d, "btnSave")
+                                  End Sub)
+            Run(lst, "DoAction", "Modify")
+            lst.Close()
+        End Using
+        Assert.Equal(New String() {"保存成功。"}, Messages.ToArray())
+        Assert.Equal(1, CInt(Scalar("Select Count(*) From pbRoleDetail Where RoleNo = 1 And NoteTypeNo = 1 And CityNo = 2")))
+        Assert.Equal(0, CInt(Scalar("Select Count(*) From pbRoleDetail Where DetailNo = 1")))
+    End Sub
+
+    <Fact>
+    Public Sub FindFromTheBeginningSearchesEveryColumnAgain()
+        UseDatabase("AppJobFind")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('U1','',1,'8001',0,0,0)")
+        Using main As New frmMain
+            main.Show()
+            Call New clsUserEdit().ShowList()
+            Dim lst As frmRecordListForm = ListForm(main)
+            Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = lst.ListControl
+            ' the list's Find drop-down: a text typed in and 查找 clicked, a later column first
+            Dim menu As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = lst.GetType().GetField("_uMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lst)
+            Dim find As Control = DirectCast(menu.Tools("Find"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            For Each text As String In {"8001", "Nobody", "Admin"}
+                find.Controls.OfType(Of TextBox)().Single().Text = text
+                Click(find.Controls.OfType(Of Button)().Single())
+            Next
+            Assert.Equal("Admin", CStr(vs(vs.Row, vs.Col)))
+            lst.Close()
+        End Using
     End Sub
 
     ' An employee record of the program's own (Friend) class.

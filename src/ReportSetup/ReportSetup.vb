@@ -489,12 +489,14 @@ Namespace ReportSetup
         Private Function Panel(ByVal label As String, ByVal box As Control, ByVal button As String, ByVal onClick As Action) As Control
             Dim p As New FlowLayoutPanel
             p.AutoSize = True
+            p.WrapContents = False
             p.Controls.Add(New Label With {.Text = label, .AutoSize = True})
             box.Width = 200
             p.Controls.Add(box)
             Dim b As New Button With {.Text = button, .AutoSize = True}
             AddHandler b.Click, Sub(s As Object, e As EventArgs) onClick()
             p.Controls.Add(b)
+            p.Size = p.PreferredSize
             Return p
         End Function
 

@@ -123,17 +123,28 @@ Public Class RightsJobsTests
         Assert.Equal(1, CInt(Scalar("Select Count(*) From pbNewReportCriteria Where Title = 'M_User' And UserNo = " & CurDataParam.LoginUserNo)))
     End Sub
 
+    ''' <summary>A user Clerk in a new group 1; returns his number.</summary>
+    Private Shared Function AddClerk() As Integer
+        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
+        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('Clerk','',1,'',0,0,0)")
+        Return CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Clerk'"))
+    End Function
+
+    ''' <summary>The rights form on a user of group 1, shown and loaded.</summary>
+    Private Shared Function ShowRights(ByVal no As Integer) As frmUserRight
+        Dim frm As New frmUserRight
+        frm.UserNo = no
+        frm.UserGroupNo = 1
+        frm.Show()
+        Application.DoEvents()
+        Return frm
+    End Function
+
     <Fact>
     Public Sub RightsOfAUserAreSavedAndReloadedTheSame()
         UseDatabase("AppJobRights")
-        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
-        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('Clerk','',1,'',0,0,0)")
-        Dim no As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Clerk'"))
-        Using frm As New frmUserRight
-            frm.UserNo = no
-            frm.UserGroupNo = 1
-            frm.Show()
-            Application.DoEvents()
+        Dim no As Integer = AddClerk()
+        Using frm As frmUserRight = ShowRights(no)
             Dim vsRight As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsRight")
             Dim row As Integer = -1
             For i As Integer = vsRight.Rows.Fixed To vsRight.Rows.Count - 1
@@ -184,14 +195,8 @@ Public Class RightsJobsTests
     <Fact>
     Public Sub SaleAreaRowLosesItsAreaWhenItsCityChanges()
         UseDatabase("AppJobSaleArea")
-        ExecuteCommand("Insert Into pbUserGroup(GroupName) Values('销售部')")
-        ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('Clerk','',1,'',0,0,0)")
-        Dim no As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'Clerk'"))
-        Using frm As New frmUserRight
-            frm.UserNo = no
-            frm.UserGroupNo = 1
-            frm.Show()
-            Application.DoEvents()
+        Dim no As Integer = AddClerk()
+        Using frm As frmUserRight = ShowRights(no)
             Click(frm, "btnSAAddRow")
             Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = Field(frm, "vsSaleArea")
             Dim row As Integer = vs.Rows.Count - 1
@@ -395,11 +400,7 @@ Public Class RightsJobsTests
         Dim b As Integer = CInt(Scalar("Select UserNo From pbSysUsers Where UserID = 'B'"))
         ExecuteCommand("Insert Into pbUserRelativeToCity(UserNo,EntryNo,CityNo) Values(" & a & ",1,1)")
         ExecuteCommand("Insert Into pbUserLoginHost(UserNo,EntryNo,HostName) Values(" & b & ",1,'PC-B')")
-        Using frm As New frmUserRight
-            frm.UserNo = a
-            frm.UserGroupNo = 1
-            frm.Show()
-            Application.DoEvents()
+        Using frm As frmUserRight = ShowRights(a)
             frm.DoAction("Copy")
             SetUComboListIndex(Field(frm, "ucmbUser"), b)
             frm.DoAction("Paste")

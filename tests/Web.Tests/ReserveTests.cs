@@ -128,9 +128,11 @@ namespace Web.Tests
         public void ANightWithoutOptionsGoesOnToTheConfirmation()
         {
             var c = new SiteHost.Client(host);
-            var page = GuestPage(c, "r-noopt", "taro@example.com", "FID=8002&PID=80020", "予約和室");
+            var page = GuestPage(c, "r-no'opt", "taro@example.com", "FID=8002&PID=80020", "予約和室");
             Assert.Contains("この日のオプションはありません", page);
-            Assert.Contains("予約内容の確認", SearchForm.Post(c, "/", page, "btn:btNext"));
+            page = SearchForm.Post(c, "/", page, "btn:btNext");
+            Assert.Contains("予約内容の確認", page);
+            Assert.Contains("\\n名前:山田　r-no\\u0027opt\\n", page);   // the name's quote kept inside the confirm script's string
         }
 
         [Fact]

@@ -306,28 +306,28 @@ namespace Starts.Mitetor.User.Common.Reserve
 			{
 				case R_STATE_ONCE:
 					messageStr = messageStr + "宿泊日:" +lblCheckinDate.Text;
-				messageStr = messageStr + "\\n施設名:" +_arg.formbase.S_FACILITY_NAME;
-				messageStr = messageStr + "\\nプラン名:" +_arg.formbase.S_PLAN_NAME;
-				messageStr = messageStr + "\\n名前:" +lblName.Text;
-				messageStr = messageStr + "\\n電話番号:" +lblTelFirst.Text;
+				messageStr = messageStr + "\\n施設名:" +HttpUtility.JavaScriptStringEncode(_arg.formbase.S_FACILITY_NAME);
+				messageStr = messageStr + "\\nプラン名:" +HttpUtility.JavaScriptStringEncode(_arg.formbase.S_PLAN_NAME);
+				messageStr = messageStr + "\\n名前:" +HttpUtility.JavaScriptStringEncode(lblName.Text);
+				messageStr = messageStr + "\\n電話番号:" +HttpUtility.JavaScriptStringEncode(lblTelFirst.Text);
 				messageStr += "\\n\\nで間違いはないですか？";
 					btNext.Attributes["onclick"]= "return ShowMsg('"+messageStr+"','confirm')";
 					break;
 				case R_STATE_SCOND:
-					messageStr = messageStr + lblName.Text + "　さんは既に";
+					messageStr = messageStr + HttpUtility.JavaScriptStringEncode(lblName.Text) + "　さんは既に";
 					messageStr = messageStr + "\\n・チェックイン日:" +lblCheckinDate.Text;
-					messageStr = messageStr + "\\n・施設名:" +facilityName;
-					messageStr = messageStr + "\\n・プラン名:" +planName;
+					messageStr = messageStr + "\\n・施設名:" +HttpUtility.JavaScriptStringEncode(facilityName);
+					messageStr = messageStr + "\\n・プラン名:" +HttpUtility.JavaScriptStringEncode(planName);
 					messageStr += "\\n に予約されています。";
 					messageStr += "\\n\\nお一人様、同日、2件まで予約することは可能ですが、";
 					messageStr += "\\nこのまま予約を確定してよろしいでしょうか？";
 					btNext.Attributes["onclick"]= "return ShowMsg('"+messageStr+"','confirm')";
 					break;
 				default:
-					messageStr = messageStr + lblName.Text + "　さんは既に";
+					messageStr = messageStr + HttpUtility.JavaScriptStringEncode(lblName.Text) + "　さんは既に";
 					messageStr = messageStr + "\\n・チェックイン日:" +lblCheckinDate.Text;
-					messageStr = messageStr + "\\n・施設名:" +facilityName;
-					messageStr = messageStr + "\\n・プラン名:" +planName;
+					messageStr = messageStr + "\\n・施設名:" +HttpUtility.JavaScriptStringEncode(facilityName);
+					messageStr = messageStr + "\\n・プラン名:" +HttpUtility.JavaScriptStringEncode(planName);
 					messageStr += "\\n に予約されています。";
 					messageStr += "\\n\\nお一人様、同日、3件は予約することはできません";
 					btNext.Attributes["onclick"]= "return ShowMsg('"+messageStr+"','alert')";

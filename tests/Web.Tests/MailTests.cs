@@ -74,6 +74,8 @@ namespace Web.Tests
             host.Insert("T_RESERVE", "S_RESERVE_NO,N_FACILITY_ID,N_PLAN_ID,N_ROOM_NUM,N_STAY_NUM,N_MEN_NUM,N_WOMEN_NUM,S_CHECKIN_DATE,S_UNIQUE_ID,S_RESERVE_STATE,D_ENTRY_DATE",
                 "Q001", 12, 101, 1, 1, 1, 0, "2026/01/10", "q1", "1", DateTime.Now);
             var c = new SiteHost.Client(host);
+            c.Get("/Common/Welcome/WelComeMailInfo.aspx?id=2&no=Q001");             // another reservation's id
+            Assert.Contains("Error/Error.aspx?ScrErr30004=", c.Location);
             var body = c.Get("/Common/Welcome/WelComeMailInfo.aspx?id=1&no=Q001");
             Assert.Contains("問1.設備はいかがでしたか", body);
             Assert.Contains("ホテル新宿", body);

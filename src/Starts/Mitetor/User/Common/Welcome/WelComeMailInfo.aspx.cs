@@ -70,6 +70,11 @@ namespace Starts.Mitetor.User.Common.Welcome
 				dsReserve = new TravelBusiness.Reserve().GetDetail(Reserve_No);
 			}
 			DataTable dtReserve = dsReserve.Tables["RESERVE"];
+			// 予約IDが予約番号の予約と合わなければ、他の予約は見せない
+			if(!FLAG_TEST && dtReserve.Rows[0]["RESERVE_N_RESERVE_ID"].ToString() != Reserve_ID)
+			{
+				Response.Redirect(ConfigurationSettings.AppSettings["URL_ROOT"] + "Error/Error.aspx?ScrErr30004=");
+			}
 			resDate = dtReserve.Rows[0]["RESERVE_S_CHECKIN_DATE"].ToString();
 			int facility = int.Parse(dtReserve.Rows[0]["RESERVE_N_FACILITY_ID"].ToString());
 			//施設情報

@@ -292,7 +292,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + ")";
+                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + txtinfodate.Text + ")";
             }
             
         }
@@ -310,7 +310,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + ")";
+                txtSolution2.Text = txtSolution.Text + " (" + inew + DataHistory.infod.Text + postponed + txtinfodate.Text + ")";
             }
         }
     }

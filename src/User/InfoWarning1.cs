@@ -565,7 +565,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " " + "(" + value1 + StorageHistory.infod.Text + value2+")";
+                txtSolution2.Text = txtSolution.Text + " " + "(" + value1 + StorageHistory.infod.Text + value2 + txtinfodate.Text + ")";
             }
         }
 
@@ -589,7 +589,7 @@ namespace User
             }
             else
             {
-                txtSolution2.Text = txtSolution.Text + " " + "(" + value1 + StorageHistory.infod.Text + value2 + ")";
+                txtSolution2.Text = txtSolution.Text + " " + "(" + value1 + StorageHistory.infod.Text + value2 + txtinfodate.Text + ")";
             }
         }
 

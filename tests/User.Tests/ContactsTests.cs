@@ -361,6 +361,10 @@ namespace User.Tests
                 DataHistory.adg.CurrentCell = first.Cells.Cast<DataGridViewCell>().First(c => c.Visible);
                 DataHistory.bat3.PerformClick();
                 var info = DataHistory.pan1.Controls.OfType<InfoWarning>().Single();
+                // a reminder date picked and cleared again: the note names the new date, then the end
+                Field<DateTimePicker>(info, "infodate").Value = DateTime.Today.AddDays(7);
+                Assert.EndsWith("postponed to " + DateTime.Today.AddDays(7).ToShortDateString() + ")", Field<Control>(info, "txtSolution2").Text);
+                Field<Button>(info, "clear").PerformClick();
                 Field<Control>(info, "txtSolution").Text = "Reached";
                 Messages(() => Call(info, "btnSave_Click", null, EventArgs.Empty));
                 Assert.StartsWith("Reached (", (string)Scalar(db, "SELECT Solution FROM DataActivity WHERE ID = 3"));

@@ -324,6 +324,7 @@ namespace User.Tests
                 Ui.Answering(() => Ui.Get<Button>(child, "btnSave").PerformClick());
                 Assert.Equal(DBNull.Value, Ui.Scalar(cs, "SELECT InfoDate FROM StorageActivity WHERE ID = 1"));
                 Assert.Equal(later, Convert.ToDateTime(Ui.Scalar(cs, "SELECT InfoDate FROM StorageActivity WHERE ID = 2 AND Status = 'INFO' AND DataInputID = '2026_1'")));
+                Assert.EndsWith("postponed to " + later.ToShortDateString() + ")", (string)Ui.Scalar(cs, "SELECT Solution FROM StorageActivity WHERE ID = 2"));
             }
             finally { Ui.CloseAll(); }
         }

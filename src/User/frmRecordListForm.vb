@@ -713,7 +713,7 @@ Public Class frmRecordListForm
             strSql &= " Select Count(*) as TotalRows From #Temp as T "
 
         ElseIf IsSplitPage And Not bcurSplitPage Then 'if use fenpage and show all records
-            strSql &= "Select * From #Temp "
+            strSql &= " Select * From #Temp "
         End If
 
         rds = GetDataSet(strSql)
@@ -722,7 +722,7 @@ Public Class frmRecordListForm
             .Redraw = False
             .Rows.Count = .Rows.Fixed
 
-            If (IsSplitPage And bcurSplitPage) Then 'display total pages, if it is split into pages
+            If (IsSplitPage And bcurSplitPage) AndAlso rds IsNot Nothing Then 'display total pages, if it is split into pages
                 Dim lTotalPage As Integer
                 Dim ButtonTool As Infragistics.Win.UltraWinToolbars.LabelTool
                 ButtonTool = uMenu.Tools("AllPages")

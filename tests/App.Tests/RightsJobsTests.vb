@@ -293,6 +293,41 @@ Public Class RightsJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ListShowsAllRowsSortedAndSurvivesAMistypedFilter()
+        UseDatabase("AppJobShowAll")
+        For Each id As String In {"B", "A"}
+            ExecuteCommand("Insert Into pbSysUsers(UserID,Password,UserGroup,CCID,IsStopped,IsAllowRepeatLogin,IsManager) Values('" & id & "','',1,'',0,0,0)")
+        Next
+        Using main As New frmMain
+            main.Show()
+            Call New clsUserEdit().ShowList()
+            Dim lst As frmRecordListForm = ListForm(main)
+            Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = lst.ListControl
+            Dim menu As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = lst.GetType().GetField("_uMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lst)
+            ' every row on one page, sorted by the user ID from the Sort drop-down
+            DirectCast(menu.Tools("IsSplitPage"), Infragistics.Win.UltraWinToolbars.ComboBoxTool).SelectedIndex = 0
+            Run(lst, "DoAction", "IsSplitPage")
+            Dim sort As Control = DirectCast(menu.Tools("Sort"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            sort.Controls.OfType(Of ComboBox)().Single().SelectedItem = "pbSysUsers.UserID"
+            Click(sort.Controls.OfType(Of Button)().Single())
+            Assert.Equal(New String() {"A", "Admin", "B"}, Enumerable.Range(vs.Rows.Fixed, vs.Rows.Count - vs.Rows.Fixed).Select(Function(r) CStr(vs(r, 1))).ToArray())
+            Assert.Empty(Messages)
+            sort.Controls.OfType(Of ComboBox)().Single().SelectedItem = ""
+            Click(sort.Controls.OfType(Of Button)().Single())
+            ' paged again, a filter typed wrong: the error is shown and the list is drawn again
+            DirectCast(menu.Tools("IsSplitPage"), Infragistics.Win.UltraWinToolbars.ComboBoxTool).SelectedIndex = 1
+            Run(lst, "DoAction", "IsSplitPage")
+            Dim filter As Control = DirectCast(menu.Tools("Filter"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            filter.Controls.OfType(Of TextBox)().Single().Text = "UserID ="
+            Messages.Clear()
+            Click(filter.Controls.OfType(Of Button)().Single())
+            Assert.NotEmpty(Messages)
+            Assert.True(vs.Redraw)
+            lst.Close()
+        End Using
+    End Sub
+
     ' An employee record of the program's own (Friend) class.
     Private Shared Function NewEmployee() As Object
         Return Activator.CreateInstance(GetType(clsUserEdit).Assembly.GetType("User.clsEmployee"))

@@ -1376,9 +1376,10 @@ ExitProc:
                 dateBegin = Format(Now.Date, "yyyy-MM-dd") & " " & Format(dateBegin, "HH:mm:ss")
                 dateEnd = Format(Now.Date, "yyyy-MM-dd") & " " & Format(dateEnd, "HH:mm:ss")
                 ' An end earlier than the begin means the window runs past midnight. Begin 22:00
-                ' and end 06:00 become today 22:00 to tomorrow 06:00, instead of an empty window.
+                ' and end 06:00 become yesterday 22:00 to today 06:00 up to today's end, else
+                ' today 22:00 to tomorrow 06:00, instead of an empty window.
                 If dateEnd < dateBegin Then
-                    dateEnd = dateEnd.AddDays(1)
+                    If Now <= dateEnd Then dateBegin = dateBegin.AddDays(-1) Else dateEnd = dateEnd.AddDays(1)
                 End If
                 ' Both ends are inclusive, so login at exactly the begin or end second is still
                 ' allowed.

@@ -328,6 +328,19 @@ Public Class RightsJobsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LoginTimeWindowPastMidnightAllowsTheHoursBeforeItsEnd()
+        Dim right As New clsUserRight
+        right.LoginDateTime.IsTimeLimited = True
+        ' every day from a minute after now across midnight to a minute from now
+        For Each d As String In [Enum].GetNames(GetType(DayOfWeek))
+            CallByName(right.LoginDateTime, d, CallType.Let, True)
+            CallByName(right.LoginDateTime, d & "Begin", CallType.Let, Now.AddMinutes(2))
+            CallByName(right.LoginDateTime, d & "End", CallType.Let, Now.AddMinutes(1))
+        Next
+        Assert.True(right.ValidLoginTime())
+    End Sub
+
     ' An employee record of the program's own (Friend) class.
     Private Shared Function NewEmployee() As Object
         Return Activator.CreateInstance(GetType(clsUserEdit).Assembly.GetType("User.clsEmployee"))

@@ -82,9 +82,9 @@ Partial Public Class frmUserRight
                     vsRight.SetCellCheck(irow, icol, C1.Win.C1FlexGrid.CheckEnum.TSUnchecked)
                 End If
             Next
+            ' Only the shown row's right of the shown department is emptied.
+            Call DovsRightAfterEdit(irow, vsRight.Cols.Item(Col_AllRight).Index)
         Next
-        ' The whole FunRights collection is emptied in one step, not cell by cell.
-        UserRight.FunRights.Clear()
     End Sub
 
     Private Sub EnableDataTimeControls()

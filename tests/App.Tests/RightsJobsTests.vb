@@ -193,6 +193,26 @@ Public Class RightsJobsTests
     End Sub
 
     <Fact>
+    Public Sub UnselectAllKeepsTheRightsThatTheGridDoesNotShow()
+        UseDatabase("AppJobUnselect")
+        Dim no As Integer = AddClerk()
+        ' the view right of a shown function and of a finance one that the CRM grid leaves out
+        Dim r As New clsUserRight
+        Assert.True(r.FillUserRight(no))
+        For Each title As String In {"M_OrderList", "M_Customer"}
+            r.FunRights.Add(New clsFunRight With {.FunTitle = title, .DeptNo = -1, .RightData = Enum_UserRight.UR_View})
+        Next
+        Assert.True(r.SaveUserRight())
+        Using frm As frmUserRight = ShowRights(no)
+            frm.DoAction("UnSelectAll")
+            frm.DoAction("AssignRight")
+        End Using
+        Assert.True(r.FillUserRight(no))
+        Assert.False(r.HasRight(Enum_UserRight.UR_View, "M_OrderList", -1))
+        Assert.True(r.HasRight(Enum_UserRight.UR_View, "M_Customer", -1))
+    End Sub
+
+    <Fact>
     Public Sub SaleAreaRowLosesItsAreaWhenItsCityChanges()
         UseDatabase("AppJobSaleArea")
         Dim no As Integer = AddClerk()

@@ -71,6 +71,17 @@ Public Class RightsJobsTests
         Return main.MdiChildren.OfType(Of frmRecordListForm)().Last()
     End Function
 
+    ''' <summary>A tool of the list's toolbar, by its key.</summary>
+    Private Shared Function Tool(ByVal lst As frmRecordListForm, ByVal key As String) As Infragistics.Win.UltraWinToolbars.ToolBase
+        Dim menu As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = lst.GetType().GetField("_uMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lst)
+        Return menu.Tools(key)
+    End Function
+
+    ''' <summary>The panel of the list's Find, Filter or Sort drop-down.</summary>
+    Private Shared Function Popup(ByVal lst As frmRecordListForm, ByVal key As String) As Control
+        Return DirectCast(Tool(lst, key), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+    End Function
+
     <Fact>
     Public Sub UserListPagesAddsModifiesAndDeletes()
         UseDatabase("AppJobList")
@@ -302,8 +313,7 @@ Public Class RightsJobsTests
             Dim lst As frmRecordListForm = ListForm(main)
             Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = lst.ListControl
             ' the list's Find drop-down: a text typed in and 查找 clicked, a later column first
-            Dim menu As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = lst.GetType().GetField("_uMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lst)
-            Dim find As Control = DirectCast(menu.Tools("Find"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            Dim find As Control = Popup(lst, "Find")
             For Each text As String In {"8001", "Nobody", "Admin"}
                 find.Controls.OfType(Of TextBox)().Single().Text = text
                 Click(find.Controls.OfType(Of Button)().Single())
@@ -324,11 +334,11 @@ Public Class RightsJobsTests
             Call New clsUserEdit().ShowList()
             Dim lst As frmRecordListForm = ListForm(main)
             Dim vs As C1.Win.C1FlexGrid.C1FlexGrid = lst.ListControl
-            Dim menu As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = lst.GetType().GetField("_uMenu", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lst)
             ' every row on one page, sorted by the user ID from the Sort drop-down
-            DirectCast(menu.Tools("IsSplitPage"), Infragistics.Win.UltraWinToolbars.ComboBoxTool).SelectedIndex = 0
+            Dim paging As Infragistics.Win.UltraWinToolbars.ComboBoxTool = Tool(lst, "IsSplitPage")
+            paging.SelectedIndex = 0
             Run(lst, "DoAction", "IsSplitPage")
-            Dim sort As Control = DirectCast(menu.Tools("Sort"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            Dim sort As Control = Popup(lst, "Sort")
             sort.Controls.OfType(Of ComboBox)().Single().SelectedItem = "pbSysUsers.UserID"
             Click(sort.Controls.OfType(Of Button)().Single())
             Assert.Equal(New String() {"A", "Admin", "B"}, Enumerable.Range(vs.Rows.Fixed, vs.Rows.Count - vs.Rows.Fixed).Select(Function(r) CStr(vs(r, 1))).ToArray())
@@ -336,9 +346,9 @@ Public Class RightsJobsTests
             sort.Controls.OfType(Of ComboBox)().Single().SelectedItem = ""
             Click(sort.Controls.OfType(Of Button)().Single())
             ' paged again, a filter typed wrong: the error is shown and the list is drawn again
-            DirectCast(menu.Tools("IsSplitPage"), Infragistics.Win.UltraWinToolbars.ComboBoxTool).SelectedIndex = 1
+            paging.SelectedIndex = 1
             Run(lst, "DoAction", "IsSplitPage")
-            Dim filter As Control = DirectCast(menu.Tools("Filter"), Infragistics.Win.UltraWinToolbars.PopupControlContainerTool).Control
+            Dim filter As Control = Popup(lst, "Filter")
             filter.Controls.OfType(Of TextBox)().Single().Text = "UserID ="
             Messages.Clear()
             Click(filter.Controls.OfType(Of Button)().Single())
